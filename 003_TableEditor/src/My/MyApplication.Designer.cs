@@ -1,0 +1,16 @@
+namespace TableEditor.My
+{
+using System.Runtime.CompilerServices;
+using System.Windows.Forms;
+
+using Microsoft.VisualBasic.CompilerServices;
+
+[global::System.CodeDom.Compiler.GeneratedCodeAttribute("MyTemplate", "10.0.0.0")]
+[global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Never)]
+internal class MyApplication : global::Microsoft.VisualBasic.ApplicationServices.ApplicationBase
+{
+    public MyApplication()
+    {
+    }
+}
+}

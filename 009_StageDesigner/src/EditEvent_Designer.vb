@@ -1,0 +1,4 @@
+Partial Class EditEvent
+    Inherits System.Windows.Forms.UserControl
+
+End Class

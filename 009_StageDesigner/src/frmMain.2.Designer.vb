@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplitContainer14 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel19 As System.Windows.Forms.Panel
+    Friend WithEvents pnlLabel As System.Windows.Forms.Label
+    Friend WithEvents lstCameraWork As CameraWorkList
+    Friend WithEvents EditCameraValue As EditCameraValue
+    Friend WithEvents lblCameraInfo As System.Windows.Forms.Label
+    Friend WithEvents tbcMapTool As System.Windows.Forms.TabControl
+    Friend WithEvents tolMapEditTools As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblPosition As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents rdoEditPen As StageDesigner.ToolStripRadioButton
+    Friend WithEvents rdoEditRect As StageDesigner.ToolStripRadioButton
+    Friend WithEvents rdoEditCopy As StageDesigner.ToolStripRadioButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents rdoEditPutChip As StageDesigner.ToolStripRadioButton
+    Friend WithEvents rdoEditPutThroughInfo As StageDesigner.ToolStripRadioButton
+    Friend WithEvents rdoEditMove As StageDesigner.ToolStripRadioButton
+    Friend WithEvents rdoFill As StageDesigner.ToolStripRadioButton
+    Friend WithEvents EditObjectMotion As StageDesigner.EditMotion
+    Friend WithEvents EditObjHitRectangle As StageDesigner.EditHitRect
+    Friend WithEvents Panel14 As System.Windows.Forms.Panel
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents EditObjectEvent As StageDesigner.EditEvent
+    Friend WithEvents tbpKeys As System.Windows.Forms.TabPage
+    Friend WithEvents EditKeyButton As StageDesigner.EditKey
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents EditStageDataBase As StageDesigner.EditFlag
+    Friend WithEvents btnPlayGame As System.Windows.Forms.ToolStripButton
+    Friend WithEvents EditObjectInformation As StageDesigner.EditObjectInfo
+    Friend WithEvents tbpConnectPoint As System.Windows.Forms.TabPage
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lstConnectPoints As ConnectPointListUI
+    Friend WithEvents mnuMapGroupLayer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TesutoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowTraceList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnChipWithTraffic As System.Windows.Forms.ToolStripButton
+    Friend WithEvents piccSubChip As StageDesigner.ChipPictureBox
+    Friend WithEvents piccMainChip As StageDesigner.ChipPictureBox
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SelectChip As StageDesigner.SelectChipUI
+    Friend WithEvents btnEditEventBlock As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EditSoundUI As StageDesigner.EditSounds
+    Friend WithEvents Panel12 As System.Windows.Forms.Panel
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents イベントブロックEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEventBlock As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,7 @@
+''' <summary>
+''' Wait dialog with no close box. Only the caller can close it.
+''' </summary>
+Public Class frmWaitRelease
+
+
+End Class
