@@ -551,6 +551,82 @@ Partial Public Class RectPicture
         Next i
     End Sub
 
+    '   選択枠の周囲にサイズ変更用ポイントを作成する（キャンバス座標、オフセット込み）
+    Private Sub CreateSizeChangePoint()
+        ResetChangePoint()
+        If SelectedRectangle Is Nothing Then
+            Exit Sub
+        End If
+        '   拡大率に関係なく画面上で同じ大きさに見えるようにする
+        Dim size As Integer = Math.Max(1, CInt(lSizeChangePointSize / lZoom))
+        Dim r As Rectangle = SelectedRectangle.lRect
+        For i = 0 To 2
+            For j = 0 To 2
+                lSizeChangePoint(i, j) = New Rectangle(r.X + OffsetX + r.Width * i \ 2 - size \ 2, r.Y + OffsetY + r.Height * j \ 2 - size \ 2, size, size)
+            Next j
+        Next i
+    End Sub
+
+    '   オブジェクトの選択、移動開始、サイズ変更開始を行う。
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim x As Integer
+        Dim y As Integer
+        GetCursorPosition(e.X, e.Y, x, y)
+        PushedMouseButton = e.Button
+        flgSelItemMoveEn = False
+        flgSizeChangeNumber = NON_SIZECHANGE
+
+        If e.Button = lMouseDefaultButton Then
+            '   サイズ変更ポイント（番号 = 行 * 3 + 列 + 1、中央の5は除く）
+            If SelectedRectangle IsNot Nothing AndAlso SelectedRectangle.SizeChangeEnable Then
+                For i = 0 To 2
+                    For j = 0 To 2
+                        If j * 3 + i + 1 <> 5 AndAlso lSizeChangePoint(i, j).Contains(x, y) Then
+                            flgSizeChangeNumber = j * 3 + i + 1
+                        End If
+                    Next j
+                Next i
+            End If
+
+            If flgSizeChangeNumber = NON_SIZECHANGE Then
+                '   手前（後に描画されたもの）から当たり判定
+                Dim hitIndex As Integer = -1
+                For i = lRectList.Count - 1 To 0 Step -1
+                    If lRectList(i).lRect.Contains(x - OffsetX, y - OffsetY) Then
+                        hitIndex = i
+                        Exit For
+                    End If
+                Next i
+
+                If hitIndex >= 0 AndAlso lRectList(hitIndex).MoveEnable Then
+                    Dim item As RectangleItem = lRectList(hitIndex)
+                    If item IsNot SelectedRectangle Then
+                        lSelectedIndex = hitIndex
+                        SelectedRectangle = item
+                        CreateSizeChangePoint()
+                        RaiseEvent ItemSelectedChanged(Me, New ItemEventArgs(item))
+                    End If
+                    '   掴んだ位置を覚えて移動を許可
+                    bufMouseItemPosition = New Point(x - OffsetX - item.X, y - OffsetY - item.Y)
+                    flgSelItemMoveEn = True
+                ElseIf flgSelectNothingEn Then
+                    '   何もない所（または移動不可の枠）で選択解除
+                    lSelectedItem = Nothing
+                    ResetChangePoint()
+                End If
+
+                If hitIndex >= 0 Then
+                    RaiseEvent ItemClick(Me, New ItemEventArgs(lRectList(hitIndex)))
+                Else
+                    RaiseEvent ItemClick(Me, New ItemEventArgs(Nothing))
+                End If
+            End If
+            DrawBuffer()
+        End If
+
+        MyBase.OnMouseDown(e)
+    End Sub
+
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseUp(e)
         ' Releasing the button ends any resize or drag, and MakeBuffer refreshes the scroll

@@ -3,14 +3,14 @@
 ''' categories, so a group entry has children and a leaf entry leaves Item empty.
 ''' </summary>
 Public Class EventCategoryBaseItem
-    Implements CommonProc.IManageListItem
+    Implements IManageListItem
 
     Sub New(ByVal setName As String, ByVal setID As Integer)
         lName = setName
         lID = setID
     End Sub
 
-    Public Property ID() As Integer Implements CommonProc.IManageListItem.ID
+    Public Property ID() As Integer Implements IManageListItem.ID
         Get
             Return lID
         End Get
@@ -43,7 +43,7 @@ Public Class EventCategoryBaseItem
     ''' </summary>
     Private lItem As New EventCategoryBase
 
-    Public Overloads Property Name() As String Implements CommonProc.IManageListItem.Name
+    Public Overloads Property Name() As String
         Get
             Return lName
         End Get

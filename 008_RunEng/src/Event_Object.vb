@@ -104,8 +104,8 @@ Public Class StageEvent_ObjectMove
             ' Any index other than 0 or 1 falls through and returns 0. CategoryLength must stay
             ' equal to the number of cases here.
             Select Case index
-                Case 0 : Return StageEventCategory.Picture
-                Case 1 : Return StageEventCategory.PutObject
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_POS
             End Select
         End Get
     End Property
@@ -424,8 +424,8 @@ Public Class StageEvent_ObjectPosition
     Public ReadOnly Property [Category](ByVal index As Integer) As Integer
         Get
             Select Case index
-                Case 0 : Return StageEventCategory.Picture
-                Case 1 : Return StageEventCategory.PutObject
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_POS
             End Select
         End Get
     End Property
@@ -745,8 +745,8 @@ Public Class StageEvent_ObjectPositionFromConnectPoint
     Public ReadOnly Property [Category](ByVal index As Integer) As Integer
         Get
             Select Case index
-                Case 0 : Return StageEventCategory.Picture
-                Case 1 : Return StageEventCategory.PutObject
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_POS
             End Select
         End Get
     End Property

@@ -369,7 +369,7 @@ Partial Public Class HitLine
     '******************************************************************************************************<<<<<<<<<<<<<<<<<<<<<<<終了
 
 #Region "基本操作関数"
-    Public Property Name As String Implements IManageListItem.Name
+    Public Property Name As String
         Get
             Return lName
         End Get
@@ -385,7 +385,7 @@ Partial Public Class HitLine
             lID = value
         End Set
     End Property
-    Public Sub Render(ByVal lShowDevice As DxDrawSet) Implements IManageListItem.Render
+    Public Sub Render(ByVal lShowDevice As DxDrawSet)
         ' The marker shapes are rebuilt on every call before drawing, so moved end points and the
         ' selection colour show on the next frame.
         MakeLineObject(lShowDevice)
@@ -465,7 +465,7 @@ Partial Public Class HitLine
 #End Region
 
 #Region "読込・保存"
-    Public Sub InputLoadStr(ByVal setStr As String) Implements IManageListItem.InputLoadStr
+    Public Sub InputLoadStr(ByVal setStr As String)
         Dim lr As New System.IO.StringReader(setStr) '保存したコマンドを取得
         Dim encodestr As String = lr.ReadLine '有効にするコマンドを
         Dim extractCommand As String = lr.ReadToEnd
@@ -495,7 +495,7 @@ Partial Public Class HitLine
         lMoveCoefficient.InputLoadStr(extractCommand)
     End Sub
 
-    Public Function OutputSaveStr() As String Implements IManageListItem.OutputSaveStr
+    Public Function OutputSaveStr() As String
         ' Field order must match the indexes InputLoadStr reads back: ID, name, start X, start Y,
         ' end X, end Y, face direction. The move data follows on the next line.
         Dim result As New System.Text.StringBuilder

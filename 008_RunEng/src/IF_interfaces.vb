@@ -26,6 +26,27 @@ Public Interface IStageEvent
         ElseEvent
         EndWhileEvent
         EndEvent    'イベント終了(強制)
+        '以下は20未満のため、EventList は同じ行を次のフレームで再度実行します
+        Cancel          '対象が無いため今回は取り消し
+        NextFrame       '次のフレームへ
+        Waiting_10_Fps  '参照が決まるまで待機
+        '20以上は ErrBase のエラー番号として EventList が Projects.RaiseError へ渡します
+        DataIDNothing = ErrBase.ERR_DATAITEMNONE
+        ObjectNothing = ErrBase.ERR_OBJNONE
+        LoadOtherItemError = ErrBase.ERR_SOUNDNONE
+        Err_Paused = ErrBase.ERR_DATAITEMNONE
+        Err_DataBaseActivateNothing = ErrBase.ERR_DATAITEMNONE
+        ERRVariableDeleted = ErrBase.ERR_DATAITEMNONE
+        BaseIDNothing = ErrBase.ERR_DATABASENONE
+        Err_DataBaseReferenceIsNothing = ErrBase.ERR_DATABASENONE
+        ArraysOutOfRangeException = ErrBase.ERR_DATABASEINDEXNONE
+        Err_ObjectReferenceNotSet = ErrBase.ERR_IFPARAM_NONE
+        Err_NotFoundObject = ErrBase.ERR_RAISEEVENT_PUTOBJNONE
+        Err_NotFoundEvent = ErrBase.ERR_RAISEEVENT_EVENTSTARTITEMNONE
+        BaseError = ErrBase.ERR_CATCH
+        Err_ProgramError = ErrBase.ERR_CATCH
+        ERRFunctionFaled = ErrBase.ERR_CATCH
+        Err_DataBaseItemActivateMissMatch = ErrBase.ERR_CATCH
     End Enum
 
     Enum EventTypeInfo
@@ -65,6 +86,7 @@ Public Interface ISoundDataType
 End Interface
 
 Public Interface IParam_If_Param
+    Inherits IjCloneBaseIdItem
     Enum CompareValueType
         Value
         ListValue
@@ -148,6 +170,7 @@ Public Interface IReferenceDataItem
 End Interface
 
 Public Interface ISetVal
+    Inherits IjCloneBaseIdItem
     Property SetValue() As Object
 
     Property refData() As StageEventParam_DataBase

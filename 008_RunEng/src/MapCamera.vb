@@ -650,7 +650,7 @@ Public Class CameraRoute
 
         End Set
     End Property
-    Public Function Clone() As Object Implements IManageListItem.Clone, IRouteControlParts.Clone
+    Public Function Clone() As Object Implements IRouteControlParts.Clone
         ' Returns this same instance, not a copy.
         Return Me
     End Function

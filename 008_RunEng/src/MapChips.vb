@@ -267,7 +267,7 @@ Partial Public Class MapChips
             EditCampusWidth = Me.lEditCampusWidth
         End Get
     End Property
-    Public Property ID() As Integer
+    Public Property ID() As Integer Implements IManageListItem.ID
         Get
             ID = Me.lChipID
         End Get

@@ -346,21 +346,21 @@ Public Class StageEvent_ObjectInheritsVer2_1
     End Class
 
 #Region "インターフェイス実装"
-    Public Function Invoke(ByVal Param As EventParameter) As RunInfo Implements IStageEvent.Invoke
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements IStageEvent.Invoke
         Dim BaseParam As Param_ObjectInheritVer2Event = Param
 
         ' Finding no object only writes a debug message, while an unresolved map is reported as an
         ' error. Both end the command as Done without moving anything.
         If BaseParam.CtrlObjects.Count = 0 Then
             BaseParam.RunProject.SetDebugMsg("配置オブジェクトが見つからないか、存在しません。", BaseParam.RunEventList)
-            Return RunInfo.Done
+            Return IStageEvent.RunInfo.Done
         End If
 
         If BaseParam.MapId = -1 Then
             BaseParam.RunProject.SetError(New ErrBaseItem("指定されたマップが見つかりません。", _
                                                             "指定されたマップが見つからない、" & vbCrLf & _
                                                             "またはマップが登録されていません。", -1, ""))
-            Return RunInfo.Done
+            Return IStageEvent.RunInfo.Done
         End If
 
         ' mapRank holds either a layer rank or a layer index, and flgUseRank tells
@@ -390,7 +390,7 @@ Public Class StageEvent_ObjectInheritsVer2_1
         Next
 
 
-        Return RunInfo.Done
+        Return IStageEvent.RunInfo.Done
     End Function
     Public ReadOnly Property ShowListString(ByVal setParam As EventParameter) As String Implements IStageEvent.ShowListString
         Get
@@ -566,7 +566,7 @@ Public Class StageEvent_ObjectKeyEnableChange
 
 
 #Region "インターフェイス実装"
-    Public Function Invoke(ByVal Param As EventParameter) As RunInfo Implements IStageEvent.Invoke
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements IStageEvent.Invoke
         Dim BaseParam As Param_ObjKeyEnEvent = Param
 
         ' Must run before CtrlObjects is read.
@@ -574,7 +574,7 @@ Public Class StageEvent_ObjectKeyEnableChange
 
         If BaseParam.CtrlObjects.Count = 0 Then
             BaseParam.RunProject.SetDebugMsg("配置オブジェクトが見つからないか、存在しません。", BaseParam.RunEventList)
-            Return RunInfo.Done
+            Return IStageEvent.RunInfo.Done
         End If
 
         For Each s In BaseParam.CtrlObjects
@@ -586,7 +586,7 @@ Public Class StageEvent_ObjectKeyEnableChange
             End If
         Next
 
-        Return RunInfo.Done
+        Return IStageEvent.RunInfo.Done
     End Function
     Public ReadOnly Property ShowListString(ByVal setParam As EventParameter) As String Implements IStageEvent.ShowListString
         Get
@@ -746,14 +746,14 @@ Public Class StageEvent_ObjectKill
 
 
 #Region "インターフェイス実装"
-    Public Function Invoke(ByVal Param As EventParameter) As RunInfo Implements IStageEvent.Invoke
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements IStageEvent.Invoke
         Dim BaseParam As Param_HitPointEvent = Param
 
         BaseParam.Reset()
 
         If BaseParam.CtrlObjects.Count = 0 Then
             BaseParam.RunProject.SetDebugMsg("配置オブジェクトが見つからないか、存在しません。", BaseParam.RunEventList)
-            Return RunInfo.Done
+            Return IStageEvent.RunInfo.Done
         End If
 
         ' Only the flag is set here, on every selected object.
@@ -761,7 +761,7 @@ Public Class StageEvent_ObjectKill
             s.DeathFlag = True
         Next
 
-        Return RunInfo.Done
+        Return IStageEvent.RunInfo.Done
     End Function
     Public ReadOnly Property EventID() As Integer Implements IStageEvent.EventID
         Get

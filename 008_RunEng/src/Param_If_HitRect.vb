@@ -94,7 +94,7 @@
         Return DirectCast(Me.MemberwiseClone, IParam_If_Param)
     End Function
 
-    Public ReadOnly Property Name() As String Implements IManageListItem.Name, IParam_If_Param.Name
+    Public ReadOnly Property Name() As String Implements IParam_If_Param.Name
         Get
             Return "あたり判定矩形"
         End Get

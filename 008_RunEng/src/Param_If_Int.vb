@@ -43,7 +43,7 @@
             Return IParam_If_Param.CompareValueKind.Int
         End Get
     End Property
-    Public Overridable ReadOnly Property Name() As String Implements IManageListItem.Name, IParam_If_Param.Name
+    Public Overridable ReadOnly Property Name() As String Implements IParam_If_Param.Name
         Get
             Return PARAM_NAME
         End Get

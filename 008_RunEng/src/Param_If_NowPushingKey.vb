@@ -42,7 +42,7 @@
             Return IParam_If_Param.CompareValueKind.Int
         End Get
     End Property
-    Public ReadOnly Property Name() As String Implements IManageListItem.Name, IParam_If_Param.Name
+    Public ReadOnly Property Name() As String Implements IParam_If_Param.Name
         Get
             Return PARAM_NAME
         End Get

@@ -197,7 +197,7 @@ Public Class Param_If_ObjKindFromDataBase
     Public Function MakeInstance() As IParam_If_Param Implements IParam_If_Param.MakeInstance
         Return New Param_If_ObjKindFromDataBase
     End Function
-    Public ReadOnly Property Name() As String Implements IManageListItem.Name, IParam_If_Param.Name
+    Public ReadOnly Property Name() As String Implements IParam_If_Param.Name
         Get
             Return PARAM_NAME
         End Get

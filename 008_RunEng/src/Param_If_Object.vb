@@ -66,7 +66,7 @@
         Return DirectCast(Me.MemberwiseClone, IParam_If_Param)
     End Function
 
-    Public ReadOnly Property Name() As String Implements IManageListItem.Name, IParam_If_Param.Name
+    Public ReadOnly Property Name() As String Implements IParam_If_Param.Name
         Get
             Return PARAM_NAME
         End Get

@@ -29,7 +29,7 @@ Public Class PlaySoundRuleItem
     Private Const CMD_END As String = "[citemend]"
     Private Const CMD_ITEMSTART As String = "[valstart]"
     Private Const CMD_ITEMEND As String = "[valend]"
-    Public Sub InputLoadStr(setStr As String) Implements IManageListItem.InputLoadStr
+    Public Sub InputLoadStr(setStr As String)
         Dim sr As New IO.StringReader(setStr)
         ' The first two lines must be the ID and the name, in the order OutputSaveStr writes them.
         ' A non-numeric ID line makes CInt throw.
@@ -58,7 +58,7 @@ Public Class PlaySoundRuleItem
         Loop
     End Sub
 
-    Public Function OutputSaveStr() As String Implements IManageListItem.OutputSaveStr
+    Public Function OutputSaveStr() As String
         Dim sb As New Text.StringBuilder
         sb.AppendLine(lId)
         sb.AppendLine(lName)

@@ -52,7 +52,7 @@ Public Class PlaySoundRuleItemValue
     ''' <summary>
     ''' Line order is rule, sound ID, replay flag, ID. It must match InputLoadStr.
     ''' </summary>
-    Public Function OutputSaveStr() As String Implements IManageListItem.OutputSaveStr
+    Public Function OutputSaveStr() As String
         Dim tmp As String = ""
         tmp = CStr(lSetSoundRule) & vbNewLine
         tmp &= CStr(lSoundId) & vbNewLine
@@ -62,7 +62,7 @@ Public Class PlaySoundRuleItemValue
         Return tmp
     End Function
 
-    Public Sub InputLoadStr(setStr As String) Implements IManageListItem.InputLoadStr
+    Public Sub InputLoadStr(setStr As String)
         Dim sr As New IO.StringReader(setStr)
         lSetSoundRule = CInt(sr.ReadLine)
         lSoundId = CInt(sr.ReadLine)

@@ -1,7 +1,7 @@
 Option Strict On
 
 Public Class PutObjectList
-    Inherits CommonProc.ItemManageList(Of MapPutObject)
+    Inherits ItemManageList(Of MapPutObject)
     Implements IDisposable
 
     ''' <summary>
@@ -29,7 +29,7 @@ Public Class PutObjectList
 
     Public Delegate Sub SetTraceEventHandler(ByVal sender As PutObjectList, ByVal e As SetTraceEventArgs)
     Public Event SetTrace As SetTraceEventHandler
-    Private lReserveTracePutObjs As New CommonProc.ItemManageList(Of MapPutObject) 'トレース用に設定された配置オブジェクト
+    Private lReserveTracePutObjs As New ItemManageList(Of MapPutObject) 'トレース用に設定された配置オブジェクト
 
     ''' <summary>
     ''' This is Shared across all PutObjectList instances. It records which non-duplicable
@@ -1389,7 +1389,7 @@ Public Class PutObjectList
 
     End Sub
 
-    Public ReadOnly Property ReserveTracePutObjs() As CommonProc.ItemManageList(Of MapPutObject)
+    Public ReadOnly Property ReserveTracePutObjs() As ItemManageList(Of MapPutObject)
         Get
             Return lReserveTracePutObjs
         End Get

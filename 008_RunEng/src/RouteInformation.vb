@@ -177,7 +177,7 @@ Public Class RouteInformation
     ''' <summary>敵モーション名</summary>
     ''' <remarks></remarks>
     Dim lName As String
-    Public Property Name As String Implements IManageListItem.Name
+    Public Property Name As String
         Get
             Return lName
         End Get

@@ -36,8 +36,8 @@ Public MustInherit Class SoundDataItem
     '親のサウンドリストを示す
     Protected ParentSoundList As SoundData
 
-    MustOverride Function OutputSaveStr() As String Implements IManageListItem.OutputSaveStr
-    MustOverride Sub InputLoadStr(str As String) Implements IManageListItem.InputLoadStr
+    MustOverride Function OutputSaveStr() As String
+    MustOverride Sub InputLoadStr(str As String)
 
 
     Public Sub New(setSoundDir As String, parentList As SoundData)

@@ -119,7 +119,7 @@ Public Class StageData_Int
         intValue = Value
     End Sub
 
-    Public Overrides Function ToString() As String
+    Public Overrides Function ToString() As String Implements IDataValue.ToString
         Return "整数値：" & intValue
     End Function
     ''' <summary>

@@ -224,7 +224,7 @@ Public Class StageEvent_AddCameraPos
             Dim retInt As Integer
             Select Case index
                 Case 0
-                    Return GlobalStatic.EventCommandsCategory.Scene
+                    Return EventEngine.CAT_CAMERA
             End Select
             Return retInt
         End Get

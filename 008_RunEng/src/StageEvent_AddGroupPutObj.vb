@@ -74,9 +74,9 @@ Public Class StageEvent_AddGroupPutObj
 		Get
 			Select Case index
 				Case 0
-					Return EventParameter.EditEventItem.Category_PutObj
+					Return EventEngine.CAT_OBJECT
 				Case 1
-					Return EventParameter.EditEventItem.Category_Sub_PutObjMove
+					Return EventEngine.CAT_OBJECT_MOVE
 			End Select
 		End Get
 	End Property

@@ -60,9 +60,9 @@ Public Class StageEvent_AddObjectText
 		Get
 			Select Case index
 				Case 0
-					Return EventParameter.EditEventItem.Category_PutObj
+					Return EventEngine.CAT_OBJECT
 				Case 1
-					Return EventParameter.EditEventItem.Category_Sub_PutObjOther
+					Return EventEngine.CAT_OBJECT_STR
 			End Select
 		End Get
 	End Property

@@ -120,7 +120,7 @@ Public Class StageEvent_Array
 
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return EventCategoryList.DataItemCategory
+            Return EventEngine.CAT_DATABASE
         End Get
     End Property
 

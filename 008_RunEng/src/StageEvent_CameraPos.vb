@@ -218,7 +218,7 @@ Public Class StageEvent_CameraPos
             Dim retInt As Integer
             Select Case index
                 Case 0
-                    Return GlobalStatic.EventCommandsCategory.Scene
+                    Return EventEngine.CAT_CAMERA
             End Select
             Return retInt
         End Get

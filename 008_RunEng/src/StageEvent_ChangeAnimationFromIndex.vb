@@ -98,9 +98,9 @@
         Get
             Select Case index
                 Case 0
-                    Return EventParameter.EventCategory.Ev_Camera_Value
+                    Return EventEngine.CAT_OBJECT_SHOW
                 Case 1
-                    Return EventParameter.EventCategory.Ev_Object
+                    Return EventEngine.CAT_OBJECT
             End Select
 
         End Get

@@ -73,10 +73,10 @@ Public Class StageEvent_CheckDataItemFileExist
             ' Index 0 is the data item category, and any other index is the file category.
             ' This matches CategoryLength 2.
             If index = 0 Then
-                Return EventCategoryList.DataItemCategory
+                Return EventEngine.CAT_DATABASE
             End If
 
-            Return EventCategoryList.FileCategory
+            Return EventEngine.CAT_DATABASE_FILEIO
         End Get
     End Property
 

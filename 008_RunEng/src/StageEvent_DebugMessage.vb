@@ -54,7 +54,7 @@ Public Class StageEvent_DebugMessage
 
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return EventCategoryList.DebugCategory
+            Return EventEngine.CAT_DEBUG
         End Get
     End Property
 

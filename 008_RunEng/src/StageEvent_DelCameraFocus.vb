@@ -208,7 +208,7 @@ Public Class StageEvent_DelCameraFocus
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
             ' The index is ignored. CategoryLength is 1, so only index 0 is expected.
-            Return GlobalStatic.EventCommandsCategory.Scene
+            Return EventEngine.CAT_CAMERA
         End Get
     End Property
 

@@ -66,7 +66,7 @@ Public Class StageEvent_GameEnd
     ''' </summary>
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
-            Return IStageEvent.CategoryID.MainOperation
+            Return EventEngine.CAT_GAMERUN
         End Get
     End Property
 

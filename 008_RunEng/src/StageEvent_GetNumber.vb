@@ -211,7 +211,7 @@ Public Class StageEvent_GetNumber
         ''' Digit position typed in by the user, counted from 1 at the left.
         ''' </summary>
         Private Num As Integer
-        Private setVal As EventParameter.SetVal_EnumItem      ' データセット時の動作の区分を決める値   
+        Private setVal As SetVal_EnumItem      ' データセット時の動作の区分を決める値   
         '******************************************************************
         '   メンバー関数
         '******************************************************************

@@ -211,7 +211,7 @@ Public Class StageEvent_GetNumber2
         ''' Typed digit position. It is used only when numData has no data item selected.
         ''' </summary>
         Private Num As Integer
-        Private setVal As EventParameter.SetVal_EnumItem      ' データセット時の動作の区分を決める値   
+        Private setVal As SetVal_EnumItem      ' データセット時の動作の区分を決める値   
         '******************************************************************
         '   メンバー関数
         '******************************************************************

@@ -84,7 +84,7 @@ Public Class StageEvent_IntDataBaseValueCalc
     ''' </summary>
     ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return EventCategory.DATAITEMCONTROL
+            Return EventEngine.CAT_DATABASE
         End Get
     End Property
     ReadOnly Property CategoryLength As Integer Implements IStageEvent.CategoryLength

@@ -67,7 +67,7 @@ Public Class StageEvent_IntDataBaseValueRandom
     End Property
     ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return EventCategory.DATAITEMCONTROL
+            Return EventEngine.CAT_DATABASE
         End Get
     End Property
     ReadOnly Property CategoryLength As Integer Implements IStageEvent.CategoryLength

@@ -72,9 +72,9 @@ Public Class StageEvent_ObjectAlphaChange
         Get
             Select Case index
                 Case 0
-                    Return IStageEvent.EventHierarchy.ObjectControl
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return IStageEvent.EventHierarchy.ObjSetValue
+                    Return EventEngine.CAT_OBJECT_SHOW
             End Select
         End Get
     End Property

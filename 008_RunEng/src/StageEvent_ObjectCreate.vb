@@ -139,7 +139,7 @@ Public Class StageEvent_ObjectCreate
     ''' </summary>
     ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return IStageEvent.EventHierarchy.ObjectControl
+            Return EventEngine.CAT_OBJECT
         End Get
     End Property
     ReadOnly Property CategoryLength As Integer Implements IStageEvent.CategoryLength

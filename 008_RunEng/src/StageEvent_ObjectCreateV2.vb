@@ -465,7 +465,7 @@ Public Class StageEvent_ObjectCreateV2
     End Property
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return Category_Obj
+            Return EventEngine.CAT_OBJECT
         End Get
     End Property
     Public ReadOnly Property CategoryLength As Integer Implements IStageEvent.CategoryLength

@@ -277,7 +277,7 @@
 
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return StageEvent_Type.CommonData
+            Return EventEngine.CAT_DATABASE
         End Get
     End Property
 

@@ -153,9 +153,9 @@ Public Class StageEvent_ObjectGravity
             'オブジェクト物性関連
             Select Case index
                 Case 0
-                    Return CommandCategory.OBJECT
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return CommandCategory.FRICTION
+                    Return EventEngine.CAT_OBJECT_MOVE
             End Select
         End Get
     End Property

@@ -243,9 +243,9 @@ Public Class StageEvent_ObjectHeightChange
             'オブジェクト表示形状関連
             Select Case index
                 Case 0
-                    Return CommandCategory.OBJECT
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return CommandCategory.SHAPE
+                    Return EventEngine.CAT_OBJECT_SIZE
             End Select
         End Get
     End Property

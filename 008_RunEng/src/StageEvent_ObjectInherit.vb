@@ -373,7 +373,7 @@
 
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
-            Return PredefinedCategories.Command.ObjCtrl
+            Return EventEngine.CAT_OBJECT
         End Get
     End Property
 

@@ -287,8 +287,8 @@ Public Class StageEvent_ObjectPositionFromWidnowPoint
             ' Any index other than 0 or 1 falls through and returns 0, matching CategoryLength
             ' of 2.
             Select Case index
-                Case 0 : Return IStageEvent.Category_SortID.Object_Scroll
-                Case 1 : Return IStageEvent.Category_SortID.Object_Draw
+                Case 0 : Return EventEngine.CAT_OBJECT_POS
+                Case 1 : Return EventEngine.CAT_OBJECT_SHOW
             End Select
         End Get
     End Property

@@ -258,8 +258,8 @@ Public Class StageEvent_ObjectText
             ' Any index other than 0 or 1 falls through and returns 0. CategoryLength must
             ' match the number of cases here.
             Select Case index
-                Case 0 : Return IStageEvent.Category_SortID.Object_Draw
-                Case 1 : Return IStageEvent.Category_SortID.Object_Other
+                Case 0 : Return EventEngine.CAT_OBJECT_SHOW
+                Case 1 : Return EventEngine.CAT_OBJECT_STR
             End Select
         End Get
     End Property
@@ -433,8 +433,8 @@ Public Class StageEvent_ObjectTextClear
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
             Select Case index
-                Case 0 : Return IStageEvent.Category_SortID.Object_Draw
-                Case 1 : Return IStageEvent.Category_SortID.Object_Other
+                Case 0 : Return EventEngine.CAT_OBJECT_SHOW
+                Case 1 : Return EventEngine.CAT_OBJECT_STR
             End Select
         End Get
     End Property

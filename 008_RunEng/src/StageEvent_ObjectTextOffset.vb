@@ -236,9 +236,9 @@ Public Class StageEvent_ObjectTextOffset
         Get
             Select Case index
                 Case 0
-                    Return IStageEvent.CommonEventCategoryID.PrimaryCtrl
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return IStageEvent.CommonEventCategoryID.ObjectPut
+                    Return EventEngine.CAT_OBJECT_STR
             End Select
         End Get
     End Property

@@ -224,9 +224,9 @@ Public Class StageEvent_ObjectWidthChange
         Get
             Select Case index
                 Case 0
-                    Return IStageEvent.CommonEventCategoryID.PrimaryCtrl
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return IStageEvent.CommonEventCategoryID.ObjectCtrl
+                    Return EventEngine.CAT_OBJECT_SIZE
             End Select
         End Get
     End Property

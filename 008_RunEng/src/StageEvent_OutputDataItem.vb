@@ -157,9 +157,9 @@ Public Class StageEvent_OutputDataItem
             ' CategoryLength is 2.
             Select Case index
                 Case 0
-                    Return StageEvent_Type.CommonData
+                    Return EventEngine.CAT_DATABASE
                 Case Else
-                    Return StageEvent_Type.FileLoadSave
+                    Return EventEngine.CAT_DATABASE_FILEIO
             End Select
         End Get
     End Property

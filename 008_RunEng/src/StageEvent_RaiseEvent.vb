@@ -26,18 +26,18 @@ Public Class StageEvent_RaiseEvent
     ''' <param name="Param">パラメータを格納するオブジェクト</param>
     ''' <returns>実行状態（実行中、終了、エラー）</returns>
     ''' <remarks>イベントの実行時にはこのInvokeが呼び出されます</remarks>
-    Public Function Invoke(ByVal Param As EventParameter) As RunInfo Implements RunEng.IStageEvent.Invoke
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements RunEng.IStageEvent.Invoke
         ' Param must be a Param_RaiseEvent. CType throws for any other parameter type.
         Dim p As Param_RaiseEvent = CType(Param, Param_RaiseEvent)
-        Dim rtn As RunInfo
+        Dim rtn As IStageEvent.RunInfo
 
         With p
             ' When waiting for the called events, a later call only polls. It returns Doing while
             ' they run. Once getEventEnd has set Done, it resets to Ready and returns Done, so the
             ' next run of this command starts fresh.
             If (.WaitForExitEvent = EventParameter.EditEventItem.ParamYesNo.Yes) Then
-                If (.EventEndTrig = Param_RaiseEvent.StartState.Doing) Then Return RunInfo.Doing
-                If (.EventEndTrig = Param_RaiseEvent.StartState.Done) Then .EventEndTrig = Param_RaiseEvent.StartState.Ready : Return RunInfo.Done
+                If (.EventEndTrig = Param_RaiseEvent.StartState.Doing) Then Return IStageEvent.RunInfo.Doing
+                If (.EventEndTrig = Param_RaiseEvent.StartState.Done) Then .EventEndTrig = Param_RaiseEvent.StartState.Ready : Return IStageEvent.RunInfo.Done
             End If
 
             ' flgHit becomes False only on the "[putobj-db]" path, when the data item yields no
@@ -105,7 +105,7 @@ Public Class StageEvent_RaiseEvent
                         EventEngine.IntoReserveEventList(New ReserveEventInfo(pinfo.ReferenceObjectID, pinfo.PutObjectID, useEventList, .PutOneselfObject))
                     Else
                         Param.RunProject.SetError(New ErrBaseItem("指定されたオブジェクトが見つかりません", "指定されたオブジェクトが見つかりません。", -1, "割り当てられたオブジェクトがプロジェクトから削除されていないか確認してください。"))
-                        Return RunInfo.Done
+                        Return IStageEvent.RunInfo.Done
                     End If
 
 
@@ -114,7 +114,7 @@ Public Class StageEvent_RaiseEvent
                     .RunEventList.DisposeEnable = False
                     .PutOneselfObject.DisposeEnable = False
                 End If
-                Return RunInfo.Done
+                Return IStageEvent.RunInfo.Done
             End If
 
             Dim raiseMap As Maps = Nothing
@@ -138,23 +138,23 @@ Public Class StageEvent_RaiseEvent
             End If
 
             If (raisePutObj Is Nothing) Then
-                Return RunInfo.Err_NotFoundObject
+                Return IStageEvent.RunInfo.Err_NotFoundObject
             End If
 
             Dim targetObj As MapObjects = .setEvent.ObjectInfo.GetObject(p)
             If (targetObj Is Nothing) Then
-                Return RunInfo.Err_NotFoundEvent
+                Return IStageEvent.RunInfo.Err_NotFoundEvent
             End If
 
             Dim getStartItem As EventStartList.EventStartListItem = .setEvent.GetEventStartItem(targetObj.EventStartInformation)
 
             If (getStartItem Is Nothing) Then
-                Return RunInfo.Err_NotFoundEvent
+                Return IStageEvent.RunInfo.Err_NotFoundEvent
             End If
 
             ' A start condition with no events completes at once without raising anything.
             If (getStartItem.Events Is Nothing) Then
-                Return RunInfo.Done
+                Return IStageEvent.RunInfo.Done
             End If
 
             ' Without per-object multiple runs, the call is skipped while this start condition is
@@ -164,7 +164,7 @@ Public Class StageEvent_RaiseEvent
                     If (DoubleEventStartMessageEnable = True) Then
                         p.RunProject.SetDebugMsg("二重起動となったため、イベント開始条件「" & getStartItem.Name & "」は実行されませんでした。多重起動を許可する場合は「オブジェクト単位で多重起動を許可」してください。", p.RunEventList)
                     End If
-                    Return RunInfo.Done
+                    Return IStageEvent.RunInfo.Done
                 End If
             End If
 
@@ -177,7 +177,7 @@ Public Class StageEvent_RaiseEvent
                     If (DoubleEventStartMessageEnable = True) Then
                         p.RunProject.SetDebugMsg("二重起動となったため、イベント開始条件「" & getStartItem.Name & "」は実行されませんでした。多重起動を許可する場合は「配置オブジェクト単位で多重起動を許可」してください。", p.RunEventList)
                     End If
-                    Return RunInfo.Done
+                    Return IStageEvent.RunInfo.Done
                 End If
             End If
 
@@ -207,9 +207,9 @@ Public Class StageEvent_RaiseEvent
                 ' have been called before the events start.
                 RunEventEngine.RunEvent(AddressOf .getEventEnd, setEventStartItem, getStartItem.Name, raiseMap, raisePutObj)
                 .EventEndTrig = Param_RaiseEvent.StartState.Ready
-                rtn = RunInfo.Done
+                rtn = IStageEvent.RunInfo.Done
             ElseIf (.WaitForExitEvent = EventParameter.EditEventItem.ParamYesNo.Yes) Then
-                If (.EventEndTrig = Param_RaiseEvent.StartState.Done) Then .EventEndTrig = Param_RaiseEvent.StartState.Ready : Return RunInfo.Done
+                If (.EventEndTrig = Param_RaiseEvent.StartState.Done) Then .EventEndTrig = Param_RaiseEvent.StartState.Ready : Return IStageEvent.RunInfo.Done
                 If (.EventEndTrig = Param_RaiseEvent.StartState.Ready) Then
                     Dim setEventStartItem As EventList = getStartItem.Events.DeepClone
                     SetDataBase(p, setEventStartItem, raisePutObj, raiseMap)
@@ -227,9 +227,9 @@ Public Class StageEvent_RaiseEvent
                     ' Doing makes every later call return early at the top until getEventEnd sets
                     ' Done.
                     .EventEndTrig = Param_RaiseEvent.StartState.Doing
-                    rtn = RunInfo.Doing
+                    rtn = IStageEvent.RunInfo.Doing
                 Else
-                    rtn = RunInfo.Doing
+                    rtn = IStageEvent.RunInfo.Doing
                 End If
 
             Else
@@ -249,7 +249,7 @@ Public Class StageEvent_RaiseEvent
                 ' The state is recorded as Doing, but with waiting off the top-of-method check
                 ' ignores it.
                 .EventEndTrig = Param_RaiseEvent.StartState.Doing
-                rtn = RunInfo.Done
+                rtn = IStageEvent.RunInfo.Done
             End If
 
         End With
@@ -276,7 +276,7 @@ Public Class StageEvent_RaiseEvent
     ''' <remarks>実行と編集の実行モードを返します</remarks>
     Public ReadOnly Property RunEnMode() As IStageEvent.RunMode Implements RunEng.IStageEvent.RunEnMode
         Get
-            Return RunMode.Both
+            Return IStageEvent.RunMode.Both
         End Get
     End Property
 
@@ -363,7 +363,7 @@ Public Class StageEvent_RaiseEvent
     ''' <remarks>変数の設定や読み取り、画像の開放などの処理を行うイベントは「演算コマンド＝ICommand」で、制御や条件の判定を行うコマンドは「流れ制御＝ControlCommand」で作成します</remarks>
     Public ReadOnly Property EventType() As IStageEvent.EventTypeInfo Implements RunEng.IStageEvent.EventType
         Get
-            Return EventTypeInfo.Command
+            Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
 
@@ -378,7 +378,7 @@ Public Class StageEvent_RaiseEvent
         Get
             Select Case index
                 Case 0
-                    Return StageEventCategoryID.ControlCommand
+                    Return EventEngine.CAT_FLOW
             End Select
             Return -1
         End Get

@@ -271,7 +271,7 @@
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
             ' index is ignored, since CategoryLength is 1.
-            Return StageEvent_Type.CommonData
+            Return EventEngine.CAT_DATABASE
         End Get
     End Property
 

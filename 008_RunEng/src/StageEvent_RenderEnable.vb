@@ -125,7 +125,7 @@ Imports System.IO
             ' returns the Integer default 0.
             Select Case index
                 Case 0
-                    Return STAGE_EVENTCATEGORY_OTHER
+                    Return EventEngine.CAT_GAMERUN
             End Select
         End Get
     End Property

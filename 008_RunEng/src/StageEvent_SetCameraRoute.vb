@@ -142,7 +142,7 @@ Imports System.IO
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
             ' Returns the camera category for every index; CategoryLength reports 1.
-            Return STAGE_EVENTCATEGORY_CAMERA
+            Return EventEngine.CAT_CAMERA
         End Get
     End Property
 

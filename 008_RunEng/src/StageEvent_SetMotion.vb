@@ -34,6 +34,35 @@ Public Class StageEvent_SetMotion : Implements IStageEvent
         End Get
     End Property
 
+    ''' <summary>
+    ''' 操作対象の配置オブジェクト(先頭の1つ)に、そのオブジェクト定義が持つ指定モーションの複製を
+    ''' 移動ルートとして設定し、現在の位置から再生を始めます。
+    ''' 対象が無い時はデバッグメッセージを出して終了し、モーションが無い時はエラー番号を返します。
+    ''' </summary>
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements IStageEvent.Invoke
+        Dim P As Param_SetMotion = DirectCast(Param, Param_SetMotion)
+        P.Reset()
+        Dim Targets As CounterList(Of MapPutObject) = P.SetObj.UsePutObjects(Param)
+        If Targets.Count = 0 OrElse Targets(0) Is Nothing Then
+            P.RunProject.SetDebugMsg("配置オブジェクトが見つからないか、存在しません。", P.RunEventList)
+            Return IStageEvent.RunInfo.Done
+        End If
+
+        Dim PutObj As MapPutObject = Targets(0)
+        Dim Mot As RouteInformation = P.MotionInfo.GetMotion(PutObj.ObjectInformation)
+        If Mot Is Nothing Then
+            '20以上の戻り値は EventList がエラー番号として扱います
+            Return CType(ErrBase.ERR_MOTIONNONE, IStageEvent.RunInfo)
+        End If
+
+        '定義側のモーションは共有されているため、複製を再生する
+        Dim PlayRoute As RouteInformation = Mot.DeepClone()
+        PlayRoute.NavigateItem = PutObj
+        PlayRoute.InitializeStartPosition()
+        PutObj.Routes = PlayRoute
+        Return IStageEvent.RunInfo.Done
+    End Function
+
     Public ReadOnly Property EventID() As Integer Implements IStageEvent.EventID
         Get
             Return Event_ID
@@ -69,8 +98,8 @@ Public Class StageEvent_SetMotion : Implements IStageEvent
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
             Select Case index
-                Case 0 : Return IStageEvent_Category.m_01ss_ObjectMove
-                Case 1 : Return IStageEvent_Category.m_99_DEBUG
+                Case 0 : Return EventEngine.CAT_OBJECT_MOVE
+                Case 1 : Return EventEngine.CAT_DEBUG
             End Select
         End Get
     End Property
@@ -150,7 +179,7 @@ Public Class StageEvent_SetMotion : Implements IStageEvent
                     ' The line already read is put back in front of the rest; ReadLine accepts
                     ' a lone CR as a line end, so the object loader splits it the same way.
                     sData &= vbCr & SR.ReadToEnd
-                    SetObj.InputLoadStr(sData, vers:=0)
+                    SetObj.InputLoadStr(sData)
                 End If
                 ' Loading replaced the values behind the edit row, so the row value and its
                 ' object link are set again.

@@ -301,7 +301,7 @@ Public Class StageEvent_SetObjectValue
     ''' </summary>
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
-            Return IStageEvent.CategoryList.Calc
+            Return EventEngine.CAT_DATABASE
         End Get
     End Property
 

@@ -80,8 +80,8 @@ Public Class StageEvent_SetSpeedVector : Implements IStageEvent
     Public ReadOnly Property Category(ByVal index As Integer) As Integer
         Get
             Select Case index
-                Case 0 : Return IStageEvent_Category.m_01ss_ObjectMove
-                Case 1 : Return IStageEvent_Category.m_99_DEBUG
+                Case 0 : Return EventEngine.CAT_OBJECT_MOVE
+                Case 1 : Return EventEngine.CAT_DEBUG
             End Select
         End Get
     End Property

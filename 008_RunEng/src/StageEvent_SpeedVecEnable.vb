@@ -212,9 +212,9 @@ Public Class StageEvent_SpeedVecEnable
             Dim retInt As Integer
             Select Case index
                 Case 0
-                    Return GlobalStatic.EventCommandsCategory.ChObjectVec
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return GlobalStatic.EventCommandsCategory.UserShade
+                    Return EventEngine.CAT_OBJECT_MOVE
             End Select
             Return retInt
         End Get

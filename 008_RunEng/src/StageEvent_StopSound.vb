@@ -100,7 +100,7 @@ Imports System.IO
     ''' <remarks></remarks>
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return STAGE_EVENTCATEGORY_SOUND
+            Return EventEngine.CAT_SOUND
         End Get
     End Property
 

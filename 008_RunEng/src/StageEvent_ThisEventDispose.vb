@@ -27,12 +27,12 @@ Public Class StageEvent_ThisEventDispose
     ''' <param name="Param">パラメータを格納するオブジェクト</param>
     ''' <returns>実行状態（実行中、終了、エラー）</returns>
     ''' <remarks>イベントの実行時にはこのInvokeが呼び出されます</remarks>
-    Public Function Invoke(ByVal Param As EventParameter) As RunInfo Implements RunEng.IStageEvent.Invoke
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements RunEng.IStageEvent.Invoke
         Dim p As Param_ThisEventDisposeEvent = CType(Param, Param_ThisEventDisposeEvent)
 
         ' Ends the current event unconditionally. The cast only requires the matching parameter
         ' type and throws otherwise.
-        Return RunInfo.EndEvent
+        Return IStageEvent.RunInfo.EndEvent
     End Function
 
     ''' <summary>
@@ -104,7 +104,7 @@ Public Class StageEvent_ThisEventDispose
     ''' <remarks>変数の設定や読み取り、画像の開放などの処理を行うイベントは「演算コマンド＝ICommand」で、制御や条件の判定を行うコマンドは「流れ制御＝ControlCommand」で作成します</remarks>
     Public ReadOnly Property EventType() As IStageEvent.EventTypeInfo Implements RunEng.IStageEvent.EventType
         Get
-            Return EventTypeInfo.Command
+            Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
 
@@ -119,7 +119,7 @@ Public Class StageEvent_ThisEventDispose
         Get
             Select Case index
                 Case 0
-                    Return StageEventCategoryID.ControlCommand
+                    Return EventEngine.CAT_FLOW
             End Select
             Return -1
         End Get
@@ -144,7 +144,7 @@ Public Class StageEvent_ThisEventDispose
 
     Public ReadOnly Property RunEnMode() As IStageEvent.RunMode Implements IStageEvent.RunEnMode
         Get
-            Return RunMode.Both
+            Return IStageEvent.RunMode.Both
         End Get
     End Property
 

@@ -27,7 +27,7 @@ Public Class StageEvent_Wait
     ''' <param name="Param">パラメータを格納するオブジェクト</param>
     ''' <returns>実行状態（実行中、終了、エラー）</returns>
     ''' <remarks>イベントの実行時にはこのInvokeが呼び出されます</remarks>
-    Public Function Invoke(ByVal Param As EventParameter) As RunInfo Implements RunEng.IStageEvent.Invoke
+    Public Function Invoke(ByVal Param As EventParameter) As IStageEvent.RunInfo Implements RunEng.IStageEvent.Invoke
         Dim p As Param_WaitEvent = CType(Param, Param_WaitEvent)
 
         ' Re-parents the database reference on every call, so the interval is read through this
@@ -45,10 +45,10 @@ Public Class StageEvent_Wait
             If (nowTimer - p.lBufferTime >= p.Interval) Then
                 ' Cleared so that the next run of this command starts a new wait.
                 p.lBufferTime = 0
-                Return RunInfo.Done
+                Return IStageEvent.RunInfo.Done
             End If
         End If
-        Return RunInfo.Doing
+        Return IStageEvent.RunInfo.Doing
     End Function
 
     ''' <summary>
@@ -120,7 +120,7 @@ Public Class StageEvent_Wait
     ''' <remarks>変数の設定や読み取り、画像の開放などの処理を行うイベントは「演算コマンド＝ICommand」で、制御や条件の判定を行うコマンドは「流れ制御＝ControlCommand」で作成します</remarks>
     Public ReadOnly Property EventType() As IStageEvent.EventTypeInfo Implements IStageEvent.EventType
         Get
-            Return EventTypeInfo.Command
+            Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
 
@@ -135,7 +135,7 @@ Public Class StageEvent_Wait
         Get
             Select Case index
                 Case 0
-                    Return StageEventCategoryID.ControlCommand
+                    Return EventEngine.CAT_FLOW
             End Select
             Return -1
         End Get
@@ -160,7 +160,7 @@ Public Class StageEvent_Wait
 
     Public ReadOnly Property RunEnMode() As IStageEvent.RunMode Implements IStageEvent.RunEnMode
         Get
-            Return RunMode.Both
+            Return IStageEvent.RunMode.Both
         End Get
     End Property
 

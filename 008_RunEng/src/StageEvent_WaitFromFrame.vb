@@ -75,7 +75,7 @@ Public Class StageEvent_WaitFromFrame
     End Property
     Public ReadOnly Property Category(index As Integer) As Integer
         Get
-            Return FrameWork.CategoryInfo.DateSet
+            Return EventEngine.CAT_FLOW
         End Get
     End Property
 

@@ -44,9 +44,9 @@ Public Class StageEvent_While
             ' other index falls through and returns 0.
             Select Case index
                 Case 0
-                    Return StageEvent_If.CategoryID.Controller
+                    Return EventEngine.CAT_FLOW
                 Case 1
-                    Return StageEvent_If.CategoryID.Repeat
+                    Return EventEngine.CAT_WHILE
             End Select
         End Get
     End Property
@@ -124,9 +124,9 @@ Public Class StageEvent_EndWhile
             ' index returns 0.
             Select Case index
                 Case 0
-                    Return StageEvent_If.CategoryID.Controller
+                    Return EventEngine.CAT_FLOW
                 Case 1
-                    Return StageEvent_If.CategoryID.Repeat
+                    Return EventEngine.CAT_WHILE
             End Select
         End Get
     End Property

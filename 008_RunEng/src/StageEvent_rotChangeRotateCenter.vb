@@ -92,9 +92,9 @@ Public Class StageEvent_rotChangeRotateCenter
         Get
             Select Case index
                 Case 0
-                    Return EventCategolyTag.Category_CtrlObjectChange
+                    Return EventEngine.CAT_OBJECT
                 Case 1
-                    Return EventCategolyTag.Category_SetValue
+                    Return EventEngine.CAT_OBJECT_MOVE
             End Select
         End Get
     End Property

@@ -36,7 +36,7 @@ Public Class ChkRectFilter
                 MessageBox.Show("矩形を選択してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 CanClose = False
             Else
-                setVal.UsingRectIs = Param_HitRectInfo.RectSelectMode.UserId
+                setVal.UsingRectIs = Param_HitRectInfo.RectSelectMode.SelectRect
 
                 setVal.ObjID = lEditObj.ID
                 setVal.RectID = Me.HitRects.SelectedHitRect.ID

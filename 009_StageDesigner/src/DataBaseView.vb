@@ -28,7 +28,7 @@ Public Class StageDataBaseView
     ''' <summary>
     ''' DataType.Max means no type filter.
     ''' </summary>
-    Dim lTypeFilter As StageDatabaseItem.DataType = StageDatabaseItem.DataType.Max
+    Dim lTypeFilter As StageDatabaseItem.DataType = StageDatabaseItem.DataType.None
     Dim lTypeNameFilter As String
     ''' <summary>
     ''' Both filter setters write this flag, so the setter that ran last decides whether filtering
@@ -65,7 +65,7 @@ Public Class StageDataBaseView
 		Set(ByVal value As StageDatabaseItem.DataType)
             ' This setter does not rebuild the tree, so call UpdateList afterwards.
             lTypeFilter = value
-            If (value <> StageDatabaseItem.DataType.Max) Then
+            If (value <> StageDatabaseItem.DataType.None) Then
                 flgFilter = True
             Else
                 flgFilter = False
@@ -329,7 +329,7 @@ Public Class StageDataBaseView
                     Next
                 End If
 
-                If lTypeFilter <> StageDatabaseItem.DataType.Max AndAlso lTypeFilter <> item.DataTypeIs Then flgUpdate = False
+                If lTypeFilter <> StageDatabaseItem.DataType.None AndAlso lTypeFilter <> item.DataTypeIs Then flgUpdate = False
             End If
             If flgShowItemEnable = False Then
                 If item.Visible = False Then flgUpdate = False
@@ -351,7 +351,7 @@ Public Class StageDataBaseView
         setNode.Tag = setItem
         setNode.Text = setItem.Name
 
-        If setItem.Value.DataReferenceIs <> StageDatabaseItem.DataRef.Normal Then
+        If setItem.Value.DataReferenceIs <> StageDatabaseItem.DataRef.Value Then
             setNode.ImageKey = setItem.Value.DataReferenceIs.ToString
         Else
             setNode.ImageKey = setItem.Value.ThisType.FullName
@@ -384,15 +384,15 @@ Public Class StageDataBaseViewEx
             .Add(StageDataBaseView.IMGKEY_FOLDER, My.Resources.lFolder3)
             .Add("", My.Resources.yazi2)
 
-            .Add(StageDatabaseItem.DataRef.Reference.ToString, My.Resources.Ref2)
+            .Add(StageDatabaseItem.DataRef.RefItem.ToString, My.Resources.Ref2)
 
             .Add(GetType(StageData_Int).FullName, My.Resources.NewIcon)
             .Add(GetType(StageData_String).FullName, My.Resources.Moji)
             .Add(GetType(StageData_Double).FullName, My.Resources.DoubleItem)
-            .Add(StageDatabaseItem.DataRef.DataBaseItem.ToString, My.Resources.LinkItem)
+            .Add(StageDatabaseItem.DataRef.RefPutObjValue.ToString, My.Resources.LinkItem)
             .Add(GetType(StageData_PutObj).FullName, My.Resources.NewChara)
             .Add(GetType(StageData_MapID).FullName, My.Resources.StageMap)
-            .Add(StageDatabaseItem.DataRef.ObjectItem.ToString, My.Resources.refNewChara)
+            .Add(StageDatabaseItem.DataRef.RefPutObj.ToString, My.Resources.refNewChara)
             .Add(GetType(StageData_ConnectPoint).FullName, My.Resources.juuji2)
             .Add(GetType(StageData_KeyID).FullName, My.Resources.Button)
             .Add(GetType(StageData_ObjKindID).FullName, My.Resources.Hako)

@@ -29,7 +29,7 @@ Partial Class DataItemViewer
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.lstObjects = New StageDesigner.EditObjectList()
-        Me.lstEvents = New ProgramListUI.EventListUIVer2()
+        Me.lstEvents = New StageDesigner.EventListUIVer2()
         Me.imgFlagImage = New System.Windows.Forms.ImageList(Me.components)
         Me.lstEventParameter = New StageDesigner.EditEventParameter()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
@@ -656,7 +656,7 @@ Partial Class DataItemViewer
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents lstObjects As StageDesigner.EditObjectList
-    Friend WithEvents lstEvents As ProgramListUI.EventListUIVer2
+    Friend WithEvents lstEvents As StageDesigner.EventListUIVer2
     Friend WithEvents lstEventParameter As StageDesigner.EditEventParameter
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents btnNext As System.Windows.Forms.ToolStripButton

@@ -86,7 +86,7 @@ Public Class DataItemViewer
     End Sub
 
     Private lShowEventList As RunEng.EventList
-    Private Shared ReserveNextPoints As RunEng.CounterList(Of ReserveNextPointItem)
+    Private Shared ReserveNextPoints As New RunEng.CounterList(Of ReserveNextPointItem)
 
     Private Sub SetBase()
         If Me.lRunProject Is Nothing Then Exit Sub
@@ -324,6 +324,23 @@ Public Class DataItemViewer
         Me.UpdateEventList(Me.lstRunningEvents.SelectedEventList)
         ' Browsing another running list is not a break, so the step button is disabled.
         Me.btnNext.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' Reserves a one-off breakpoint on the line after the break and closes the viewer, so the run
+    ''' goes on and stops again at the next line. SendBreakPoint clears the reserved breakpoint.
+    ''' </summary>
+    Private Sub btnNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Me.flgBreak AndAlso Me.lRunningEventList IsNot Nothing AndAlso Me.lRunningEventList.PutObject IsNot Nothing Then
+            Dim nextLine As Integer = Me.BreakLine + 1
+            If nextLine < Me.lRunningEventList.Count AndAlso Not Me.lRunningEventList.Item(nextLine).BreakPoint Then
+                Me.lRunningEventList.Item(nextLine).BreakPoint = True
+                ReserveNextPoints.Add(New ReserveNextPointItem(nextLine, Me.lRunningEventList.PutObject.ObjectInformation, _
+                                                               Me.lRunningEventList.ListID, Me.lRunningEventList.PutObject.Name))
+            End If
+        End If
+        Me.btnNext.Enabled = False
+        Me.Close()
     End Sub
 
     Private Sub btnBreakCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBreakCancel.Click

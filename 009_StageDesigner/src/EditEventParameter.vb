@@ -432,11 +432,11 @@ Public Class EditEventParameter
         DataBaseSelect = setParam
 
         Select Case DataBaseSelect.ReferenceDataIs
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.DataBase
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase
                 DataBaseSelect.ReferenceDataParam.ReferenceBase = setEventList.Datas
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.CommonDataBase
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
                 DataBaseSelect.ReferenceDataParam.ReferenceBase = setProj.StageDatas
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.PutObjectData
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe
                 DataBaseSelect.ReferenceDataParam.ReferenceBase = setObj.ObjectDataBase
             Case Else
                 DataBaseSelect.ReferenceDataParam.ReferenceBase = Projects.ObjectItemDatabase
@@ -499,7 +499,7 @@ Public Class EditEventParameter
         Dim YesNo As EventParameter.EditEventItem.ParamYesNo
 
         YesNo = setParam.setValue
-        If YesNo = EventParameter.EditEventItem.ParamYesNo.PYN_YES Then
+        If YesNo = EventParameter.EditEventItem.ParamYesNo.Yes Then
             setItem.SubItems.Add(MSG_YESNO_YES)
         Else
             setItem.SubItems.Add(MSG_YESNO_NO)
@@ -607,13 +607,13 @@ Public Class EditEventParameter
 
         Select Case setValue.SelectObj
 
-            Case StageEventParam_WhoObject.SelectedObj.SelfObject
+            Case StageEventParam_WhoObject.SelectedObj.Oneself
                 RefObj = MSG_OBJTYPE_ONESELF
 
             Case StageEventParam_WhoObject.SelectedObj.HitObj
                 RefObj = MSG_OBJTYPE_HITOBJ
 
-            Case StageEventParam_WhoObject.SelectedObj.DataBase
+            Case StageEventParam_WhoObject.SelectedObj.FromDataBase
                 ' Bind the reference to its database before reading the item name.
                 LoadWhoObj(setValue, lEditObject, lEditEventList, lEditProject)
 
@@ -642,9 +642,9 @@ Public Class EditEventParameter
                                   ByVal refProject As Projects)
         Try
             If setParam.ReferenceBaseParam Is Nothing Then Exit Sub
-            If setParam.UseBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonDataBase Then
+            If setParam.UseBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase Then
                 setParam.ReferenceBaseParam.ReferenceBase = refProject.StageDatas
-            ElseIf setParam.UseBase = EventParameter.EditEventItem.ParamDataBaseSelect.PutObjectData Then
+            ElseIf setParam.UseBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
                 setParam.ReferenceBaseParam.ReferenceBase = setObjMe.ObjectDataBase
             Else
                 setParam.ReferenceBaseParam.ReferenceBase = refEventList.Datas
@@ -742,28 +742,28 @@ Public Class EditEventParameter
                     setItem.ResetReferenceDataItem()
                     Dim flgEnable As Boolean = True
 
-                    If setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.DataBase Then
+                    If setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Then
 
                         '自己データベース
                         setItem.ReferenceBase = setEventList.Datas
 
-                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonDataBase Then
+                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase Then
 
                         '通常データベース
                         setItem.ReferenceBase = setProj.StageDatas
 
-                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.DataBaseSelect Then
+                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.None Then
 
                         ' DataBaseSelect items are given no base here.
                         flgEnable = False
                         'データベース選択は基本実装しない方向で・・
 
-                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.AnimationList _
-                        Or setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.MotionList Then
+                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromHitObj _
+                        Or setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromDataBase Then
                         ' Animation and motion lists both read the shared object item database.
                         setItem.ReferenceBase = Projects.ObjectItemDatabase
 
-                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.PutObjectData Then
+                    ElseIf setItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
 
                         '現在編集中の配置オブジェクト
                         setItem.ReferenceBase = setObj.ObjectDataBase
@@ -914,7 +914,7 @@ Public Class EditEventParameter
 
                     ' SelectIDCommand and a missing DataItemObjInfo both mean the target is fixed
                     ' by map and object ids.
-                    If setValue.DataItemObjInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.SelectIDCommand Then
+                    If setValue.DataItemObjInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.None Then
                         setObjectFlg = False    '登録用・イベントIDのみ参照
                     Else
                         setObjectFlg = True     'データアイテムを読み込み
@@ -946,7 +946,7 @@ Public Class EditEventParameter
 
                         Dim workobj As MapObjects = setValue.ObjectInfo.GetObject(lEditProject.ObjectFileList)
 
-                        Dim objEventItem As ObjectEventStartItem _
+                        Dim objEventItem As EventStartList.EventStartListItem _
                                     = setValue.GetEventStartItem(workobj.EventStartInformation)
 
                         prmText = prmText & "   実行オブジェクト：" & workobj.Name & vbNewLine
@@ -1117,25 +1117,25 @@ Public Class EditEventParameter
                     prmText = SETOBJVAL_POSX
                 Case EventParameter.EditEventItem.ParamObjectVal.PosY
                     prmText = SETOBJVAL_POSY
-                Case EventParameter.EditEventItem.ParamObjectVal.TextPosX
+                Case EventParameter.EditEventItem.ParamObjectVal.StrOffsetX
                     prmText = SETOBJVAL_STRX
-                Case EventParameter.EditEventItem.ParamObjectVal.TextPosY
+                Case EventParameter.EditEventItem.ParamObjectVal.StrOffsetY
                     prmText = SETOBJVAL_STRY
                 Case EventParameter.EditEventItem.ParamObjectVal.Width
                     prmText = SETOBJVAL_WIDTH
                 Case EventParameter.EditEventItem.ParamObjectVal.Height
                     prmText = SETOBJVAL_HEIGHT
-                Case EventParameter.EditEventItem.ParamObjectVal.AlphaColor
+                Case EventParameter.EditEventItem.ParamObjectVal.Alpha
                     prmText = SETOBJVAL_ALPHA
                 Case EventParameter.EditEventItem.ParamObjectVal.Mass
                     prmText = "質量"
-                Case EventParameter.EditEventItem.ParamObjectVal.TextAreaHeight
+                Case EventParameter.EditEventItem.ParamObjectVal.StrHeight
                     prmText = SETOBJVAL_STRH
-                Case EventParameter.EditEventItem.ParamObjectVal.TextAreaWidth
+                Case EventParameter.EditEventItem.ParamObjectVal.StrWidth
                     prmText = SETOBJVAL_STRW
-                Case EventParameter.EditEventItem.ParamObjectVal.VelocityMaxX
+                Case EventParameter.EditEventItem.ParamObjectVal.MaxVelocityX
                     prmText = SETOBJVAL_MAXX
-                Case EventParameter.EditEventItem.ParamObjectVal.VelocityMaxY
+                Case EventParameter.EditEventItem.ParamObjectVal.MaxVelocityY
                     prmText = SETOBJVAL_MAXY
                 Case EventParameter.EditEventItem.ParamObjectVal.VelocityX
                     prmText = SETOBJVAL_VELX
@@ -1236,58 +1236,58 @@ Public Class EditEventParameter
                         Case EventParameter.EditEventItem.ParamEditMode.YesNo
                             AddYesNoParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.ColorSel
+                        Case EventParameter.EditEventItem.ParamEditMode.Color
                             AddColorParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.DataBaseItem
+                        Case EventParameter.EditEventItem.ParamEditMode.DataBase
                             AddDataBaseParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.DataBaseSelectItem
+                        Case EventParameter.EditEventItem.ParamEditMode.DataBaseSelect
                             AddDataBaseSelectParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.ObjectRefInfo
+                        Case EventParameter.EditEventItem.ParamEditMode.CtrlPutObjSelect
                             AddRefObjParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.SoundRef
+                        Case EventParameter.EditEventItem.ParamEditMode.SoundSelect
                             AddSoundParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.HitRectInfo
+                        Case EventParameter.EditEventItem.ParamEditMode.HitRectSelect
                             AddHitRectListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.MapSelect
+                        Case EventParameter.EditEventItem.ParamEditMode.Map
                             AddMapParamListItem(lvItem, setItem)
-                        Case EventParameter.EditEventItem.ParamEditMode.MotionItem
+                        Case EventParameter.EditEventItem.ParamEditMode.Motion
                             MotionParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.ObjAnimItem
+                        Case EventParameter.EditEventItem.ParamEditMode.Animation
                             ObjAnimationParamListItem(lvItem, setItem)
-                        Case EventParameter.EditEventItem.ParamEditMode.GroupTitle
+                        Case EventParameter.EditEventItem.ParamEditMode.Title
                             TitleParamListItem(lvItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.EventStartItem
+                        Case EventParameter.EditEventItem.ParamEditMode.SelectEventStartItem
                             EventStartItemParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.CameraItem
+                        Case EventParameter.EditEventItem.ParamEditMode.CameraRoute
                             CameraWorkListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.ObjectValSel
+                        Case EventParameter.EditEventItem.ParamEditMode.SelectObjValue
                             ObjectValListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.PutObjSel
+                        Case EventParameter.EditEventItem.ParamEditMode.SelectObj
                             SelObjParamListItem(lvItem, setItem)
-                        Case EventParameter.EditEventItem.ParamEditMode.EnumItemSel
+                        Case EventParameter.EditEventItem.ParamEditMode.EnumItemSelect
                             EnumItemListItem(lvItem, setItem)
-                        Case EventParameter.EditEventItem.ParamEditMode.SelectItemArray
+                        Case EventParameter.EditEventItem.ParamEditMode.SelectItem
                             SelectItemParamListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.MapGroupSel
+                        Case EventParameter.EditEventItem.ParamEditMode.MapGroup
                             MapGroupListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.KeyButtonSel
+                        Case EventParameter.EditEventItem.ParamEditMode.KeyButton
                             KeyButtonListItem(lvItem, setItem)
 
-                        Case EventParameter.EditEventItem.ParamEditMode.ConnectPointSel, _
-                            EventParameter.EditEventItem.ParamEditMode.ScrollConnectPointSel
+                        Case EventParameter.EditEventItem.ParamEditMode.ConnectPoint, _
+                            EventParameter.EditEventItem.ParamEditMode.ConnectPoint_WithSetMap
                             ConnectPointListItem(lvItem, setItem)
 
                         ' Kinds without their own formatter, such as StringVal, LayerRefInfo and
@@ -1394,7 +1394,7 @@ Public Class EditEventParameter
             '選択アイテムの内容に応じて
             'コントロールを配置する
             Select Case setparam.EditMode
-                Case EventParameter.EditEventItem.ParamEditMode.StringVal
+                Case EventParameter.EditEventItem.ParamEditMode.Text
                     If InputText Is Nothing Then
                         InputText = New System.Windows.Forms.TextBox
                     End If
@@ -1429,13 +1429,13 @@ Public Class EditEventParameter
                     End If
                     EditAccept = AddressOf SetAccept
 
-                Case EventParameter.EditEventItem.ParamEditMode.SelectItemArray
+                Case EventParameter.EditEventItem.ParamEditMode.SelectItem
                     ' Rebuilt on every selection, because it is made from the item's own
                     ' SelectItemArray.
                     setSelectItemValue = New SelectDataEditEventItemCombo(setparam.SelectItemArray)
                     SetStandardControl(setSelectItemValue, False)
                     EditAccept = AddressOf SetSelectItemVal
-                Case EventParameter.EditEventItem.ParamEditMode.ObjAnimItem
+                Case EventParameter.EditEventItem.ParamEditMode.Animation
                     If btnSetAnimationId Is Nothing Then
                         btnSetAnimationId = New System.Windows.Forms.Button
                     End If
@@ -1443,7 +1443,7 @@ Public Class EditEventParameter
                     SetStandardControl(btnSetAnimationId, False)
 
                     EditAccept = AddressOf SetAnimationID
-                Case EventParameter.EditEventItem.ParamEditMode.MotionItem
+                Case EventParameter.EditEventItem.ParamEditMode.Motion
                     If btnSetMotion Is Nothing Then
                         btnSetMotion = New System.Windows.Forms.Button
                     End If
@@ -1451,21 +1451,21 @@ Public Class EditEventParameter
                     SetStandardControl(btnSetMotion, False)
                     EditAccept = AddressOf SetMotion
 
-                Case EventParameter.EditEventItem.ParamEditMode.PutObjSel
+                Case EventParameter.EditEventItem.ParamEditMode.SelectObj
                     If btnSetObject Is Nothing Then
                         btnSetObject = New System.Windows.Forms.Button
                     End If
 
                     SetStandardControl(btnSetObject, False)
                     EditAccept = AddressOf SetObject
-                Case EventParameter.EditEventItem.ParamEditMode.MapGroupSel
+                Case EventParameter.EditEventItem.ParamEditMode.MapGroup
                     If btnSetMapGroup Is Nothing Then
                         btnSetMapGroup = New System.Windows.Forms.Button
                     End If
 
                     SetStandardControl(btnSetMapGroup, False)
                     EditAccept = AddressOf SetMapGroup
-                Case EventParameter.EditEventItem.ParamEditMode.EnumItemSel
+                Case EventParameter.EditEventItem.ParamEditMode.EnumItemSelect
                     Dim setEnumItem As SetVal_EnumItem = setparam.setValue
                     ' Rebuilt on every selection from the item's parent data item and current
                     ' value.
@@ -1474,7 +1474,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetEnumVal
 
-                Case EventParameter.EditEventItem.ParamEditMode.HitRectInfo
+                Case EventParameter.EditEventItem.ParamEditMode.HitRectSelect
                     If btnSetRectHit Is Nothing Then
                         btnSetRectHit = New System.Windows.Forms.Button
                     End If
@@ -1483,7 +1483,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetRectHit
 
-                Case EventParameter.EditEventItem.ParamEditMode.ObjectRefInfo
+                Case EventParameter.EditEventItem.ParamEditMode.CtrlPutObjSelect
                     btnAccept.Enabled = False
 
                     If btnSetCtrlObj Is Nothing Then
@@ -1494,7 +1494,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetCtrlObj
 
-                Case EventParameter.EditEventItem.ParamEditMode.MapSelect
+                Case EventParameter.EditEventItem.ParamEditMode.Map
                     If btnSetMap Is Nothing Then
                         btnSetMap = New System.Windows.Forms.Button
                     End If
@@ -1503,7 +1503,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetMap
 
-                Case EventParameter.EditEventItem.ParamEditMode.KeyButtonSel
+                Case EventParameter.EditEventItem.ParamEditMode.KeyButton
                     If btnSetKeyButton Is Nothing Then
                         btnSetKeyButton = New System.Windows.Forms.Button
                     End If
@@ -1512,7 +1512,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetKeyButton
 
-                Case EventParameter.EditEventItem.ParamEditMode.LayerRefInfo
+                Case EventParameter.EditEventItem.ParamEditMode.MapLayer
                     If btnSetLayer Is Nothing Then
                         btnSetLayer = New System.Windows.Forms.Button
                     End If
@@ -1531,8 +1531,8 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetLayer
 
-                Case EventParameter.EditEventItem.ParamEditMode.ConnectPointSel, _
-                    EventParameter.EditEventItem.ParamEditMode.ScrollConnectPointSel
+                Case EventParameter.EditEventItem.ParamEditMode.ConnectPoint, _
+                    EventParameter.EditEventItem.ParamEditMode.ConnectPoint_WithSetMap
                     If btnSetConnectPoint Is Nothing Then
                         btnSetConnectPoint = New System.Windows.Forms.Button
                     End If
@@ -1556,7 +1556,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetConnectPoint
 
-                Case EventParameter.EditEventItem.ParamEditMode.RichTextColorString
+                Case EventParameter.EditEventItem.ParamEditMode.RichText
                     If btnSetRichText Is Nothing Then
                         btnSetRichText = New System.Windows.Forms.Button
                     End If
@@ -1564,7 +1564,7 @@ Public Class EditEventParameter
                     SetStandardControl(btnSetRichText, False)
 
                     EditAccept = AddressOf SetRichText
-                Case EventParameter.EditEventItem.ParamEditMode.ColorSel
+                Case EventParameter.EditEventItem.ParamEditMode.Color
                     If btnSetColor Is Nothing Then
                         btnSetColor = New System.Windows.Forms.Button
                     End If
@@ -1572,7 +1572,7 @@ Public Class EditEventParameter
                     SetStandardControl(btnSetColor, False)
 
                     EditAccept = AddressOf SetColor
-                Case EventParameter.EditEventItem.ParamEditMode.SoundRef
+                Case EventParameter.EditEventItem.ParamEditMode.SoundSelect
                     If btnSetSound Is Nothing Then
                         btnSetSound = New System.Windows.Forms.Button
                     End If
@@ -1580,7 +1580,7 @@ Public Class EditEventParameter
                     SetStandardControl(btnSetSound, False)
 
                     EditAccept = AddressOf SetSound
-                Case EventParameter.EditEventItem.ParamEditMode.EventStartItem
+                Case EventParameter.EditEventItem.ParamEditMode.SelectEventStartItem
                     If btnSetEventStartItem Is Nothing Then
                         btnSetEventStartItem = New Button
                     End If
@@ -1591,7 +1591,7 @@ Public Class EditEventParameter
 
 
 
-                Case EventParameter.EditEventItem.ParamEditMode.DataBaseItem
+                Case EventParameter.EditEventItem.ParamEditMode.DataBase
                     If btnSetDataBaseItem Is Nothing Then
                         btnSetDataBaseItem = New System.Windows.Forms.Button
                     End If
@@ -1600,7 +1600,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetDataBaseItem
 
-                Case EventParameter.EditEventItem.ParamEditMode.DataBaseSelectItem
+                Case EventParameter.EditEventItem.ParamEditMode.DataBaseSelect
                     If btnSetChildDataBase Is Nothing Then
                         btnSetChildDataBase = New Button
                     End If
@@ -1609,7 +1609,7 @@ Public Class EditEventParameter
 
                     EditAccept = AddressOf SetChildDataBase
 
-                Case EventParameter.EditEventItem.ParamEditMode.CameraItem
+                Case EventParameter.EditEventItem.ParamEditMode.CameraRoute
                     If btnSetCameraWork Is Nothing Then
                         btnSetCameraWork = New Button
                     End If
@@ -1626,7 +1626,7 @@ Public Class EditEventParameter
                     Catch ex As Exception
                     End Try
 
-                Case EventParameter.EditEventItem.ParamEditMode.ObjectValSel
+                Case EventParameter.EditEventItem.ParamEditMode.SelectObjValue
                     MakeSetObjValCombo()
                     ' The object value combo applies on selection change, so there is no accept
                     ' routine. Enter then invokes a Nothing delegate. SetKey swallows that error
@@ -1838,7 +1838,7 @@ Public Class EditEventParameter
 
         Select Case setParam.SelectObj
 
-            Case StageEventParam_WhoObject.SelectedObj.SelfObject
+            Case StageEventParam_WhoObject.SelectedObj.Oneself
                 RefObj = lEditObject
 
             Case StageEventParam_WhoObject.SelectedObj.HitObj
@@ -1909,28 +1909,28 @@ Public Class EditEventParameter
                 editObjVal = EventParameter.EditEventItem.ParamObjectVal.Height
 
             Case SETOBJVAL_STRX
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.TextPosX
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.StrOffsetX
 
             Case SETOBJVAL_STRY
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.TextPosY
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.StrOffsetY
 
             Case SETOBJVAL_ALPHA
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.AlphaColor
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.Alpha
 
             Case SETOBJVAL_MASS
                 editObjVal = EventParameter.EditEventItem.ParamObjectVal.Mass
 
             Case SETOBJVAL_STRW
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.TextAreaWidth
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.StrWidth
 
             Case SETOBJVAL_STRH
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.TextAreaHeight
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.StrHeight
 
             Case SETOBJVAL_MAXX
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.VelocityMaxX
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.MaxVelocityX
 
             Case SETOBJVAL_MAXY
-                editObjVal = EventParameter.EditEventItem.ParamObjectVal.VelocityMaxY
+                editObjVal = EventParameter.EditEventItem.ParamObjectVal.MaxVelocityY
 
             Case SETOBJVAL_VELX
                 editObjVal = EventParameter.EditEventItem.ParamObjectVal.VelocityX
@@ -2401,7 +2401,7 @@ Public Class EditEventParameter
             Select Case setCmb.SelectedItem
 
                 Case MSG_OBJTYPE_ONESELF
-                    setObj.SelectObj = StageEventParam_WhoObject.SelectedObj.SelfObject
+                    setObj.SelectObj = StageEventParam_WhoObject.SelectedObj.Oneself
                 Case "当たり判定を受けたオブジェクト"
                     setObj.SelectObj = StageEventParam_WhoObject.SelectedObj.HitObj
 
@@ -2421,7 +2421,7 @@ Public Class EditEventParameter
 
                     If setDataBaseDiag.ShowDialog = Windows.Forms.DialogResult.OK Then
                         If Not setDataBaseDiag.EditParameter Is Nothing Then
-                            setObj.SelectObj = StageEventParam_WhoObject.SelectedObj.DataBase
+                            setObj.SelectObj = StageEventParam_WhoObject.SelectedObj.FromDataBase
                             setObj.ReferenceBaseParam = setDataBaseDiag.EditParameter
 
                         Else
@@ -2466,7 +2466,7 @@ Public Class EditEventParameter
 
         If RefMap Is Nothing Then
 
-            If lSelectedEditItem.EditMode = EventParameter.EditEventItem.ParamEditMode.ScrollConnectPointSel Then
+            If lSelectedEditItem.EditMode = EventParameter.EditEventItem.ParamEditMode.ConnectPoint_WithSetMap Then
 
 
                 '新規。使うマップを選択しなさい
@@ -2856,7 +2856,7 @@ Public Class EditEventParameter
 
             Select Case setItem.EditMode
 
-                Case EventParameter.EditEventItem.ParamEditMode.StringVal
+                Case EventParameter.EditEventItem.ParamEditMode.Text
                     Try
                         ' Reset the colour first so an earlier invalid mark clears once a value is
                         ' accepted.
@@ -2870,9 +2870,9 @@ Public Class EditEventParameter
                     Try
                         InputCombo.BackColor = Color.White
                         If CStr(InputCombo.SelectedItem) = MSG_YESNO_YES Then
-                            setItem.setValue = EventParameter.EditEventItem.ParamYesNo.PYN_YES
+                            setItem.setValue = EventParameter.EditEventItem.ParamYesNo.Yes
                         Else
-                            setItem.setValue = EventParameter.EditEventItem.ParamYesNo.PYN_NO
+                            setItem.setValue = EventParameter.EditEventItem.ParamYesNo.No
                         End If
                     Catch ex As Exception
                         InputCombo.BackColor = Color.Orange
@@ -2882,12 +2882,12 @@ Public Class EditEventParameter
 
             ' An IllegalValue result marks the editor orange. The notification and the rebuild
             ' still follow.
-            If lEditParameter.AcceptEdit(lSelectedEditIndex) = EventParameter.AcceptInfo.IllegalValue Then
+            If lEditParameter.AcceptEdit(lSelectedEditIndex) = EventParameter.AcceptInfo.Err Then
 
                 '不正な値の場合、色を変える
                 Select Case setItem.EditMode
 
-                    Case EventParameter.EditEventItem.ParamEditMode.StringVal
+                    Case EventParameter.EditEventItem.ParamEditMode.Text
                         InputText.BackColor = Color.Orange
 
                     Case EventParameter.EditEventItem.ParamEditMode.YesNo

@@ -129,14 +129,14 @@ Public Class EditHitRect
             ' appended is also the last one drawn.
             For i As Integer = 0 To EditObject.HitRects.Count - 1
                 Dim Edit As Boolean = False
-                If (lEditRectType = RectInfo.RectType.TYPE_RECT) Then
+                If (lEditRectType = RectInfo.RectType.Traffic) Then
                     Select Case EditObject.HitRects.Item(i).RectangleType
-                        Case RectInfo.RectType.TYPE_RECT
+                        Case RectInfo.RectType.Traffic
                             Edit = True
                             TrafficHitObjEnable = True
                     End Select
-                ElseIf (lEditRectType = RectInfo.RectType.TYPE_HIT) Then
-                    If EditObject.HitRects.Item(i).RectangleType = RectInfo.RectType.TYPE_HIT Then
+                ElseIf (lEditRectType = RectInfo.RectType.ObjHit) Then
+                    If EditObject.HitRects.Item(i).RectangleType = RectInfo.RectType.ObjHit Then
                         Edit = True
                         DiffTypeHitRectExist = True
                     End If
@@ -167,7 +167,7 @@ Public Class EditHitRect
     ''' <remarks></remarks>
     Private Sub SetupForm()
         treHitRect.EditObject = lEditObject
-        lEditRectType = RectInfo.RectType.TYPE_NONE
+        lEditRectType = RectInfo.RectType.NonSetting
         RectHits.AllClearRect()
         UpdateRectEdit()
         treHitRect.UpdateList()
@@ -180,7 +180,7 @@ Public Class EditHitRect
             Dia.Text = "当たり判定矩形名称の設定"
             Dia.lblInfo.Text = "追加する矩形の名称を設定してください。"
             Dim SelectedRectType As RectInfo.RectType
-            SelectedRectType = RectInfo.RectType.TYPE_NONE
+            SelectedRectType = RectInfo.RectType.NonSetting
 
             If treHitRect.SelectedHitRect Is Nothing = False Then
                 SelectedRectType = treHitRect.SelectedHitRect.RectangleType
@@ -197,13 +197,13 @@ Public Class EditHitRect
                         Dia.txtInput.Text
                     EditObject.HitRects(EditObject.HitRects.Count - 1).CreateNewStringTag()
                     If HitRectEdit = "通行の判定矩形" Then
-                        EditObject.HitRects(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.TYPE_RECT
+                        EditObject.HitRects(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.Traffic
                         ' Switching the edited type makes the view list this type, so the new
                         ' rectangle is its last item and can be selected below.
-                        lEditRectType = RectInfo.RectType.TYPE_RECT
+                        lEditRectType = RectInfo.RectType.Traffic
                     Else
-                        EditObject.HitRects(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.TYPE_HIT
-                        lEditRectType = RectInfo.RectType.TYPE_HIT
+                        EditObject.HitRects(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.ObjHit
+                        lEditRectType = RectInfo.RectType.ObjHit
                     End If
 
                     isAdded = True
@@ -380,7 +380,7 @@ Public Class EditHitRect
         End If
         ' Sized to the first frame rect of the chosen animation. For a frame at X=64, Y=0, 32×48,
         ' b is 32×48 and holds sheet pixels 64–95 by 0–47 at 1:1.
-        b = New Bitmap(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).HitRect.Width, lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).HitRect.Height)
+        b = New Bitmap(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Width, lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Height)
         Dim g As Graphics = Graphics.FromImage(b)
         Dim d As Rectangle
         Try
@@ -392,8 +392,8 @@ Public Class EditHitRect
                 d.Width = b.Width
                 d.Height = b.Height
 
-                g.DrawImage(BufBitmap, d, CInt(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).HitRect.X), CInt(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).HitRect.Y), _
-                lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).HitRect.Width, lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).HitRect.Height, GraphicsUnit.Pixel)
+                g.DrawImage(BufBitmap, d, CInt(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).X), CInt(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Y), _
+                lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Width, lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Height, GraphicsUnit.Pixel)
                 If Me.RectHits.Items.Count >= 0 Then
                     RectHits.Items(0).ShowBitmap = b
 

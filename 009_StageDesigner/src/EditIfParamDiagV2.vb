@@ -40,9 +40,9 @@ Public Class EditIfParamDiagV2
                 Case OPERATOR_NOTEQUAL
                     Return RunEng.Param_If.CompareParam.NotEqual
                 Case OPERATOR_OVEREQUAL
-                    Return RunEng.Param_If.CompareParam.OverEqual
+                    Return RunEng.Param_If.CompareParam.EqualOver
                 Case OPERATOR_BELOWEQUAL
-                    Return RunEng.Param_If.CompareParam.BelowEqual
+                    Return RunEng.Param_If.CompareParam.EqualUnder
             End Select
             Return retrunObj
 
@@ -116,9 +116,9 @@ Public Class EditIfParamDiagV2
                 Me.cmbOperator.SelectedItem = OPERATOR_BELOW
             Case RunEng.Param_If.CompareParam.NotEqual
                 Me.cmbOperator.SelectedItem = OPERATOR_NOTEQUAL
-            Case RunEng.Param_If.CompareParam.OverEqual
+            Case RunEng.Param_If.CompareParam.EqualOver
                 Me.cmbOperator.SelectedItem = OPERATOR_OVEREQUAL
-            Case RunEng.Param_If.CompareParam.BelowEqual
+            Case RunEng.Param_If.CompareParam.EqualUnder
                 Me.cmbOperator.SelectedItem = OPERATOR_BELOWEQUAL
         End Select
 
@@ -159,9 +159,9 @@ Public Class EditIfParamDiagV2
                         Me.cmbOperator.Items.Add(OPERATOR_BELOW)
                     Case RunEng.Param_If.CompareParam.NotEqual
                         Me.cmbOperator.Items.Add(OPERATOR_NOTEQUAL)
-                    Case RunEng.Param_If.CompareParam.OverEqual
+                    Case RunEng.Param_If.CompareParam.EqualOver
                         Me.cmbOperator.Items.Add(OPERATOR_OVEREQUAL)
-                    Case RunEng.Param_If.CompareParam.BelowEqual
+                    Case RunEng.Param_If.CompareParam.EqualUnder
                         Me.cmbOperator.Items.Add(OPERATOR_BELOWEQUAL)
 
                 End Select

@@ -41,9 +41,9 @@ Public Class EditIfParameter
 				Case OPERATOR_NOTEQUAL
 					Return RunEng.Param_If.CompareParam.NotEqual
 				Case OPERATOR_OVEREQUAL
-					Return RunEng.Param_If.CompareParam.OverEqual
+					Return RunEng.Param_If.CompareParam.EqualOver
 				Case OPERATOR_BELOWEQUAL
-					Return RunEng.Param_If.CompareParam.BelowEqual
+					Return RunEng.Param_If.CompareParam.EqualUnder
 			End Select
 
 			' Reached only when no listed item is selected. It then returns the enum's default
@@ -127,12 +127,12 @@ Public Class EditIfParameter
 				If cmbOperator.Items.Count > 3 Then
 					cmbOperator.SelectedIndex = 3
 				End If
-			Case RunEng.Param_If.CompareParam.OverEqual
+			Case RunEng.Param_If.CompareParam.EqualOver
 				'4
 				If cmbOperator.Items.Count > 4 Then
 					cmbOperator.SelectedIndex = 4
 				End If
-			Case RunEng.Param_If.CompareParam.BelowEqual
+			Case RunEng.Param_If.CompareParam.EqualUnder
 				'5
 				If cmbOperator.Items.Count > 5 Then
 					cmbOperator.SelectedIndex = 5

@@ -345,7 +345,7 @@ Public Class EditIfParameterInformation
         If (SelectRectUI.ShowDialog() = DialogResult.OK) Then
             Dim param As IRectInfoParam = lsetCompVal
             param.UsingRectIs = SelectRectUI.EditParameter
-            If (param.UsingRectIs.UsingRectIs = RunEng.Param_HitRectInfo.RectSelectMode.SelectAll) Then
+            If (param.UsingRectIs.UsingRectIs = RunEng.Param_HitRectInfo.RectSelectMode.All) Then
                 lblCompareValInfo.Text = "すべての矩形をチェックする"
             Else
                 ' The rect name is looked up by ID in the edited object's hit rects, so

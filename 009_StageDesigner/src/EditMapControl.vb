@@ -410,6 +410,50 @@ Public Class EditMapControl
     End Sub
 
     ''' <summary>
+    ''' Moves the map's placed objects one step per frame (speed, gravity, hits) until
+    ''' StopSimulate, then puts every object back where it started.
+    ''' </summary>
+    Public Sub StartSimulate()
+        If lI_FMapEdit Is Nothing OrElse lI_FMapEdit.EditMap Is Nothing Then Exit Sub
+        ' Shares the play lock with route play, so only one loop runs at a time.
+        If RoutePlaying Then Exit Sub
+
+        Dim putObjs As PutObjectList = lI_FMapEdit.EditMap.PutObjects
+        Dim startPos As New List(Of Point)
+        For Each obj As MapPutObject In putObjs
+            startPos.Add(New Point(obj.X, obj.Y))
+            obj.InitializePositionVector()
+            obj.InitializeMoveVector()
+        Next
+
+        flgSimulateStop = False
+        RoutePlaying = True
+        Dim gWatcher As Integer = 0
+        Do
+            If flgSimulateStop Then Exit Do
+            Dim nowTime As Integer = timeGetTime
+            If gWatcher = 0 OrElse nowTime - gWatcher >= MapEditInterface.EditProjects.TargetMinutePerFrame Then
+                gWatcher = nowTime
+                For Each obj As MapPutObject In putObjs
+                    obj.AddSpeed()
+                Next
+            Else
+                Application.DoEvents()
+            End If
+            Me.Flip(True)
+        Loop
+
+        For i As Integer = 0 To Math.Min(startPos.Count, putObjs.Count) - 1
+            putObjs(i).X = startPos(i).X
+            putObjs(i).Y = startPos(i).Y
+            putObjs(i).InitializePositionVector()
+            putObjs(i).InitializeMoveVector()
+        Next
+        RoutePlaying = False
+        Flip(True)
+    End Sub
+
+    ''' <summary>
     ''' Chip modes and View draw a line grid; all other modes draw a point grid. Object placement,
     ''' camera route and object route use the guide size; the other modes use the edit layer's cell
     ''' size.
@@ -1252,11 +1296,11 @@ Public Class EditMapControl
         If RoutePlaying Then Exit Sub
 
         '表示できるオブジェクトがないならば処理しない
-        If lI_FMapEdit(0) Is Nothing Then Exit Sub
+        If lI_FMapEdit.EditPutObject(0) Is Nothing Then Exit Sub
 
 
         flgRoutePlayStop = False
-        lI_FMapEdit(0).Routes = lI_FMapEdit.EditObjectRoute
+        lI_FMapEdit.EditPutObject(0).Routes = lI_FMapEdit.EditObjectRoute
 
         ' Route lines are hidden during play when the tool asks for it; they are switched back on
         ' at the end either way.
@@ -1265,7 +1309,7 @@ Public Class EditMapControl
         End If
 
         'ルートの初期化
-        lI_FMapEdit(0).InitializePositionVector()
+        lI_FMapEdit.EditPutObject(0).InitializePositionVector()
 
         lI_FMapEdit.EditObjectRoute.InitializeStartPosition()
 
@@ -1275,7 +1319,7 @@ Public Class EditMapControl
         lI_FMapEdit.EditObjectRoute.RefreshRoutes()
 
 
-        lI_FMapEdit(0).Routes.RouteSet(PlayInfo.Index, True)
+        lI_FMapEdit.EditPutObject(0).Routes.RouteSet(PlayInfo.Index, True)
 
         RoutePlaying = True
         ' Runs on the UI thread and pumps messages itself. It ends on a mode change, on
@@ -1306,15 +1350,15 @@ Public Class EditMapControl
 
 
                 'ルートの移動OKなら
-                If lI_FMapEdit.EditObjectRoute.RunRoutes = RouteInformation.RunningInformation.Breaked Then
+                If lI_FMapEdit.EditObjectRoute.RunRoutes = RouteInformation.RunningInformation.Canceled Then
                     Exit Do
                 End If
 
                 'ノーマルスピードをかける
-                lI_FMapEdit(0).AddSpeed()
+                lI_FMapEdit.EditPutObject(0).AddSpeed()
 
 
-                lI_FMapEdit(0).Render(False, False)
+                lI_FMapEdit.EditPutObject(0).Render(False, False)
 
             Else
                 Application.DoEvents()
@@ -1460,7 +1504,7 @@ Public Class EditMapControl
 
                 'カメラの移動OKなら
 
-                If lI_FMapEdit.EditMap.Camera.RunReadyRoute.RunRoutes = RouteInformation.RunningInformation.Breaked Then
+                If lI_FMapEdit.EditMap.Camera.RunReadyRoute.RunRoutes = RouteInformation.RunningInformation.Canceled Then
                     Exit Do
                 End If
 
@@ -1944,7 +1988,7 @@ Public Class EditMapControl
 
     Private Sub mnuCursorPutObjs_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnuCursorPutObjs.ItemClicked
         Try
-            lI_FMapEdit(0) = CType(e.ClickedItem.Tag, MapPutObject)
+            lI_FMapEdit.EditPutObject(0) = CType(e.ClickedItem.Tag, MapPutObject)
         Catch ex As Exception
         End Try
     End Sub
@@ -1972,7 +2016,7 @@ Public Class EditMapControl
             For i = 0 To putObjects.Count - 1
                 With putObjects(i)
                     menuItem = New ToolStripMenuItem
-                    ' The Tag carries the object, and ItemClicked makes it lI_FMapEdit(0).
+                    ' The Tag carries the object, and ItemClicked makes it lI_FMapEdit.EditPutObject(0).
                     menuItem.Tag = putObjects(i)
 
                     If .Name = "" Then

@@ -112,7 +112,7 @@ Public Class EditMotion
             lCtrlPutObject = e.SelectedPutObject
             ObjectMotionList.CtrlPutObject = lCtrlPutObject
             .MapEditMode = EditMapControl.EditMode.ObjectMoveOnly
-            .EditInterface(0) = lCtrlPutObject
+            .EditInterface.EditPutObject(0) = lCtrlPutObject
             .EditInterface.LimitChangePutObject = True
 
         End With
@@ -128,7 +128,7 @@ Public Class EditMotion
 
 
     Public Sub SetupForm()
-        cmbMotionEditMap.EditProject = MapEditInterface.EditProjects()
+        cmbMotionEditMap.EditProject = MapEditInterface.EditProjects
 
     End Sub
 
@@ -170,7 +170,7 @@ Public Class EditMotion
             .SetupRouteEdit(lCtrlPutObject, ObjectMotionList.SelectedRoute, True, True)
             ' The lock is lowered only for the slot 0 assignment and raised again at once.
             .EditInterface.LimitChangePutObject = False
-            .EditInterface(0) = lCtrlPutObject
+            .EditInterface.EditPutObject(0) = lCtrlPutObject
             .EditInterface.LimitChangePutObject = True
         End With
         ' Map switching stays off for the whole route edit. EndRouteEdit turns it back on.
@@ -246,6 +246,17 @@ Public Class EditMotion
         MotionEditMapControl.Render()
     End Sub
 
+
+    ''' <summary>
+    ''' Asks the main form to place the object on the real map, at the centre of the test object.
+    ''' PutObjectIntoMap centres the object on the position it is given.
+    ''' </summary>
+    Private Sub btnPutObj_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        If lCtrlPutObject Is Nothing OrElse lEditObject Is Nothing Then Exit Sub
+        If MotionEditMapControl.EditInterface Is Nothing OrElse MotionEditMapControl.EditInterface.EditMap Is Nothing Then Exit Sub
+        Dim center As New Point(lCtrlPutObject.X + lCtrlPutObject.Width \ 2, lCtrlPutObject.Y + lCtrlPutObject.Height \ 2)
+        RaiseEvent PutObjRequest(Me, New PutObjEventArgs(center, MotionEditMapControl.EditInterface.EditMap.FullFileName, lEditObject.ID))
+    End Sub
 
     Private Sub btnPutObj_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPutObj.MouseLeave
         RaiseEvent SendEditMessage(Me, New EditInfoEventArgs("操作待ち"))

@@ -62,9 +62,9 @@ Public Class EditMoveParameter
             Dim newItem As New ListViewItem
             newItem.Text = mp.Name
             Select Case mp.EditMode
-                Case RunEng.MoveParam.MoveItemEditMode.IntType, RunEng.MoveParam.MoveItemEditMode.DoubleType
+                Case RunEng.MoveParam.MoveItemEditMode.Int, RunEng.MoveParam.MoveItemEditMode.Dbl
                     newItem.SubItems.Add(CStr(mp.setValue))
-                Case RunEng.MoveParam.MoveItemEditMode.BoolType
+                Case RunEng.MoveParam.MoveItemEditMode.YesNo
                     Dim vb As Boolean = CBool(mp.setValue)
                     If vb Then
                         newItem.SubItems.Add(CMBSEL_YES)
@@ -98,10 +98,10 @@ Public Class EditMoveParameter
         ' The editors are reused, so they are only removed from the panel here, not disposed.
         pnlEditArea.Controls.Clear()
         Select Case mp.EditMode
-            Case RunEng.MoveParam.MoveItemEditMode.IntType, RunEng.MoveParam.MoveItemEditMode.DoubleType
+            Case RunEng.MoveParam.MoveItemEditMode.Int, RunEng.MoveParam.MoveItemEditMode.Dbl
                 Call txtInput_Setup()
                 txtInput.Text = mp.setValue
-            Case RunEng.MoveParam.MoveItemEditMode.BoolType
+            Case RunEng.MoveParam.MoveItemEditMode.YesNo
                 Call cmbYesNo_Setup()
         End Select
 
@@ -131,7 +131,7 @@ Public Class EditMoveParameter
                     ' Shiftキー押下状態無関係に「-」が入力された時
                     selMp = lstEditParam.SelectedItems(0).Tag
                     If selMp Is Nothing Then Exit Sub
-                    If selMp.EditMode = RunEng.MoveParam.MoveItemEditMode.IntType Or selMp.EditMode = RunEng.MoveParam.MoveItemEditMode.DoubleType Then
+                    If selMp.EditMode = RunEng.MoveParam.MoveItemEditMode.Int Or selMp.EditMode = RunEng.MoveParam.MoveItemEditMode.Dbl Then
                         If txtInput.Focused = False And flgEditEn = True Then
                             txtInput.Text = "-"
                             txtInput.SelectionStart = 1
@@ -159,7 +159,7 @@ Public Class EditMoveParameter
                         mp = lstEditParam.SelectedItems(0).Tag
                         If mp Is Nothing Then Exit Sub
                         Select Case mp.EditMode
-                            Case RunEng.MoveParam.MoveItemEditMode.IntType, RunEng.MoveParam.MoveItemEditMode.DoubleType
+                            Case RunEng.MoveParam.MoveItemEditMode.Int, RunEng.MoveParam.MoveItemEditMode.Dbl
                                 ' Runs only when the box does not already have focus, so digits
                                 ' typed inside it are not overwritten. flgEditEn is set only after
                                 ' an editor has been shown.
@@ -171,7 +171,7 @@ Public Class EditMoveParameter
                                     txtInput.Focus()
                                     Application.DoEvents()
                                 End If
-                            Case RunEng.MoveParam.MoveItemEditMode.BoolType
+                            Case RunEng.MoveParam.MoveItemEditMode.YesNo
                                 cmbYesNo.Focus()
                                 ' Only 1 means yes. 0 and 2 to 9 all select no. This relies on the
                                 ' item order set in the constructor.
@@ -206,9 +206,9 @@ Public Class EditMoveParameter
         Dim mp As RunEng.MoveParam = lstEditParam.SelectedItems(0).Tag
         If mp Is Nothing Then Exit Sub
         Select Case mp.EditMode
-            Case RunEng.MoveParam.MoveItemEditMode.IntType, RunEng.MoveParam.MoveItemEditMode.DoubleType
+            Case RunEng.MoveParam.MoveItemEditMode.Int, RunEng.MoveParam.MoveItemEditMode.Dbl
                 mp.setValue = txtInput.Text
-            Case RunEng.MoveParam.MoveItemEditMode.BoolType
+            Case RunEng.MoveParam.MoveItemEditMode.YesNo
                 ' Anything other than yes, including no selection, stores False.
                 If cmbYesNo.SelectedItem = CMBSEL_YES Then
                     mp.setValue = True

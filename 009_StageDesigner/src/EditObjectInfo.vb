@@ -102,9 +102,9 @@ Public Class EditObjectInfo
         ' OutForceEffect has three states. No means there is no per-object setting. Enable and
         ' Disable map to the two radios. When it is No, the radios are reset to Enable so the
         ' group shows a defined choice while it is greyed out.
-        If lEditObject.OutForceEffect <> RunEng.MapObjects.OutForceSettings.No Then
+        If lEditObject.OutForceEffect <> RunEng.MapObjects.OutForceSettings.None Then
             chkOutForceSetEn.Checked = True
-            If lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.Enable Then
+            If lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.AddForce Then
                 rdoOutForceEnable.Checked = True
                 rdoOutForceDisable.Checked = False
             Else
@@ -381,10 +381,10 @@ SKIPED:
         End If
 
         pnlOutForceSelectSet.Enabled = chkOutForceSetEn.Checked
-        If lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.No Then
-            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.Enable
+        If lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.None Then
+            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.AddForce
         Else
-            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.No
+            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.None
         End If
     End Sub
 
@@ -400,10 +400,10 @@ SKIPED:
         ' Only this radio has a handler. Its unchecked state stands for Disable, since the two
         ' radios share one panel.
         If rdoOutForceEnable.Checked Then
-            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.Enable
+            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.AddForce
 
         Else
-            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.Disable
+            lEditObject.OutForceEffect = RunEng.MapObjects.OutForceSettings.ForceIgnore
         End If
     End Sub
 

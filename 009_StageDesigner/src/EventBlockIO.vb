@@ -188,12 +188,12 @@ Public Class EventBlockIO
                             ElseIf TypeOf (.setValue) Is StageEventParam_WhoObject Then
                                 'Addパラメータだった場合の処理
                                 Dim setWho As StageEventParam_WhoObject = CType(.setValue, StageEventParam_WhoObject)
-                                If setWho.SelectObj = StageEventParam_WhoObject.SelectedObj.DataBaseItem Then
+                                If setWho.SelectObj = StageEventParam_WhoObject.SelectedObj.FromDataBase Then
                                     ResistlationReserveDataItem(bufDataItem, setWho.ReferenceBaseParam, ListCnt, cnt, EventBlockIO_ReserveDataItem.ParamType.WhoObjParam)
                                 End If
                             ' Each reference found in the string is recorded with ParamType
                             ' 100 plus its position in the string.
-                            ElseIf .EditMode = EventParameter.EditEventItem.ParamEditMode.InputCommnad Then
+                            ElseIf .EditMode = EventParameter.EditEventItem.ParamEditMode.Text Then
                                 '直接入力をした文字列の中にデータベースが含まれている可能性がある
                                 Dim setCommand As String = CType(.setValue, String)
                                 ResistlationReserveDataItem(bufDataItem, setCommand, ListCnt, cnt)
@@ -291,10 +291,9 @@ Public Class EventBlockIO
 
         For Each nowData As StageDatabaseItem In setData
             ' A block is written only for items in a reference relation whose reference uses
-            ' the References select and resolves. All other items write nothing.
-            If nowData.Value.DataReferenceIs = StageDatabaseItem.DataRef.Refed Or
-                nowData.Value.DataReferenceIs = StageDatabaseItem.DataRef.Reference Or
-                nowData.Value.DataReferenceIs = StageDatabaseItem.DataRef.RefAndRefed Then
+            ' the common database and resolves. All other items write nothing.
+            If nowData.Value.DataReferenceIs = StageDatabaseItem.DataRef.RefItem Or
+                nowData.Value.DataReferenceIs = StageDatabaseItem.DataRef.RefPutObj Then
 
                 '参照や被参照の関係にある場合の処理
                 Dim setDummy As New Param_Dummy
@@ -305,7 +304,7 @@ Public Class EventBlockIO
                 ' Values in these reference states are cast to IReferenceDataItem with no type
                 ' check.
                 Dim setRefData As IReferenceDataItem = CType(nowData.Value, IReferenceDataItem)
-                If setRefData.ReferenceItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.References Then
+                If setRefData.ReferenceItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase Then
                     ' The dummy parameter carrying lEditProject is attached before
                     ' ReferenceDataItem is read.
                     setRefData.ReferenceItem.ParentEventParameter = setDummy
@@ -450,7 +449,7 @@ Public Class EventBlockIO
                 '参照するデータベースアイテムとのリンク情報を作成
                 Dim setRefDatabase As New StageEventParam_DataBase(Nothing)
                 With setRefDatabase
-                    .UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.References
+                    .UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
                     .SetDataItem(MakeData, lEditProject.StageDatas)
                 End With
                 setRefItem.ReferenceItem = setRefDatabase
@@ -708,7 +707,7 @@ Public Class EventBlockIO
                         'パラメータの再計算を行う
                         setEventStartItem.Events(item.Line).Parameter.AcceptEdit(item.ParamNumber)
                     End With
-                ElseIf setEventStartItem.Events(item.Line).Parameter.lEditListItem(item.ParamNumber).EditMode = EventParameter.EditEventItem.ParamEditMode.InputCommnad Then
+                ElseIf setEventStartItem.Events(item.Line).Parameter.lEditListItem(item.ParamNumber).EditMode = EventParameter.EditEventItem.ParamEditMode.Text Then
                     ' The list is rebuilt for each entry because GetImportLinkDataItemFromStr
                     ' only appends.
                     bufLinkDataItemFromStr = New List(Of LinkerInfo_FromStrCmd)
@@ -1073,8 +1072,8 @@ Public Class EventBlockIO
     ''' </summary>
     Private Sub ResistlationReserveDataItem_GetData(ByVal dataItemParam As StageEventParam_DataBase, ByVal info As StringDrawer.DrawStrEventArgs)
         If dataItemParam Is Nothing Then Exit Sub
-        ' Only References-mode parameters are collected.
-        If dataItemParam.UseDataBase <> EventParameter.EditEventItem.ParamDataBaseSelect.References Then Exit Sub
+        ' Only parameters on the common database are collected.
+        If dataItemParam.UseDataBase <> EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase Then Exit Sub
         bufResistlaionDataItemFromStr.Add(dataItemParam)
     End Sub
 
@@ -1087,7 +1086,7 @@ Public Class EventBlockIO
     ''' <remarks></remarks>
     Private Sub ResistlationReserveDataItem(ByRef ReserveComDataItem As CounterList(Of EventBlockIO_ReserveDataItem), ByVal setParam As StageEventParam_DataBase, ByVal ParamNum As Integer, ByVal Line As Integer, ByVal setParamType As EventBlockIO_ReserveDataItem.ParamType)
         '現在のプロジェクト内に入っている項目を使う予定なので取得します
-        If setParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.References Then
+        If setParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase Then
             ' ReferenceBase is pointed at the project database and reset before
             ' ReferenceDataItem is read.
             setParam.ReferenceBase = lEditProject.StageDatas

@@ -188,6 +188,85 @@ Public Function EditMoveLineInvoke(ByVal CursorPointX As Integer, ByVal CursorPo
 
 End Function
 
+''' <summary>
+''' Makes a new line: the first main-button press sets the start point, the second the end point,
+''' and the line is added to the map with an undo-redo entry. The sub button drops the start point.
+''' </summary>
+Public Function EditNewLineInvoke(ByVal CursorPointX As Integer, ByVal CursorPointY As Integer, ByVal PushInfo As PushedButton, ByVal lShowDev As DxDrawSet) As EditStatus
+    Static flgStartSet As Boolean = False
+    Static startX As Integer
+    Static startY As Integer
+    Static beforePush As PushedButton = PushedButton.None
+
+    ' CancelNewLine drops a start point set earlier.
+    If flgEditCanceled Then
+        flgEditCanceled = False
+        flgStartSet = False
+        flgStartMarkInitialized = False
+        flgDrawItemInitialized = False
+    End If
+
+    Dim MapPosX As Integer = GetMapPixelPositionX(lEditMap, CursorPointX)
+    Dim MapPosY As Integer = GetMapPixelPositionY(lEditMap, CursorPointY)
+    ' Same snapping as EditMoveLineInvoke.
+    Dim CellPosX As Integer = CInt(MapPosX / lEditMap.EditWidth) * lEditMap.EditWidth
+    Dim CellPosY As Integer = CInt(MapPosY / lEditMap.EditHeight) * lEditMap.EditHeight
+
+    MakeNowPosLineObject(lShowDev, CellPosX, CellPosY)
+
+    ' Only the press itself counts, not the moves while the button is held.
+    Dim flgPressed As Boolean = (PushInfo <> PushedButton.None And PushInfo <> beforePush)
+    beforePush = PushInfo
+    Dim lStatus As EditStatus = If(flgStartSet, EditStatus.Doing, EditStatus.None)
+    If Not flgPressed Then Return lStatus
+
+    If PushInfo = PushedButton.SubButton Then
+        flgStartSet = False
+        flgStartMarkInitialized = False
+        RaiseEvent SendEditMessage(Me, New EditInfoEventArgs("線分の始点を取り消しました。"))
+        Return EditStatus.None
+    End If
+
+    If Not flgStartSet Then
+        startX = CellPosX
+        startY = CellPosY
+        flgStartSet = True
+        MakeStartPosLineObject(lShowDev, startX, startY)
+        RaiseEvent SendEditMessage(Me, New EditInfoEventArgs("線分の終点をクリックしてください。（右クリック：取り消し）", True))
+        Return EditStatus.Doing
+    End If
+
+    ' A line needs two different points.
+    If startX = CellPosX And startY = CellPosY Then Return EditStatus.Doing
+
+    Dim newLine As New HitLine
+    ' The start point is kept on the left, as EditMoveLineInvoke keeps it.
+    If CellPosX < startX Then
+        newLine.SetPointPosition(CellPosX, CellPosY, startX, startY)
+    Else
+        newLine.SetPointPosition(startX, startY, CellPosX, CellPosY)
+    End If
+    lEditMap.HitLines.Add(newLine)
+    newLine.Name = "線分" & newLine.ID
+
+    HistoryList.GroupStart("斜面線分の新規作成")
+    Dim hist_do As New System.Collections.ArrayList
+    Dim hist_undo As New System.Collections.ArrayList
+    hist_do.Add(lEditMap)
+    hist_do.Add(newLine)
+    hist_undo.Add(lEditMap)
+    hist_undo.Add(newLine)
+    ' Undo removes the new line and redo adds the same instance again.
+    HistoryList.Add(hist_do, hist_undo, AddressOf undo_DelHitLine, AddressOf undo_SetHitLine)
+    HistoryList.GroupEnd()
+
+    flgStartSet = False
+    flgStartMarkInitialized = False
+    flgDrawItemInitialized = False
+    RaiseEvent ChangeHitLine(Me, New System.EventArgs)
+    Return EditStatus.Changed
+End Function
+
 Public Sub CancelNewLine()
     flgEditCanceled = True
 End Sub
@@ -221,10 +300,10 @@ Public Sub ChangeFaceDirection(ByVal setLine As HitLine)
 
     Dim afterDirection As HitLine.dirInfo
     ' Any direction other than TopLeft becomes TopLeft.
-    If setLine.FaceDirection = HitLine.dirInfo.TopLeft Then
-        afterDirection = HitLine.dirInfo.BottomLeft
+    If setLine.FaceDirection = HitLine.dirInfo.Up Then
+        afterDirection = HitLine.dirInfo.Dn
     Else
-        afterDirection = HitLine.dirInfo.TopLeft
+        afterDirection = HitLine.dirInfo.Up
     End If
 
     HistoryList.GroupStart("斜面線分の修正方向変更")

@@ -64,7 +64,7 @@ Public Class HitLineListUI
         setListItem.Tag = setItem
 
         '方向のチェック
-        If setItem.FaceDirection = HitLine.dirInfo.front Then
+        If setItem.FaceDirection = HitLine.dirInfo.Up Then
             ' Index 0 marks front-facing lines and 1 marks every other direction, so the state
             ' image list must keep that order.
             setListItem.StateImageIndex = 0

@@ -105,7 +105,7 @@ Public Class HitRectTreeUI
                     nl.ImageIndex = 1
                 End If
 
-                If r.RectangleType = RectInfo.RectType.Hit Then
+                If r.RectangleType = RectInfo.RectType.Traffic Then
                     Nodes(0).Nodes.Add(nl)
                 Else
                     Nodes(1).Nodes.Add(nl)

@@ -4,8 +4,6 @@ Imports RunEng._2D
 Imports System.Text
 Imports System.IO
 Imports System.Drawing
-Imports RunEng.ItemManageList
-Imports RunEng.CounterList
 Imports DxDrawing2D
 Imports RunEng.Utility.NumericOperator
 
@@ -191,7 +189,7 @@ Public Class MapEditInterface
         End Set
     End Property
     '編集マップ情報
-    Public Property EditMap As Maps
+    Public Property EditMap As Maps Implements IMapEditTools.EditMap
         Get
             Return lEditMap
         End Get
@@ -214,7 +212,7 @@ Public Class MapEditInterface
         End Set
     End Property
     '編集レイヤー情報
-    Public Property EditLayer As MapLayer
+    Public Property EditLayer As MapLayer Implements IMapEditTools.EditLayer
         Get
             Return lEditLayer
         End Get
@@ -1459,7 +1457,7 @@ Public Class MapEditInterface
                     ' The mode is decided once per press. It is VectorEdit when CursorCheck finds
                     ' a route item under the cursor, otherwise RouteAdd. With an empty route the
                     ' loop never runs, so the mode is RouteAdd.
-                    Dim setObj As RouteStack = EditRoute.CursorCheck(SelectPosX, SelectPosY)
+                    Dim setObj As Vector = EditRoute.CursorCheck(SelectPosX, SelectPosY)
                     If setObj IsNot Nothing Then
                         FindSimilar = True
                     End If
@@ -1677,7 +1675,7 @@ Public Class MapEditInterface
         End If
     End Sub
     '描画する
-    Public Sub Render(ByVal RenderObjSelEn As Boolean)
+    Public Sub Render(ByVal RenderObjSelEn As Boolean) Implements IMapEditTools.Render
         If CopyData IsNot Nothing Then
             If SelectRect.flgSelectEnable Then
                 ' The copied area is previewed at the selection origin in pixels. Example:

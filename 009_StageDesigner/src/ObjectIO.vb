@@ -610,7 +610,7 @@ Public Class ObjectIO
                             For k = 0 To editList.Count - 1
                                 Dim ei As EventParameter.EditEventItem = editList(k)
                                 'オブジェクト繋がり
-                                If ei.EditMode = EventParameter.EditEventItem.ParamEditMode.Modes_Obj Then
+                                If ei.EditMode = EventParameter.EditEventItem.ParamEditMode.SelectObj Then
                                     Try
                                         Dim objParam As Param_ObjectInfo = ei.setValue
                                         Dim getObj As MapObjects = lEditProject.ObjectFileList.SearchIDItem(objParam.ObjectID)
@@ -1021,7 +1021,7 @@ Public Class ObjectIO
                         Dim j As Integer
                         For j = 0 To editList.Count - 1
                             '構造体データばかりではないので、キャストで保存先指定する
-                            If editList(j).EditMode = EventParameter.EditEventItem.ParamEditMode.Modes_Obj Then
+                            If editList(j).EditMode = EventParameter.EditEventItem.ParamEditMode.SelectObj Then
                                 Try
                                     Dim pObj As Param_ObjectInfo = editList(j).setValue
 
@@ -1036,7 +1036,7 @@ Public Class ObjectIO
                                 Catch
 
                                 End Try
-                            ElseIf editList(j).EditMode = EventParameter.EditEventItem.ParamEditMode.Modes_HitRect Then
+                            ElseIf editList(j).EditMode = EventParameter.EditEventItem.ParamEditMode.HitRectSelect Then
                                 '座標調整切替
                                 Try
                                     Dim pObj As Param_HitRectInfo = editList(j).setValue

@@ -37,10 +37,10 @@ Public Class SoundRuleCombo
         Me.Items.Clear()
         val.Clear()
 
-        Me.Items.Add(SoundRuleToStr.SoundRuleToString(RunEng.PlaySoundRuleItemValue.SoundRule.START))
-        val.Add(RunEng.PlaySoundRuleItemValue.SoundRule.START)
+        Me.Items.Add(SoundRuleToStr.SoundRuleToString(RunEng.PlaySoundRuleItemValue.SoundRule.StopSound_PlayStart))
+        val.Add(RunEng.PlaySoundRuleItemValue.SoundRule.StopSound_PlayStart)
 
-        Me.Items.Add(SoundRuleToStr.SoundRuleToString(RunEng.PlaySoundRuleItemValue.SoundRule.STARTING))
-        val.Add(RunEng.PlaySoundRuleItemValue.SoundRule.STARTING)
+        Me.Items.Add(SoundRuleToStr.SoundRuleToString(RunEng.PlaySoundRuleItemValue.SoundRule.StopSound_WhilePlay))
+        val.Add(RunEng.PlaySoundRuleItemValue.SoundRule.StopSound_WhilePlay)
     End Sub
 End Class

@@ -9,9 +9,9 @@ Public Class SoundRuleToStr
         ' Any rule value without a case below returns this default text.
         Dim strRule = "ルールが見つかりません"
         Select Case setRule
-            Case RunEng.PlaySoundRuleItemValue.SoundRule.START
+            Case RunEng.PlaySoundRuleItemValue.SoundRule.StopSound_PlayStart
                 strRule = "対象サウンドが再生を始めたらルールを適用したサウンドを停止"
-            Case RunEng.PlaySoundRuleItemValue.SoundRule.STARTING
+            Case RunEng.PlaySoundRuleItemValue.SoundRule.StopSound_WhilePlay
                 strRule = "対象サウンドが再生をしている間ルールを適用したサウンドを停止"
             Case Else
         End Select

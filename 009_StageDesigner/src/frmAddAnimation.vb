@@ -565,6 +565,65 @@ Public Class frmAddAnimation
         DrawPicture(ScrX.Value, ScrY.Value)
     End Sub
 
+    ''' <summary>
+    ''' 編集画像を描画用バッファへ描き直し、フレームの大きさとオフセットで区切った枠線を重ねる
+    ''' </summary>
+    Public Sub DrawPicture_Buffer()
+        Dim srcPicture As Bitmap = Nothing
+        If Not String.IsNullOrEmpty(OpenPictureFileName) AndAlso IO.File.Exists(OpenPictureFileName) Then
+            srcPicture = ImageLoad.LoadBitmap(OpenPictureFileName)
+        End If
+
+        If srcPicture IsNot Nothing Then
+            readPictureSize = srcPicture.Size
+        Else
+            readPictureSize = New Size(0, 0)
+        End If
+
+        '表示領域より小さい画像でも、表示領域分のバッファを確保する
+        Dim bufWidth As Integer = Math.Max(Math.Max(readPictureSize.Width, picPicture.Width), 1)
+        Dim bufHeight As Integer = Math.Max(Math.Max(readPictureSize.Height, picPicture.Height), 1)
+        If bufPicture IsNot Nothing Then bufPicture.Dispose()
+        bufPicture = New Bitmap(bufWidth, bufHeight)
+
+        Dim g As Graphics = Graphics.FromImage(bufPicture)
+        Try
+            g.Clear(picPicture.BackColor)
+            If srcPicture IsNot Nothing Then
+                g.DrawImage(srcPicture, 0, 0, readPictureSize.Width, readPictureSize.Height)
+
+                'フレームの区切り線
+                If FrameSizeX > 0 AndAlso FrameSizeY > 0 Then
+                    Using gridPen As New Pen(PenColor)
+                        Dim x As Integer = OffsetX Mod FrameSizeX
+                        If x < 0 Then x += FrameSizeX
+                        Do While x <= readPictureSize.Width
+                            g.DrawLine(gridPen, x, 0, x, readPictureSize.Height)
+                            x += FrameSizeX
+                        Loop
+                        Dim y As Integer = OffsetY Mod FrameSizeY
+                        If y < 0 Then y += FrameSizeY
+                        Do While y <= readPictureSize.Height
+                            g.DrawLine(gridPen, 0, y, readPictureSize.Width, y)
+                            y += FrameSizeY
+                        Loop
+                    End Using
+                End If
+            End If
+        Finally
+            g.Dispose()
+            If srcPicture IsNot Nothing Then srcPicture.Dispose()
+        End Try
+
+        'スクロール範囲を画像に合わせる
+        ScrX.Maximum = Math.Max(0, bufWidth - picPicture.Width)
+        ScrY.Maximum = Math.Max(0, bufHeight - picPicture.Height)
+        If ScrX.Value > ScrX.Maximum Then ScrX.Value = ScrX.Maximum
+        If ScrY.Value > ScrY.Maximum Then ScrY.Value = ScrY.Maximum
+
+        Initialize = True
+    End Sub
+
     Private Sub btnDeleteFrame_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteFrame.Click
         DelFrame()
     End Sub

@@ -540,7 +540,7 @@ Public Class frmEditExpression
                     i += valLength
 
                     Dim pCalcItem2 As ProgCalc = New ProgCalc
-                    pCalcItem2.CalcDataKind = ProgCalc.DataKind.NumericalValue
+                    pCalcItem2.CalcDataKind = ProgCalc.DataKind.Value
                     pCalcItem2.Value = rVal
 
                     '計算コマンドにデータを追加する
@@ -589,7 +589,7 @@ Public Class frmEditExpression
                         Case "("
 
                             pCalcItem = New ProgCalc
-                            pCalcItem.CalcDataKind = ProgCalc.DataKind.ValueBlock
+                            pCalcItem.CalcDataKind = ProgCalc.DataKind.Child
 
                             ' A kind set by a function name just before is moved onto this bracket
                             ' and reset to -1, so it applies to this bracket only.
@@ -624,7 +624,7 @@ Public Class frmEditExpression
                             i += 1
                             flgNextOpr = True
                         Case "-"
-                            Call AddOperateItem(ProgCalc.OperatorKind.Substruct, pCalcList)
+                            Call AddOperateItem(ProgCalc.OperatorKind.Subtraction, pCalcList)
                             Call OperatorErrChecker(flgNextOpr, i)
                             i += 1
                             flgNextOpr = True
@@ -645,7 +645,7 @@ Public Class frmEditExpression
                             i += 1
                             flgNextOpr = True
                         Case "%"
-                            Call AddOperateItem(ProgCalc.OperatorKind.Mod, pCalcList)
+                            Call AddOperateItem(ProgCalc.OperatorKind.Modulo, pCalcList)
                             Call OperatorErrChecker(flgNextOpr, i)
                             i += 1
                             flgNextOpr = True
@@ -849,7 +849,7 @@ Public Class frmEditExpression
     Private Sub AddOperateItem(ByVal setOperator As ProgCalc.OperatorKind, ByVal setCalcList As ProgCalcList)
         Dim pCalcItem As New ProgCalc
 
-        pCalcItem.CalcDataKind = ProgCalc.DataKind.Operator
+        pCalcItem.CalcDataKind = ProgCalc.DataKind.OperatorItem
         pCalcItem.CalcOperator = setOperator
 
         setCalcList.Add(pCalcItem)

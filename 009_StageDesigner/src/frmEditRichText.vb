@@ -486,13 +486,13 @@ Public Class frmEditRichText
 
         refParam = DataItemList(setNo)
         Select Case refParam.UseDataBase
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.Stage
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
                 TagDbIdent = "s"
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.[Event]
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase
                 TagDbIdent = "e"
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.[Object]
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe
                 TagDbIdent = "o"
-            Case EventParameter.EditEventItem.ParamDataBaseSelect.MapObjectItems
+            Case EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromHitObj
                 TagDbIdent = "h"
             Case Else
                 MessageBox.Show("データアイテムに登録されているオブジェクトのデータベースは参照できません。", "", MessageBoxButtons.OK, MessageBoxIcon.Information)

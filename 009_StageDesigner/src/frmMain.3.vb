@@ -54,12 +54,12 @@ Partial Public Class frmMain
                         ChkAudioErr()
                         ' A version difference is not a load failure; it is handled in the next
                         ' branch.
-                        If Not EditProjects.LoadError = ErrorCode.NonError And Not EditProjects.LoadError = ErrorCode.DifferVersion Then
+                        If Not EditProjects.LoadError = Projects.LOADERR_NONE And Not EditProjects.LoadError = Projects.LOADERR_FILEVER_OLD Then
                             ' Closes the wait dialog before the message box is shown.
                             WaitDiagClose = True
                             'プロジェクトファイルの読み込みに失敗した場合
                             Select Case EditProjects.LoadError
-                                Case ErrorCode.LoadFromalFormated
+                                Case Projects.LOADERR_SOMETHING
                                     MessageBox.Show("データが不正です。正しいファイルを読み込んでください。", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Case 2
                                     MessageBox.Show("このプロジェクトは、本アプリケーションの上位バージョンで作成されております。" & vbCrLf & _
@@ -67,7 +67,7 @@ Partial Public Class frmMain
                             End Select
                             EditProjects.Dispose()
                             Return OpenProjResult.OpenSuccess
-                        ElseIf EditProjects.LoadError = ErrorCode.DifferVersion Then
+                        ElseIf EditProjects.LoadError = Projects.LOADERR_FILEVER_OLD Then
                             WaitDiagClose = True
                             Dim VerDiff As New frmVerDiffDiag(IO.Path.GetDirectoryName(InputStr))
                             ' OK asks the caller to close the app. Any other answer falls through

@@ -27,7 +27,7 @@ Partial Public Class frmMain
         Me.SelectedMapTool.PutGridGuiderObj = Me.btnPutObjectGrid.Checked
     End Sub
 
-    Private Sub EditObjectMotion_PutObjRequest(ByVal sender As Object, ByVal e As RunEng.PutObjEventArgs) Handles EditObjectMotion.PutObjRequest
+    Private Sub EditObjectMotion_PutObjRequest(ByVal sender As Object, ByVal e As PutObjEventArgs) Handles EditObjectMotion.PutObjRequest
         Dim flgExist As Boolean = False
         Dim i As Integer = 0
 
@@ -293,7 +293,7 @@ Partial Public Class frmMain
     End Sub
 
     'リスト内の選択が変更された
-    Private Sub EditObjects_ChangeSelectedObject(ByVal sender As Object, ByVal e As RunEng.ObjectListEventArgs) Handles EditObjects.ChangeSelectedObject
+    Private Sub EditObjects_ChangeSelectedObject(ByVal sender As Object, ByVal e As ObjectListEventArgs) Handles EditObjects.ChangeSelectedObject
         ' A cleared selection leaves the editors on the previous object.
         If EditObjects.SelectedObject Is Nothing Then Return
         ChangeEditObjects(EditObjects.SelectedObject)
@@ -327,13 +327,13 @@ Partial Public Class frmMain
         DebugTools.SetLogData("オブジェクト読み込み（frmMain）")
     End Sub
     'イベント単位でオブジェクトを変更する（イベントからのコール）
-    Private Sub EditObjectEvent_ObjectChangeRequest(ByVal sender As Object, ByVal e As RunEng.ObjectChangeRequestEventArgs) Handles EditObjectEvent.ObjectChangeRequest
+    Private Sub EditObjectEvent_ObjectChangeRequest(ByVal sender As Object, ByVal e As ObjectChangeRequestEventArgs) Handles EditObjectEvent.ObjectChangeRequest
         EditObjects.SelectedObject = e.SetObject
         ' The list selection is set first, then the editors load the same object.
         ChangeEditObjects(e.SetObject)
     End Sub
     'オブジェクト名変更イベント発生
-    Private Sub EditObjectInformation_Update(ByVal sender As Object, ByVal e As RunEng.EditObjInfoEventArgs) Handles EditObjectInformation.ObjectNameUpdate
+    Private Sub EditObjectInformation_Update(ByVal sender As Object, ByVal e As EditObjInfoEventArgs) Handles EditObjectInformation.ObjectNameUpdate
         EditObjects.UpdateObjectList(e.EditObject)
         ' A renamed object is shown under its new name both in the object list and in the
         ' placement list.
@@ -481,19 +481,19 @@ Partial Public Class frmMain
 
 #Region "Mapチップの選択動作"
     'メインチップを選択したとき
-    Private Sub SelectChip_SelectedMainChip(ByVal sender As RectPict.SelectChipUI, ByVal e As System.EventArgs) Handles SelectChip.SelectedMainChip
+    Private Sub SelectChip_SelectedMainChip(ByVal sender As SelectChipUI, ByVal e As System.EventArgs) Handles SelectChip.SelectedMainChip
         SelectedMapTool.MainPutChip = SelectChip.MainSelectedChip
         piccMainChip.ReferenceLayer = SelectedMapTool.EditInterface.EditLayer
         piccMainChip.ShowChipInformation = SelectChip.MainSelectedChip
     End Sub
     '複合フラグチップを選択したとき
-    Private Sub SelectChip_SelectedSubChip(ByVal sender As RectPict.SelectChipUI, ByVal e As System.EventArgs) Handles SelectChip.SelectedSubChip
+    Private Sub SelectChip_SelectedSubChip(ByVal sender As SelectChipUI, ByVal e As System.EventArgs) Handles SelectChip.SelectedSubChip
         SelectedMapTool.SubPutChip = SelectChip.SubSelectedChip
         piccSubChip.ReferenceLayer = SelectedMapTool.EditInterface.EditLayer
         piccSubChip.ShowChipInformation = SelectChip.SubSelectedChip
     End Sub
     'オブジェクトの設置ツール用のオブジェクトを選択したとき
-    Private Sub PutObjects_ChangeSelectedObject(ByVal sender As Object, ByVal e As RunEng.ObjectListEventArgs) Handles PutObjects.ChangeSelectedObject
+    Private Sub PutObjects_ChangeSelectedObject(ByVal sender As Object, ByVal e As ObjectListEventArgs) Handles PutObjects.ChangeSelectedObject
         SelectedMapTool.PutObject = PutObjects.SelectedObject
     End Sub
 #End Region
@@ -510,7 +510,7 @@ Partial Public Class frmMain
         End If
     End Sub
     'カーソルがマップ上を移動したとき
-    Private Sub SelectedMapTool_MapCursorMove(ByVal sender As Object, ByVal e As RunEng.MapCursorEventArgs) Handles SelectedMapTool.MapCursorMove
+    Private Sub SelectedMapTool_MapCursorMove(ByVal sender As Object, ByVal e As MapCursorEventArgs) Handles SelectedMapTool.MapCursorMove
         lblPosition.Text = e.ToString
     End Sub
     '編集モードが変化したとき
@@ -628,7 +628,7 @@ Partial Public Class frmMain
         EditInformation.Save()
     End Sub
     'マップリストフォームでマップを削除しようとしたとき
-    Private Sub DeleteMapButtonClick(ByVal sender As Object, ByVal e As RunEng.DeleteMapEventArgs) Handles frmStageMaps.DeleteMapButtonClick
+    Private Sub DeleteMapButtonClick(ByVal sender As Object, ByVal e As DeleteMapEventArgs) Handles frmStageMaps.DeleteMapButtonClick
         'MapButtonがクリックされているかを確認
         If (e.SelectedNode Is Nothing) Then Return
 
@@ -741,14 +741,14 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub findDiag_JumpCommonBaseRequest(ByVal sender As Object, ByVal e As RunEng.SearchDataItemResultInfoItem) Handles findDiag.JumpCommonBaseRequest
+    Private Sub findDiag_JumpCommonBaseRequest(ByVal sender As Object, ByVal e As SearchDataItemResultInfoItem) Handles findDiag.JumpCommonBaseRequest
         EditStageDataBase.treDataBaseView.FindDataItem(e.DataItem)
 
         tbcEditField.SelectedTab = tbpResource
         tbcEditResource.SelectedTab = tbpCommonDB
     End Sub
 
-    Private Sub findDiag_JumpObjectEventBaseRequest(ByVal sender As Object, ByVal e As RunEng.SearchDataItemResultInfoItem) Handles findDiag.JumpObjectEventBaseRequest
+    Private Sub findDiag_JumpObjectEventBaseRequest(ByVal sender As Object, ByVal e As SearchDataItemResultInfoItem) Handles findDiag.JumpObjectEventBaseRequest
         EditObjects.SelectedObject = e.ReferenceObject
         EditObjectEvent.JumpEvent(e.ReferenceEvent.ID, e.ReferenceObject)
 

@@ -147,7 +147,7 @@ Partial Class frmMapProperty
         '
         'MapGroupUI
         '
-        Me.MapGroupUI.DataManager = Nothing
+        Me.MapGroupUI.EditMapGroup = Nothing
         Me.MapGroupUI.Location = New System.Drawing.Point(56, 24)
         Me.MapGroupUI.Name = "MapGroupUI"
         Me.MapGroupUI.SelectedGroupItem = Nothing

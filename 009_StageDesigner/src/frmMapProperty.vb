@@ -32,7 +32,7 @@ Public Class frmMapProperty
     Private Sub SetupForm()
         Me.txtEditMapWidth.Text = Me.lEditMap.EditCampusWidth
         Me.txtEditMapHeight.Text = Me.lEditMap.EditCampusHeight
-        MapGroupUI.DataManager = lEditProject.MapGroups
+        MapGroupUI.EditMapGroup = lEditProject.MapGroups
         Me.chkLockCamera.Checked = lEditMap.LockCameraEnable
 
         Me.MapGroupUI.SelectedGroupItem = MapEditInterface.EditProjects.MapGroups.SearchIDItem(Me.lEditMap.GroupId)

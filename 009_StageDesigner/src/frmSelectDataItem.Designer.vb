@@ -308,7 +308,7 @@ Partial Class frmSelectDataItem
         Me.treSelectDataItem.ShowItemEnable = False
         Me.treSelectDataItem.Size = New System.Drawing.Size(384, 208)
         Me.treSelectDataItem.TabIndex = 0
-        Me.treSelectDataItem.TypeFilter = RunEng.StageDatabaseItem.DataType.Unknown
+        Me.treSelectDataItem.TypeFilter = RunEng.StageDatabaseItem.DataType.None
         Me.treSelectDataItem.TypeNameFilter = Nothing
         Me.treSelectDataItem.ViewMode = StageDesigner.StageDataBaseView.ShowType.Both
         '

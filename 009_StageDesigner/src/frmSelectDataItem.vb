@@ -201,7 +201,7 @@ Public Class frmSelectDataItem
 
         treSelectDataItem.ShowItemEnable = True
         ' Matches the shared database entry selected at index 0.
-        Me.lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonData
+        Me.lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
         refBase = Me.lEditProject.StageDatas
 
         SetShortcutKey()
@@ -234,7 +234,7 @@ Public Class frmSelectDataItem
         grpSelectDataItem.Enabled = rdoUseDataBase.Enabled
         refBase = Me.lEditProject.StageDatas
         treSelectDataItem.Enabled = True
-        Me.lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonData
+        Me.lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
         treSelectDataItem.EditDataBase = refBase
 
     End Sub
@@ -246,14 +246,14 @@ Public Class frmSelectDataItem
         ' changing one changes both.
         Select Case CStr(cmbUseDataBase.SelectedItem)
             Case MSG_COMMONDATA
-                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonData
+                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
                 refBase = Me.lEditProject.StageDatas
             Case MSG_LOCALDATA
-                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.LocalData
+                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase
                 refBase = Me.lEditEventList.Datas
             Case MSG_PUTOBJ_MYDATA
                 Dim EnableObjData As Boolean = False
-                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.PutObjlocalData
+                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe
                 ' An explicitly passed object database takes priority. Otherwise the edited
                 ' object's own database is used only when an object is set, ObjBaseForce is False
                 ' and ObjectDatabaseEnable is True. Every other case falls back to
@@ -273,10 +273,10 @@ Public Class frmSelectDataItem
                     refBase = Projects.ObjectItemDatabase
                 End If
             Case MSG_PUTOBJ_HITOBJ
-                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.HitObjData
+                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromHitObj
                 refBase = Projects.ObjectItemDatabase
             Case MSG_PUTOBJ_FROMDB
-                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjDBFromObjParam
+                lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromDataBase
                 refBase = Projects.ObjectItemDatabase
                 AvilButtonEnable = False
         End Select
@@ -349,7 +349,7 @@ Public Class frmSelectDataItem
 
     Private Sub rdoNotUseDatabase_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoNotUseDatabase.CheckedChanged
         grpSelectDataItem.Enabled = Not rdoNotUseDatabase.Checked
-        lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.NoSet
+        lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.None
 
     End Sub
 
@@ -370,7 +370,7 @@ Public Class frmSelectDataItem
         If txtDataIndex.Enabled Then
             ' The nested dialog is limited to value items and cannot choose an array index itself.
             Using lSelect As New frmSelectDataItem(lEditProject, lEditEventList, lEditObject, Nothing, False)
-                lSelect.SetFilter(StageDatabaseItem.DataType.Value, EventParameter.EditEventItem.FILTER_VALUE)
+                lSelect.SetFilter(StageDatabaseItem.DataType.None, EventParameter.EditEventItem.FILTER_VALUE)
                 lSelect.IndexSelectEnable = False
                 If lSelect.ShowDialog() = Windows.Forms.DialogResult.OK And lSelect.DataItemUsing Then
                     'データアイテムが選択されている場合はインデックスを設定する

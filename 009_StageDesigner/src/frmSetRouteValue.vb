@@ -36,9 +36,9 @@ Public Class frmSetRouteValue
             ' MovementFinished. With no selection (-1), EndMode is left unchanged.
             Select Case cmbMoveEnd.SelectedIndex
                 Case 0
-                    lEditRoute.EndMode = RouteStack.EndModeType.TargetColided
+                    lEditRoute.EndMode = RouteStack.EndModeType.Hit
                 Case 1
-                    lEditRoute.EndMode = RouteStack.EndModeType.MovementFinished
+                    lEditRoute.EndMode = RouteStack.EndModeType.None
             End Select
         End If
         Me.Close()

@@ -328,7 +328,7 @@ Public Class lstPutObjs
     Private Sub SetMapEditSelPutObj()
         ' マップデータ編集インターフェースが有効な場合は、起動中オブジェクトそのものも同時に設定する
         If Me.lLinkIMapEdit AndAlso Me.lSelectedPutObject IsNot Nothing AndAlso Me.IMapEdit IsNot Nothing Then
-            Me.IMapEdit(0) = lSelectedPutObject
+            Me.IMapEdit.EditPutObject(0) = lSelectedPutObject
         End If
     End Sub
 

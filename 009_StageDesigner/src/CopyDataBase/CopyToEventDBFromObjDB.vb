@@ -94,7 +94,7 @@ Public Class CopyToEventDBFromObjDB
             If Litem.Parameter.lEditListItem Is Nothing = False Then
                 For Lp As Integer = 0 To Litem.Parameter.lEditListItem.Count - 1
                     Dim LParamItem As EventParameter.EditEventItem = Litem.Parameter.lEditListItem(Lp)
-                    If LParamItem.EditMode = EventParameter.EditEventItem.ParamEditMode.ParamEditMode_String Then
+                    If LParamItem.EditMode = EventParameter.EditEventItem.ParamEditMode.Text Then
                         Dim LCmdStr As String = CType(LParamItem.setValue, String)
                         Dim lparam As New Param_Dummy()
                         With lparam
@@ -123,9 +123,9 @@ Public Class CopyToEventDBFromObjDB
     ''' itself.
     ''' </summary>
     Private Sub CopyObjDataItemFromEventParam(ByVal param As StageEventParam_DataBase)
-        If param.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectDataBase Then
+        If param.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
             param.ReferenceBase = sourceObj.ObjectDataBase
-            If param.ReferenceItemIs = StageEventParam_DataBase.RefItemIs.DataItem_A Then
+            If param.ReferenceItemIs = StageEventParam_DataBase.RefItemIs.DataItem Then
                 If param.ReferenceDataItem Is Nothing = False Then
                     If Me.CheckCopiedItem(param.ReferenceDataItem) = True Then
                         ' The clone goes into destDatas itself, not into a sub-group matching the
@@ -136,7 +136,7 @@ Public Class CopyToEventDBFromObjDB
                         End If
                     End If
                 End If
-            ElseIf param.ReferenceItemIs = StageEventParam_DataBase.RefItemIs.Child Then
+            ElseIf param.ReferenceItemIs = StageEventParam_DataBase.RefItemIs.DataBase Then
                 If param.ReferenceItemBase Is Nothing = False Then
                     If Me.CheckCopiedBase(param.ReferenceItemBase) = True Then
                         ' MakeChildBase creates an emptied clone of the group and records it.
@@ -226,7 +226,7 @@ Public Class CopyToEventDBFromObjDB
                     Dim LParam As RunEng.EventParameter = Litem.Parameter
                     If TypeOf LParam Is RunEng.StageEvent_IntDataBaseProgramCalc.Param_ProgramCalc = True Then
                         Dim cParam As RunEng.StageEvent_IntDataBaseProgramCalc.Param_ProgramCalc = LParam
-                        cParam.MakeEditDataItemList(New EventParameter.EditEventItem.ParamDataBaseSelect() {EventParameter.EditEventItem.ParamDataBaseSelect.ObjectDataBase})
+                        cParam.MakeEditDataItemList(New EventParameter.EditEventItem.ParamDataBaseSelect() {EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe})
                         For Each lEditItem As EventParameter.EditEventItem In cParam.lEditListItem
                             If TypeOf lEditItem.setValue Is RunEng.StageEventParam_DataBase = True Then
                                 Me.CopyObjDataItemFromEventParam(CType(lEditItem.setValue, RunEng.StageEventParam_DataBase))
@@ -253,9 +253,9 @@ Public Class CopyToEventDBFromObjDB
                     Dim LParamItem As EventParameter.EditEventItem = Litem.Parameter.lEditListItem(Lp)
                     If TypeOf LParamItem.setValue Is StageEventParam_WhoObject = True Then
                         Dim sParam As StageEventParam_WhoObject = LParamItem.setValue
-                        If sParam.SelectObj = StageEventParam_WhoObject.SelectedObj.DataBaseValueItem Then
+                        If sParam.SelectObj = StageEventParam_WhoObject.SelectedObj.FromDataBase Then
                             Dim setParam As StageEventParam_DataBase = sParam.ReferenceBaseParam
-                            If setParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectDataBase Then
+                            If setParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
                                 ' Same retargeting as in CopyObjDataItemFromEventParam; the
                                 ' parameter is changed in place.
                                 setParam.ReferenceBase = sourceObj.ObjectDataBase

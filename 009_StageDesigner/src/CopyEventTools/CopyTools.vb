@@ -139,7 +139,7 @@ Namespace CopyEventTools
                         Dim param As EventParameter.EditEventItem = destItem.Parameter.lEditListItem(j)
 
                         Select Case param.EditMode
-                            Case EventParameter.EditEventItem.ParamEditMode.TextString
+                            Case EventParameter.EditEventItem.ParamEditMode.Text
                                 Dim before As String = param.setValue
                                 Dim dmLine As New Param_Dummy()
                                 With dmLine
@@ -181,8 +181,8 @@ Namespace CopyEventTools
             If dataItemParam Is Nothing Then
                 Exit Sub
             Else
-                If dataItemParam.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase Or
-                    (dataItemParam.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase And IsObjDataItemCopied) Then
+                If dataItemParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Or
+                    (dataItemParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe And IsObjDataItemCopied) Then
                     '必要な値をパラメータに移送
                     setDataBase(dataItemParam)
                     '元イベントのデータベースのアイテムをコピーして複製先のイベントデータベースに移送
@@ -238,13 +238,13 @@ Namespace CopyEventTools
                         If TypeOf param.setValue Is StageEventParam_WhoObject Then
                             Dim RefObj As StageEventParam_WhoObject = param.setValue
                             '初期化
-                            If RefObj.SelectObj = StageEventParam_WhoObject.SelectedObj.ThisEventObject Then
+                            If RefObj.SelectObj = StageEventParam_WhoObject.SelectedObj.FromDataBase Then
                                 Dim dataBase As StageEventParam_DataBase = RefObj.ReferenceBaseParam
 
 
                                 'データベースから取り出す場合
-                                If dataBase.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase Or
-                                    (dataBase.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase And IsObjDataItemCopied) Then
+                                If dataBase.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Or
+                                    (dataBase.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe And IsObjDataItemCopied) Then
                                     '必要な値をパラメータに移送
                                     setDataBase(dataBase)
                                     If dataBase.ReferenceDataItem IsNot Nothing Then
@@ -290,8 +290,8 @@ Namespace CopyEventTools
                         If raiseEvent_Par.StringTag = "[putobj-db]" Then
                             '必要に応じてコピーしたデータアイテムをオブジェクトデータベース内に複製。
                             'データベースを読み込み元から先に変更することでこの後の排気で複製先のアイテムが見つかる
-                            If raiseEvent_Par.lRefDataItem.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase Or
-                                (raiseEvent_Par.lRefDataItem.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase And IsObjDataItemCopied) Then
+                            If raiseEvent_Par.lRefDataItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Or
+                                (raiseEvent_Par.lRefDataItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe And IsObjDataItemCopied) Then
                                 CopyAndReplaceItem(raiseEvent_Par.lRefDataItem)
                             End If
                         End If
@@ -317,8 +317,8 @@ Namespace CopyEventTools
                             Dim ifConditions As IParam_If_ReferenceDataBase = param.setValue
                             '判断根拠データベースをコピー
                             Dim SrcDataBase As StageEventParam_DataBase = ifConditions.ReferenceDataParam
-                            If SrcDataBase.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase Or
-                                    (SrcDataBase.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase And IsObjDataItemCopied) Then
+                            If SrcDataBase.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Or
+                                    (SrcDataBase.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe And IsObjDataItemCopied) Then
                                 CopyAndReplaceItem(SrcDataBase)
                             End If
                         End If
@@ -337,9 +337,9 @@ Namespace CopyEventTools
             CopyDataItemTool.CopyDataItem(destInfo.ReferenceDataItem, sourceEvent.Datas, destEvent.Datas, CopyChildInfo, CopyDataItemInfo, addName)
 
             Dim setEventDatabase As Boolean = False
-            If destInfo.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase Then
+            If destInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
                 '一度イベントのデータベースに設定し直す
-                destInfo.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase
+                destInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase
                 setEventDatabase = True
             End If
 
@@ -350,7 +350,7 @@ Namespace CopyEventTools
                 ' With no copy recorded, the object-database setting is restored and the reference
                 ' cleared rather than left pointing at the source item.
                 If setEventDatabase = True Then
-                    destInfo.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase '元に戻す
+                    destInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe '元に戻す
                     destInfo.Reset()
                 End If
             End If
@@ -365,9 +365,9 @@ Namespace CopyEventTools
             setDataBase(destInfo)
             CopyDataItemTool.CopyChildBase(destInfo.ReferenceItemBase, sourceEvent.Datas, destEvent.Datas, CopyChildInfo, addName)
             Dim setEventDatabase As Boolean = False
-            If destInfo.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase Then
+            If destInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
                 '一度イベントのデータベースに設定し直す
-                destInfo.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase
+                destInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase
                 setEventDatabase = True
             End If
 
@@ -376,7 +376,7 @@ Namespace CopyEventTools
                 destInfo.SetDataItem(dtInfo.newChildBase, destEvent.Datas) '新しいアイテムをセットする。
             Else
                 If setEventDatabase = True Then
-                    destInfo.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase '元に戻す
+                    destInfo.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe '元に戻す
                     destInfo.Reset()
                 End If
             End If
@@ -420,16 +420,16 @@ Namespace CopyEventTools
                         If TypeOf param.setValue Is StageEventParam_DataBase Then
                             Dim DestDataBase As StageEventParam_DataBase = param.setValue
                             '参照するデータアイテムを使用するか否か
-                            If DestDataBase.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase Or
-                                (DestDataBase.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase And IsObjDataItemCopied) Then
+                            If DestDataBase.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Or
+                                (DestDataBase.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe And IsObjDataItemCopied) Then
 
 
                                 ' Item references and child-database references are copied by
                                 ' different routines.
                                 Select Case DestDataBase.ReferenceItemIs
-                                    Case StageEventParam_DataBase.RefItemIs.RefDataItem
+                                    Case StageEventParam_DataBase.RefItemIs.DataItem
                                         CopyAndReplaceItem(DestDataBase)
-                                    Case StageEventParam_DataBase.RefItemIs.RefChildBase
+                                    Case StageEventParam_DataBase.RefItemIs.DataBase
                                         CopyAndReplaceBase(DestDataBase)
                                 End Select
                             End If
@@ -478,10 +478,10 @@ Namespace CopyEventTools
         Private Function setDataBase(param As StageEventParam_DataBase) As Boolean
             ' Cleared first so a stale reference cannot survive when the base below is not set.
             param.ResetReferenceDataItem()
-            If param.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseEventDataBase Then
+            If param.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase Then
                 'イベントデータベースから参照
                 param.ReferenceBase = sourceEvent.Datas
-            ElseIf param.UseDataBase = StageEventParam_DataBase.ParamDataBaseSelect.UseObjectDataBase Then
+            ElseIf param.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe Then
                 'オブジェクトデータベースから参照
                 If sourceObject IsNot Nothing Then
                     ' If the source object or its database is Nothing, ReferenceBase stays as it
