@@ -35,10 +35,6 @@ Partial Public Class BezierRouteGuider
     Private InitialVelocity As Double = 1
 
     ''' <summary>
-    ''' 終点の座標
-    ''' </summary>
-    Private lEndPositionVector As Vector
-    ''' <summary>
     ''' 制御点の座標
     ''' </summary>
     Private lCtrlVector As Vector

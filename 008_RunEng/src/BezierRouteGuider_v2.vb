@@ -30,6 +30,27 @@ Public Class BezierRouteGuider_v2
     Private Lines As DxLib.DxVector.CHIP()
     Private chpCtrlPoint As DxLib.DxVector.CHIP
     Private chpEndPoint As DxLib.DxVector.CHIP
+
+    Private Const ROUTE_NAME As String = "曲線移動(目標速度指定)"
+    Private Const ROUTE_ID As Integer = 7
+    ''' <summary>保存文字列で、分割要素の情報が続くことを示す行</summary>
+    Private Const PARTINFO_START As String = "[pstart]"
+
+    ''' <summary>実行開始時の移動物体の座標。曲線上の点はここからの相対座標です</summary>
+    Private ak As Vector
+    ''' <summary>実行中の分割要素の番号</summary>
+    Private lRunPartNow As Integer
+    ''' <summary>これまでに進んだ曲線上の長さ</summary>
+    Private lLineLenNow As Double
+    ''' <summary>曲線全体の長さ</summary>
+    Private LineLen As Double
+
+    ''' <summary>
+    ''' ルート一覧に登録するための既定のルート(CreateMe と同じ、目標速度1、終点(0,0)、絶対座標)
+    ''' </summary>
+    Public Sub New()
+        Me.New(1.0, 0, 0, Nothing, PositionUnitMode.Absolute)
+    End Sub
     Public Overrides Sub ChangeEditMode(setEditMode As Boolean)
         MyBase.ChangeEditMode(setEditMode)
         If setEditMode Then

@@ -16,6 +16,19 @@ Public Class ChildList
         ParentDatabase = setParentBase
     End Sub
 
+    ''' <summary>
+    ''' 子データベースを並び順(0～Count-1)で返します。呼び出し側は位置で子を辿るため、
+    ''' IDでの探索は SearchIDItem を使います。
+    ''' </summary>
+    Default Public Shadows Property Item(ByVal Index As Integer) As StageDatabase
+        Get
+            Return MyBase.Item(Index)
+        End Get
+        Set(ByVal value As StageDatabase)
+            MyBase.Item(Index) = value
+        End Set
+    End Property
+
     Public Overrides Sub AddItem(ByVal e As AddItemEventArgs)
 
         ' While flgLoading is True the new entry keeps its own parent and ID, so entries read

@@ -177,6 +177,12 @@ Public Class CircleRouteGuider : Inherits RouteStack : Implements IRouteStackInv
     Dim flgFirstInvoke As Boolean = False
     Dim flgInitializeRender As Boolean = True
 
+    Private Const ROUTE_NAME As String = "円移動"
+    ''' <summary>初期位相[rad]</summary>
+    Private lInitialAngle As Double
+    ''' <summary>1フレームに進む位相[rad/frame]</summary>
+    Private lStepAngle As Double
+
     ''' <summary>x座標係数ベクトル</summary>
     Dim XCoefficientVec As New Vector(100, 0)
     ''' <summary>y座標係数ベクトル</summary>
@@ -214,6 +220,13 @@ Public Class CircleRouteGuider : Inherits RouteStack : Implements IRouteStackInv
         lEditListItem.Add(New MoveParam("初期位相", 180.0F / Math.PI * setAngle, MoveParam.MoveItemEditMode.Dbl))
 
         AbsoluteProhibit = True
+    End Sub
+
+    ''' <summary>
+    ''' ルート一覧に登録するための既定のルート(CreateMe と同じ、半径100の円)
+    ''' </summary>
+    Public Sub New()
+        Me.New(100, 100, 0.0F, Nothing, RouteStack.PositionUnitMode.Relativity)
     End Sub
 
     ''' <summary>

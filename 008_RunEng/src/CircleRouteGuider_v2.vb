@@ -205,6 +205,14 @@ Public Class CircleRouteGuider_v2 : Inherits RouteStack : Implements IRouteStack
 
     Dim flgFirstInvoke As Boolean = False
     Dim lAccelelation As Double = 0
+
+    Private Const ROUTE_NAME As String = "円移動(目標位相指定)"
+    ''' <summary>初期位相[rad]</summary>
+    Private lInitialAngle As Double
+    ''' <summary>目標位相[rad]。ここを過ぎるとルートが終了します</summary>
+    Private lTargetAngle As Double
+    ''' <summary>初期角速度[rad/frame]</summary>
+    Private lInitialVelocity As Double
     ''' <summary>
     ''' These limits are in radians per frame: 1 shows as about 57.3 degrees and 0.00001 as about
     ''' 0.000573.
@@ -251,6 +259,13 @@ Public Class CircleRouteGuider_v2 : Inherits RouteStack : Implements IRouteStack
         AbsoluteProhibit = True
         ' Makes lEndPositionVector exist before any save, load or Invoke.
         SetEndPosition()
+    End Sub
+
+    ''' <summary>
+    ''' ルート一覧に登録するための既定のルート(CreateMe と同じ、半径100の円を0度から360度まで)
+    ''' </summary>
+    Public Sub New()
+        Me.New(100, 100, 0.0F, 1.0F, 360.0F, Nothing, RouteStack.PositionUnitMode.Relativity)
     End Sub
 
     Protected Overrides Function ChangeEditValue(Index As Integer) As AcceptInfo

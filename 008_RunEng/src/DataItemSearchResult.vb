@@ -52,11 +52,11 @@ Public Class DataItemParents
     End Sub
 
     ''' <summary>
-    ''' DirectCast throws InvalidCastException if bClone returns anything other than a
+    ''' DirectCast throws InvalidCastException if CloneMy returns anything other than a
     ''' DataItemParents.
     ''' </summary>
     Public Overloads Function Clone() As DataItemParents
-        Return DirectCast(bClone(), DataItemParents)
+        Return DirectCast(CloneMy(), DataItemParents)
     End Function
 
     ''' <summary>

@@ -55,7 +55,7 @@ Public Class DxDrawSet
     ''' </summary>
     Public Function Init_DDraw(ByVal hWnd As Integer, ByVal width As Integer, ByVal height As Integer) As Boolean
         If lDxObj IsNot Nothing Then
-            PictureResource.CleanupTextureFromDxDrawSet(lDxObj)
+            PictureResourceList.CleanupTextureFromDxDrawSet(lDxObj)
             lDxObj.Dispose()
         End If
         lDxObj = New DxLib.DxTest(New IntPtr(hWnd))
@@ -157,7 +157,7 @@ Public Class DxDrawSet
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If lDxObj IsNot Nothing Then
-            PictureResource.CleanupTextureFromDxDrawSet(lDxObj)
+            PictureResourceList.CleanupTextureFromDxDrawSet(lDxObj)
             lDxObj.Dispose()
             lDxObj = Nothing
         End If

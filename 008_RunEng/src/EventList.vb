@@ -566,7 +566,7 @@ Public Class EventList
 
 #Region "ユーティリティ"
         Public Function DeepClone() As EventListItem
-            Dim n As EventListItem = CType(Me.bClone, EventListItem)
+            Dim n As EventListItem = CType(Me.ICloneable_Clone, EventListItem)
             ' The parameter is deep-copied only when it asks for it; otherwise the copy shares it
             ' with the source. For block items the copied setDBVal replaces it, keeping lParam and
             ' setDBVal the same object.

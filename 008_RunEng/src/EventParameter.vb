@@ -520,6 +520,14 @@ Public MustInherit Class EventParameter
             ChangeEditValue(index)
         End Set
     End Property
+    ''' <summary>
+    ''' EditListItem と同じ編集項目を返します。読み取り専用のため ChangeEditValue は呼ばれません。
+    ''' </summary>
+    Public ReadOnly Property Item(ByVal index As Integer) As EditEventItem
+        Get
+            Return lEditListItem.Item(index)
+        End Get
+    End Property
     Public Function AcceptEdit(ByVal index As Integer) As AcceptInfo
         Return ChangeEditValue(index)
     End Function

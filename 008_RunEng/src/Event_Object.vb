@@ -99,7 +99,7 @@ Public Class StageEvent_ObjectMove
         End Get
     End Property
 
-    Public ReadOnly Property [Category](ByVal index As Integer) As Integer
+    Public ReadOnly Property [Category](ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Any index other than 0 or 1 falls through and returns 0. CategoryLength must stay
             ' equal to the number of cases here.
@@ -421,7 +421,7 @@ Public Class StageEvent_ObjectPosition
         End Get
     End Property
 
-    Public ReadOnly Property [Category](ByVal index As Integer) As Integer
+    Public ReadOnly Property [Category](ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0 : Return EventEngine.CAT_OBJECT
@@ -742,7 +742,7 @@ Public Class StageEvent_ObjectPositionFromConnectPoint
         End Get
     End Property
 
-    Public ReadOnly Property [Category](ByVal index As Integer) As Integer
+    Public ReadOnly Property [Category](ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0 : Return EventEngine.CAT_OBJECT

@@ -193,6 +193,38 @@ Partial Public Class HitLine
     End Property
 
 
+    ''' <summary>
+    ''' 端点から直線の係数を求め直します。y = ax + b の傾き a と切片 b、それを移項した
+    ''' ax - y + b = 0 の U(=a), V(=-1), W(=b)、および直線を囲む矩形 LineRect を設定します。
+    ''' 法線 (U, V) は常に画面の上向きになります。
+    ''' 垂直な直線(始点と終点のXが同じ)は傾きが無限大となるため flgAinfinite を立て、
+    ''' x - 始点X = 0 として U=1, V=0, W=-始点X を設定します。
+    ''' LineRect は端点の外接矩形を端点マークの大きさ(MARKSIZE_LEN)だけ広げたもので、
+    ''' 水平な直線でも高さを持ちます。
+    ''' </summary>
+    Private Sub GenerateFunctionParam()
+        Dim dx As Integer = lEndPosX - lStartPosX
+        Dim dy As Integer = lEndPosY - lStartPosY
+        If dx = 0 Then
+            flgAinfinite = True
+            lparamA = Double.PositiveInfinity
+            lparamB = 0
+            lparamU = 1
+            lparamV = 0
+            lparamW = -lStartPosX
+        Else
+            flgAinfinite = False
+            lparamA = dy / dx
+            lparamB = lStartPosY - lparamA * lStartPosX
+            lparamU = lparamA
+            lparamV = -1
+            lparamW = lparamB
+        End If
+        lRectLine = Rectangle.FromLTRB(Math.Min(lStartPosX, lEndPosX), Math.Min(lStartPosY, lEndPosY), _
+                                       Math.Max(lStartPosX, lEndPosX), Math.Max(lStartPosY, lEndPosY))
+        lRectLine.Inflate(MARKSIZE_LEN, MARKSIZE_LEN)
+    End Sub
+
     Public Sub SetEndPointPosition(ByVal endX As Integer, ByVal endY As Integer)
         ' Fields are set directly so the equation is recomputed once for both coordinates rather
         ' than once per setter.

@@ -70,6 +70,11 @@ Public Interface IStageEvent
     Function DeepClone() As IStageEvent
     ReadOnly Property EventType() As EventTypeInfo
 
+    ''' <summary>
+    ''' 指定階層のカテゴリ番号(EventEngine.CAT_*)。0が大分類で、CategoryLength 未満の階層を持ちます。
+    ''' エディタのコマンド一覧はこの番号で分類されます。
+    ''' </summary>
+    ReadOnly Property Category(ByVal index As Integer) As Integer
     ReadOnly Property CategoryLength() As Integer
 
     ReadOnly Property ShowListString(ByVal setParam As EventParameter) As String
@@ -241,6 +246,7 @@ Public Interface IParamIf_ObjInfo
 End Interface
 
 Public Interface IDataValue
+    Inherits IjCloneBaseIdItem
 
     ReadOnly Property DataTypeIs() As StageDatabaseItem.DataType
 

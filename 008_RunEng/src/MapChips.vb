@@ -117,7 +117,7 @@ Partial Public Class MapChips
     ''' objects with this instance.
     ''' </summary>
     Public Shadows Function Clone() As MapChips
-        Clone = Me.bClone()
+        Clone = Me.ICloneable_Clone()
         With Clone
             .lThroughInfo = Me.lThroughInfo.Clone
             .lMoveValInfo = Me.lMoveValInfo.Clone

@@ -103,10 +103,10 @@ Public Class MapEditTools
         Dim Src As Rectangle
         ' A cell set to 0 gets an empty CHIP, which throws away any marker built earlier for that
         ' cell.
-        If sourceMap.MapData(pX, pY) = 0 Then
+        If sourceMap.ThroughInformation(pX, pY) = 0 Then
             '透過マーカーの破棄
             chpThroughMarker(pX, pY) = New DxLib.DxVector.CHIP
-        ElseIf sourceMap.MapData(pX, pY) = 1 Then
+        ElseIf sourceMap.ThroughInformation(pX, pY) = 1 Then
             Src.X = MapEditDefine.POS_TH_NOT_MARKER_X_PX
             Src.Y = MapEditDefine.POS_TH_NOT_MARKER_Y_PX
             Src.Width = MapEditDefine.SIZE_TH_NOT_MARKER_X_PX
@@ -116,16 +116,16 @@ Public Class MapEditTools
             ' which is 32 to 64 for this marker.
             lShowDevice.DxObj.AddVertex(chpThroughMarker(pX, pY), pX * sourceMap.EditWidth, pY * sourceMap.EditHeight, _
                                         sourceMap.EditWidth, sourceMap.EditHeight, _
-                                        texMarkerTexture.ltexPicture(lShowDevice.DxObj), _
+                                        texMarkerTexture(lShowDevice.DxObj).ltexPicture, _
                                         Src.Left, Src.Right, Src.Top, Src.Bottom, 128)
-        ElseIf sourceMap.MapData(pX, pY) = 2 Then
+        ElseIf sourceMap.ThroughInformation(pX, pY) = 2 Then
             Src.X = MapEditDefine.POS_TH_LINE_MARKER_X_PX
             Src.Y = MapEditDefine.POS_TH_LINE_MARKER_Y_PX
             Src.Width = MapEditDefine.SIZE_TH_LINE_MARKER_X_PX
             Src.Height = MapEditDefine.SIZE_TH_LINE_MARKER_Y_PX
             lShowDevice.DxObj.AddVertex(chpThroughMarker(pX, pY), pX * sourceMap.EditWidth, pY * sourceMap.EditHeight, _
                                         sourceMap.EditWidth, sourceMap.EditHeight, _
-                                        texMarkerTexture.ltexPicture(lShowDevice.DxObj), _
+                                        texMarkerTexture(lShowDevice.DxObj).ltexPicture, _
                                         Src.Left, Src.Right, Src.Top, Src.Bottom, 128)
         End If
         ' This is set even when the cell value is 0 or has no marker.
@@ -153,7 +153,7 @@ Public Class MapEditTools
         For i As Integer = MinEditCampusX To MaxEditCampusX
             For j As Integer = MinEditCampusY To MaxEditCampusY
                 ' Only values 1 and 2 have a marker built in MakeThroughMarker.
-                If sourceMap.MapData(i, j) = 1 Or sourceMap.MapData(i, j) = 2 Then
+                If sourceMap.ThroughInformation(i, j) = 1 Or sourceMap.ThroughInformation(i, j) = 2 Then
                     '透過マーカーの描画
                     lShowDevice.DxObj.RenderPolygone(chpThroughMarker(i, j))
                 End If

@@ -3202,6 +3202,15 @@ Partial Public Class MapPutObject
             UpdatePosInfo()
         End Sub
 
+        ''' <summary>
+        ''' 自分と相手の配置オブジェクトの現在座標を myObjPos と pairObjPos に記録します。
+        ''' 次の UpdateRect は、ここからの移動量だけ矩形をずらします。
+        ''' </summary>
+        Sub UpdatePosInfo()
+            myObjPos = New Point(putObj.X, putObj.Y)
+            pairObjPos = New Point(pairObj.X, pairObj.Y)
+        End Sub
+
         Public ReadOnly Property MyObjRectX As Double
             Get
                 Return myObjRect.X + putObj.PositionVector.X1

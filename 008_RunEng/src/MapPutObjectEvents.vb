@@ -424,7 +424,7 @@ Public Class StageEvent_ObjectInheritsVer2_1
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 1
         End Get
@@ -624,7 +624,7 @@ Public Class StageEvent_ObjectKeyEnableChange
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 1
         End Get
@@ -786,7 +786,7 @@ Public Class StageEvent_ObjectKill
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 1
         End Get

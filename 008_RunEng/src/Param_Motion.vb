@@ -45,7 +45,7 @@ Public Class Param_Motion
             lMotionID = CInt(strb(0))
         ElseIf strb.Length > 1 Then
             lMotionID = CInt(strb(0))
-            Dim strb2() As String = strb(1).Split(vbCrLf, vbCr, vbLf)
+            Dim strb2() As String = strb(1).Split(New String() {vbCrLf, vbCr, vbLf}, StringSplitOptions.None)
             lStringTag = strb2(0)
         End If
 

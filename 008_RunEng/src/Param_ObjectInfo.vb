@@ -49,7 +49,7 @@ Public Class Param_ObjectInfo
             lObjectID = CInt(strb(0))
         ElseIf strb.Length > 1 Then
             lObjectID = CInt(strb(0))
-            Dim strb2() As String = strb(1).Split(vbCrLf, vbCr, vbLf)
+            Dim strb2() As String = strb(1).Split(New String() {vbCrLf, vbCr, vbLf}, StringSplitOptions.None)
             lStringTag = strb2(0)
         End If
 

@@ -210,7 +210,7 @@ Public Class PictureResource
             Dim lByteMax As Integer = lLoadBmp.Height * i1
             Dim ImgArray(lByteMax - 1) As Byte
             System.Runtime.InteropServices.Marshal.Copy(lData.Scan0, ImgArray, 0, ImgArray.Length)
-            setTexture.lDevice.CreateTextureFromImg(setTexture.ltexPicture, ImgArray, 0, 0, 0)
+            setTexture.lDevice.CreateTextureFromImg(setTexture.ltexPicture, ImgArray, lLoadBmp.Width, lLoadBmp.Height, 0)
             lLoadBmp.UnlockBits(lData)
             lLoadBmp.Dispose()
         End If

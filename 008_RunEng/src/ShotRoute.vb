@@ -60,6 +60,30 @@ Public Class ShotRouteGuider
         Return retObj
     End Function
 
+    Private Const ROUTE_NAME As String = "投射移動"
+    ''' <summary>軌道の予測で計算する最大の点の数</summary>
+    Private Const MAX_ORBITOBJ As Integer = 300
+
+    ''' <summary>最大速度</summary>
+    Private MaxVelocity As Double
+    ''' <summary>加速度</summary>
+    Private Accelelation As Double
+    ''' <summary>初速</summary>
+    Private InitialVelocity As Double
+    ''' <summary>投射する向き(編集用ハンドル)</summary>
+    Private lInitialVector As Vector
+
+    <NonSerialized()> Private chpPoint As DxLib.DxVector.CHIP
+    <NonSerialized()> Private chpInitialLine As DxLib.DxVector.CHIP
+    <NonSerialized()> Private chpRouteLine As DxLib.DxVector.CHIP()
+
+    ''' <summary>
+    ''' ルート一覧に登録するための既定のルート(CreateMe と同じ、初速0)
+    ''' </summary>
+    Public Sub New()
+        Me.New(0, Nothing)
+    End Sub
+
     Public Sub New(ByVal InitialV As Decimal, ByVal setMoveItem As IRouteControlParts)
         MyBase.New()
         lID = 3

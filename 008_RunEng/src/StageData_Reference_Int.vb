@@ -85,7 +85,7 @@ Public Class StageData_Reference_Int
         Catch ex As Exception
             retVal = 0
             If Projects.RunningProject IsNot Nothing Then
-                Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "整数値参照データアイテムの参照先が" & vbCrLf & "見つかりません。"))
+                Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "整数値参照データアイテムの参照先が" & vbCrLf & "見つかりません。", -1))
             End If
         End Try
 
@@ -161,7 +161,7 @@ Public Class StageData_Reference_Int
 
                 If Not CheckReferenceItemCorrect() Then
                     If Not lThroughError And Not Projects.RunningProject Is Nothing Then
-                        Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。"))
+                        Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。", -1))
                     End If
                     Return 0
                 End If
@@ -171,7 +171,7 @@ Public Class StageData_Reference_Int
 
                 If Not lThroughError And Not Projects.RunningProject Is Nothing Then
 
-                    Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。"))
+                    Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。", -1))
 
                 End If
             End If
@@ -204,7 +204,7 @@ Public Class StageData_Reference_Int
                 If Not lThroughError Then
 
                     If Projects.RunningProject IsNot Nothing Then
-                        Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。"))
+                        Projects.RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。", -1))
 
                     End If
                 End If

@@ -227,7 +227,7 @@
     ''' <summary>
     ''' Every index gives category 4, and CategoryLength reports a single category.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 4
         End Get
@@ -673,7 +673,7 @@ End Class
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 4
         End Get

@@ -219,7 +219,7 @@ Public Class StageEvent_AddCameraPos
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Dim retInt As Integer
             Select Case index

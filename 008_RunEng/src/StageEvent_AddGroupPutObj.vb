@@ -70,7 +70,7 @@ Public Class StageEvent_AddGroupPutObj
 	''' Index 0 is the main category and 1 is the subcategory, matching CategoryLength. Any other
 	''' index falls through and returns 0.
 	''' </summary>
-	Public ReadOnly Property Category(index As Integer) As Integer
+	Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
 		Get
 			Select Case index
 				Case 0

@@ -58,7 +58,7 @@ Public Class StageEvent_AddSpeedVector
 			Return IStageEvent.EventTypeInfo.Command
 		End Get
 	End Property
-	Public ReadOnly Property Category(index As Integer) As Integer
+	Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
 		Get
 			Select Case index
 				Case 0

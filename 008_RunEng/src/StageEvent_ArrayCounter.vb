@@ -83,7 +83,7 @@ Public Class StageEvent_ArrayCounter
         End Get
     End Property
 
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_DATABASE
         End Get

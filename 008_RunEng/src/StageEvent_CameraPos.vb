@@ -213,7 +213,7 @@ Public Class StageEvent_CameraPos
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Dim retInt As Integer
             Select Case index

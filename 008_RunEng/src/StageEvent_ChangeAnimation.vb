@@ -132,13 +132,13 @@ Imports System.IO
     ''' <summary>
     ''' Only indexes 0 and 1 are defined, matching CategoryLength 2. Any other index returns 0.
     ''' </summary>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0
-                    Return EventEngine.CAT_OBJECT_SHOW
-                Case 1
                     Return EventEngine.CAT_OBJECT
+                Case 1
+                    Return EventEngine.CAT_OBJECT_SHOW
             End Select
 
         End Get

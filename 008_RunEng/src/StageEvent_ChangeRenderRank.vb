@@ -88,13 +88,13 @@ Imports System.IO
         End Get
     End Property
 
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0
-                    Return EventEngine.CAT_OBJECT_SHOW
-                Case 1
                     Return EventEngine.CAT_OBJECT
+                Case 1
+                    Return EventEngine.CAT_OBJECT_SHOW
             End Select
 
         End Get

@@ -68,7 +68,7 @@ Public Class StageEvent_CheckDataItemFileExist
         End Get
     End Property
 
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Index 0 is the data item category, and any other index is the file category.
             ' This matches CategoryLength 2.

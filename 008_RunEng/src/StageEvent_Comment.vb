@@ -124,7 +124,7 @@ Public Class StageEvent_Comment
         End Get
     End Property
 
-    ReadOnly Property Category(ByVal index As Integer) As Integer
+    ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 8
         End Get

@@ -52,7 +52,7 @@ Public Class StageEvent_DebugMessage
         End Get
     End Property
 
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_DEBUG
         End Get

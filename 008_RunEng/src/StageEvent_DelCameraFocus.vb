@@ -1,3 +1,4 @@
+Imports RunEng.EventParameter
 ''' <summary>
 ''' カメラ追跡を解除するイベントです。
 ''' </summary>
@@ -205,7 +206,7 @@ Public Class StageEvent_DelCameraFocus
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' The index is ignored. CategoryLength is 1, so only index 0 is expected.
             Return EventEngine.CAT_CAMERA

@@ -72,7 +72,7 @@ Public Class StageEvent_EndIf
     ''' <summary>
     ''' Any index other than 0 or 1 returns 0.
     ''' </summary>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

@@ -64,7 +64,7 @@ Public Class StageEvent_GameEnd
     ''' <summary>
     ''' Every index returns MainOperation, since CategoryLength is 1.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_GAMERUN
         End Get

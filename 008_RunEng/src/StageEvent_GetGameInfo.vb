@@ -151,7 +151,7 @@ Public Class StageEvent_GetGameInfo
     ' Ret      : 
     ' Ref      :
     '=============================================================================
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Any index other than 0 falls through and returns 0, the Integer default.
             ' CategoryLength keeps callers at index 0.

@@ -153,7 +153,7 @@ Public Class StageEvent_GetNumber
     ' Ret      : 
     ' Ref      :
     '=============================================================================
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Any other index returns 0, the Integer default. CategoryLength keeps callers at
             ' index 0.

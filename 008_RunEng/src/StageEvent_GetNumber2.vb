@@ -151,7 +151,7 @@ Public Class StageEvent_GetNumber2
     ' Ret      : 
     ' Ref      :
     '=============================================================================
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0  ' システム

@@ -62,7 +62,7 @@ Public Class StageEvent_GetObjAnimationCount
     ''' </summary>
     ''' <param name="index"></param>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Level 0 is 1 and level 1 is 8, and any other index gives 0. CategoryLength must stay
             ' 2 to match.

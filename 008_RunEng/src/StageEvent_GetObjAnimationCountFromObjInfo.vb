@@ -62,7 +62,7 @@ Public Class StageEvent_GetObjAnimationCountFromObjInfo
     ''' </summary>
     ''' <param name="index"></param>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Same categories as the placed-object version: 1, then 8. Other indexes give 0.
             Select Case index

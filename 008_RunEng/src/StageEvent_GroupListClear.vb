@@ -60,7 +60,7 @@ Public Class StageEvent_GroupListClear : Implements IStageEvent
     ''' </summary>
     ''' <param name="index"></param>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Level 0 is 1 and level 1 is 9, and any other index gives 0. CategoryLength stays 2
             ' to match.

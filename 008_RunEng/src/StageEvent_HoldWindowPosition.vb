@@ -62,7 +62,7 @@ Public Class StageEvent_HoldWindowPosition
     ''' </summary>
     ''' <param name="index"></param>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Every level returns 1 regardless of the index, and CategoryLength is 1 to match.
             Return 1

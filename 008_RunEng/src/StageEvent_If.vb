@@ -199,7 +199,7 @@ Public Class StageEvent_If
     ''' <summary>
     ''' Any index other than 0 or 1 returns 0.
     ''' </summary>
-    Public Overridable ReadOnly Property Category(index As Integer) As Integer
+    Public Overridable ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

@@ -126,7 +126,7 @@ Public Class StageEvent_InputDataItem
     ' Ret      : 
     ' Ref      :
     '=============================================================================
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' This command is listed under two categories, and CategoryLength must stay 2 to match
             ' these cases. Any other index returns 0.

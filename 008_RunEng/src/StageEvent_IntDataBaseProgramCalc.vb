@@ -192,7 +192,7 @@ Public Class StageEvent_IntDataBaseProgramCalc
     ''' <summary>
     ''' Any index other than 0 returns 0.
     ''' </summary>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

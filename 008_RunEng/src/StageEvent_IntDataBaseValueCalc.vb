@@ -82,7 +82,7 @@ Public Class StageEvent_IntDataBaseValueCalc
     ''' <summary>
     ''' The index is ignored; CategoryLength reports a single category.
     ''' </summary>
-    ReadOnly Property Category(index As Integer) As Integer
+    ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_DATABASE
         End Get

@@ -101,7 +101,7 @@ Public Class StageEvent_IntDataBaseValueChange
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    ReadOnly Property Category(index As Integer) As Integer
+    ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_DATABASE
         End Get

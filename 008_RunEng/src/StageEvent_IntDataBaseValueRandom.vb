@@ -65,7 +65,7 @@ Public Class StageEvent_IntDataBaseValueRandom
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    ReadOnly Property Category(index As Integer) As Integer
+    ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_DATABASE
         End Get

@@ -184,7 +184,7 @@ Public Class StageEvent_MapAlphaChange
     ''' <summary>
     ''' The index is ignored; CategoryLength is 1.
     ''' </summary>
-    ReadOnly Property Category(ByVal index As Integer) As Integer
+    ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 6
         End Get

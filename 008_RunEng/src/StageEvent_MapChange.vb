@@ -147,7 +147,7 @@ Public Class StageEvent_MapChange
             TargetParam.RunProject.SetError( _
                 New ErrBaseItem("指定されたマップが見つかりません。", _
                 "指定されたマップが見つからない、" & vbCrLf & _
-                "またはマップが登録されていません。"))
+                "またはマップが登録されていません。", -1))
             Return IStageEvent.RunInfo.Done
         End If
 
@@ -187,7 +187,7 @@ Public Class StageEvent_MapChange
         End Get
     End Property
 
-    ReadOnly Property Category(ByVal index As Integer) As Integer
+    ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 2
         End Get

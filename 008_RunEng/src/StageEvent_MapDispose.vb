@@ -115,7 +115,7 @@ Public Class StageEvent_MapDispose
             TargetParam.RunProject.SetError( _
                 New ErrBaseItem("指定されたマップが見つかりません。", _
                 "指定されたマップが見つからない、" & vbCrLf & _
-                "またはマップが登録されていません。"))
+                "またはマップが登録されていません。", -1))
             Return IStageEvent.RunInfo.Done
         End If
 
@@ -161,7 +161,7 @@ Public Class StageEvent_MapDispose
         End Get
     End Property
 
-    ReadOnly Property Category(ByVal index As Integer) As Integer
+    ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 2
         End Get

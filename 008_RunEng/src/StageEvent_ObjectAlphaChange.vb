@@ -68,7 +68,7 @@ Public Class StageEvent_ObjectAlphaChange
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    ReadOnly Property Category(index As Integer) As Integer
+    ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

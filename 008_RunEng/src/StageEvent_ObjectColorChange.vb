@@ -60,7 +60,7 @@ Public Class StageEvent_ObjectColorChange
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    ReadOnly Property Category(index As Integer) As Integer
+    ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

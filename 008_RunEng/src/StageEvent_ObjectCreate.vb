@@ -1,4 +1,5 @@
 Option Explicit On
+Imports RunEng.EventParameter
 ''' <summary>
 ''' Event 20: places one object at a fixed, relative or data-driven position and can write the
 ''' new placed object into a data item.
@@ -55,7 +56,7 @@ Public Class StageEvent_ObjectCreate
         ' The error is reported, but the result is Done, so the list continues.
         If Result = PutObjectList.AddResult.Err Then
             'エラーイベント
-            MyParam.RunProject.SetError(New ErrBaseItem("指定されたオブジェクトが見つかりません", "指定されたオブジェクトが見つかりません。", , "割り当てられたオブジェクトがプロジェクトから削除されていないか確認してください。"))
+            MyParam.RunProject.SetError(New ErrBaseItem("指定されたオブジェクトが見つかりません", "指定されたオブジェクトが見つかりません。", -1, "割り当てられたオブジェクトがプロジェクトから削除されていないか確認してください。"))
 
             Return IStageEvent.RunInfo.Done
         End If
@@ -137,7 +138,7 @@ Public Class StageEvent_ObjectCreate
     ''' <summary>
     ''' Returns ObjectControl for any index, consistent with CategoryLength 1.
     ''' </summary>
-    ReadOnly Property Category(index As Integer) As Integer
+    ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_OBJECT
         End Get

@@ -463,7 +463,7 @@ Public Class StageEvent_ObjectCreateV2
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_OBJECT
         End Get

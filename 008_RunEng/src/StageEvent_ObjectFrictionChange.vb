@@ -326,7 +326,7 @@ Public Class StageEvent_ObjectFrictionChange
     ''' <summary>
     ''' Only indices 0 and 1 exist (CategoryLength is 2). Any other index returns 0.
     ''' </summary>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             'オブジェクト関連
             'オブジェクト物性関連

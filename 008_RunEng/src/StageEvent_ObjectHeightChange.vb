@@ -237,7 +237,7 @@ Public Class StageEvent_ObjectHeightChange
     ''' <summary>
     ''' Only indices 0 and 1 exist, and any other index returns 0.
     ''' </summary>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             'オブジェクト関連
             'オブジェクト表示形状関連

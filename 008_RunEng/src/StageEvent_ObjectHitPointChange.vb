@@ -275,7 +275,7 @@
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_OBJECT
         End Get

@@ -102,7 +102,7 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 1
         End Get
@@ -468,7 +468,7 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
         ''' </summary>
         Public ReadOnly Property MapId As Integer
             Get
-                Dim MapData As Param_GameMap
+                Dim MapData As MapListItem
 
                 If lRefDataBaseMap.UseDataBase = EditEventItem.ParamDataBaseSelect.None Then
                     MapData = lMapInfo.GetMapInfo(Me)

@@ -282,13 +282,13 @@ Public Class StageEvent_ObjectPositionFromWidnowPoint
     End Property
 
     ' カテゴリ
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Any index other than 0 or 1 falls through and returns 0, matching CategoryLength
             ' of 2.
             Select Case index
-                Case 0 : Return EventEngine.CAT_OBJECT_POS
-                Case 1 : Return EventEngine.CAT_OBJECT_SHOW
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_POS
             End Select
         End Get
     End Property

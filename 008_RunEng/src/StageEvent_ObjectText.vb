@@ -184,7 +184,7 @@ Public Class StageEvent_ObjectText
             ' 文字列を追加する場合
             If cmdP.TextAdd = EventParameter.EditEventItem.ParamYesNo.Yes Then
                 ' テキストが空なら文字列を設定し直し、そうでないなら追加
-                If c(True, Nothing) = "" Then
+                If c.ShowString(True, Nothing) = "" Then
                     resetFlag = True
                 Else
                     ' After appending, the map's camera lock and the object's own alpha are
@@ -202,7 +202,7 @@ Public Class StageEvent_ObjectText
 
             ' テキストを設定し直すとき
             If resetFlag = True Then
-                c(True, Param) = cmdP.TextCommand
+                c.ShowString(True, Param) = cmdP.TextCommand
             End If
         Next
 
@@ -253,12 +253,12 @@ Public Class StageEvent_ObjectText
     End Property
 
     ' カテゴリ
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Any index other than 0 or 1 falls through and returns 0. CategoryLength must
             ' match the number of cases here.
             Select Case index
-                Case 0 : Return EventEngine.CAT_OBJECT_SHOW
+                Case 0 : Return EventEngine.CAT_OBJECT
                 Case 1 : Return EventEngine.CAT_OBJECT_STR
             End Select
         End Get
@@ -391,7 +391,7 @@ Public Class StageEvent_ObjectTextClear
         Dim c As MapPutObject
         For Each c In cmdP.CtrlObjects
             ' Only the text is emptied; StringEnable is left as it was.
-            c(True, Nothing) = ""
+            c.ShowString(True, Nothing) = ""
         Next
 
         Return IStageEvent.RunInfo.Done
@@ -430,10 +430,10 @@ Public Class StageEvent_ObjectTextClear
     End Property
 
     ' カテゴリ
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
-                Case 0 : Return EventEngine.CAT_OBJECT_SHOW
+                Case 0 : Return EventEngine.CAT_OBJECT
                 Case 1 : Return EventEngine.CAT_OBJECT_STR
             End Select
         End Get

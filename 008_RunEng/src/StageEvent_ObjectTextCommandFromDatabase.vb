@@ -175,7 +175,7 @@ Imports CommonWeb.StringCommand.Editor
                 ' An object with no text yet goes through the setter. Otherwise the value is
                 ' sent to the text engine as a command, then position lock and alpha are
                 ' reapplied.
-                If lobj(True, Nothing) = "" Then
+                If lobj.ShowString(True, Nothing) = "" Then
                     bWriteEN = True
                 Else
                     Call lobj.StringEng.InputCommand(refvalue, False, Param, -1, -1, False)
@@ -186,7 +186,7 @@ Imports CommonWeb.StringCommand.Editor
                 bWriteEN = True
             End If
             If bWriteEN = True Then
-                lobj(True, Param) = refvalue
+                lobj.ShowString(True, Param) = refvalue
             End If
         Next
 
@@ -229,7 +229,7 @@ Imports CommonWeb.StringCommand.Editor
     ''' <summary>
     ''' Any index other than 0 or 1 returns 0, the Integer default.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0 : Return 1

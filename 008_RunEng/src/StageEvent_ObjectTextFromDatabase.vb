@@ -163,7 +163,7 @@ Imports CommonWeb.StringCommand.Editor
         ' empty object takes the setter; one with text gets the command string, and position
         ' lock and alpha are reapplied.
         If CType(Prm.TextAdd, Integer) = 0 Then   '上書き
-            If Prm.PutOneselfObject(True, Nothing) = "" Then
+            If Prm.PutOneselfObject.ShowString(True, Nothing) = "" Then
                 bWriteEN = True
             Else
                 Call Prm.PutOneselfObject.StringEng.InputCommand(ToklenWrite.ToString, False, Param, -1, -1, False)
@@ -174,7 +174,7 @@ Imports CommonWeb.StringCommand.Editor
             bWriteEN = True
         End If
         If bWriteEN = True Then
-            Prm.PutOneselfObject(True, Param) = ToklenWrite.ToString
+            Prm.PutOneselfObject.ShowString(True, Param) = ToklenWrite.ToString
         End If
         Return IStageEvent.RunInfo.Done
     End Function
@@ -206,7 +206,7 @@ Imports CommonWeb.StringCommand.Editor
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0 : Return 1

@@ -188,7 +188,7 @@ Imports CommonWeb.StringCommand.Editor
     ''' <summary>
     ''' Any index other than 0 or 1 returns 0, the Integer default.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0 : Return 1

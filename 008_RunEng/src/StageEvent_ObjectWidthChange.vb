@@ -220,7 +220,7 @@ Public Class StageEvent_ObjectWidthChange
     ''' <summary>
     ''' Valid indexes are 0 and 1, matching CategoryLength. Any other index returns 0.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

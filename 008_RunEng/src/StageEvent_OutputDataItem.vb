@@ -151,7 +151,7 @@ Public Class StageEvent_OutputDataItem
         End Get
     End Property
 
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Listed under common data for index 0 and under file load/save for every other index.
             ' CategoryLength is 2.

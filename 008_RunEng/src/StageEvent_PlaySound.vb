@@ -100,7 +100,7 @@ Imports System.IO
     ''' <value></value>
     ''' <returns>カテゴリ</returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_SOUND
         End Get

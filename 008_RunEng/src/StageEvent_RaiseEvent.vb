@@ -374,7 +374,7 @@ Public Class StageEvent_RaiseEvent
     ''' <value></value>
     ''' <returns>カテゴリID</returns>
     ''' <remarks>インデックス enCategoryType で取得します</remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

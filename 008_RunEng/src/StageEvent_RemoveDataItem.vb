@@ -268,7 +268,7 @@
         End Get
     End Property
 
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' index is ignored, since CategoryLength is 1.
             Return EventEngine.CAT_DATABASE

@@ -119,7 +119,7 @@ Imports System.IO
     ''' <value></value>
     ''' <returns>カテゴリ</returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Only index 0 is answered. Any other index leaves the Select, and the property
             ' returns the Integer default 0.

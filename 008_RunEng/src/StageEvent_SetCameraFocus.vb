@@ -58,7 +58,7 @@ Public Class StageEvent_SetCameraFocus
     ''' <summary>
     ''' Returns 5 for every index, matching CategoryLength 1.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return 5
         End Get

@@ -139,7 +139,7 @@ Imports System.IO
     ''' <value></value>
     ''' <returns>カテゴリ</returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Returns the camera category for every index; CategoryLength reports 1.
             Return EventEngine.CAT_CAMERA
@@ -309,7 +309,7 @@ Imports System.IO
             Get
                 ' Resolves the stored map info against this parameter. A valid ID whose map cannot
                 ' be resolved still yields -1.
-                Dim TMap As Maps = lMapInfo.GetMapInfo(Me)
+                Dim TMap As MapListItem = lMapInfo.GetMapInfo(Me)
                 If TMap IsNot Nothing Then
                     ' Returns the stored ID, not one read from TMap.
                     Return lMapInfo.MapID

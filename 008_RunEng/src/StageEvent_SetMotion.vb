@@ -92,14 +92,14 @@ Public Class StageEvent_SetMotion : Implements IStageEvent
     End Property
 
     ''' <summary>
-    ''' Index 0 is the main category and 1 the debug one; any other index falls out of the
+    ''' Index 0 is the main category and 1 the subcategory; any other index falls out of the
     ''' Select and returns 0. Keep CategoryLength equal to the number of cases.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
-                Case 0 : Return EventEngine.CAT_OBJECT_MOVE
-                Case 1 : Return EventEngine.CAT_DEBUG
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_MOVE
             End Select
         End Get
     End Property

@@ -29,7 +29,7 @@ Public Class StageEvent_SetObjectGravityAccelelation : Implements IStageEvent
         ' up once per object. An ID with no definition only logs a message; the remaining IDs
         ' are still updated.
         For Each ID In P.ObjectIDs
-            Obj = P.RunProject.ObjectFileList.Item_ID(ID)
+            Obj = P.RunProject.ObjectFileList.SearchIDItem(ID)
             If Obj Is Nothing = False Then
                 ' CDec throws OverflowException if the value is outside the Decimal range.
                 Obj.Mass = CDec(P.GravityAccelelation)
@@ -79,11 +79,11 @@ Public Class StageEvent_SetObjectGravityAccelelation : Implements IStageEvent
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
-                Case 0 : Return EventEngine.CAT_OBJECT_MOVE
-                Case 1 : Return EventEngine.CAT_DEBUG
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_MOVE
             End Select
         End Get
     End Property

@@ -1,3 +1,4 @@
+Imports RunEng.EventParameter
 ''' <summary>
 ''' Copies one property of a placed object into a stage data item. The event holds no state of its
 ''' own; everything it needs is in Param_SetObjValEvent.
@@ -299,7 +300,7 @@ Public Class StageEvent_SetObjectValue
     ''' There is only one category, so index is ignored. This agrees with CategoryLength returning
     ''' 1.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_DATABASE
         End Get

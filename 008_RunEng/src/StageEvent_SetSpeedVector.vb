@@ -2,6 +2,7 @@ Option Strict On
 Option Explicit On
 Option Infer Off
 Imports DxLibDLL
+Imports RunEng.EventParameter
 ''' <summary> オブジェクトの速度を設定します </summary>
 <Serializable()> _
 Public Class StageEvent_SetSpeedVector : Implements IStageEvent
@@ -77,11 +78,11 @@ Public Class StageEvent_SetSpeedVector : Implements IStageEvent
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
-                Case 0 : Return EventEngine.CAT_OBJECT_MOVE
-                Case 1 : Return EventEngine.CAT_DEBUG
+                Case 0 : Return EventEngine.CAT_OBJECT
+                Case 1 : Return EventEngine.CAT_OBJECT_MOVE
             End Select
         End Get
     End Property

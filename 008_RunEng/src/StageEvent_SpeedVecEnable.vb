@@ -207,7 +207,7 @@ Public Class StageEvent_SpeedVecEnable
     ''' <summary>
     ''' Index 0 and 1 match CategoryLength of 2. Any other index returns 0, the default of retInt.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Dim retInt As Integer
             Select Case index

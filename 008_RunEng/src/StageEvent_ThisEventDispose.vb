@@ -115,7 +115,7 @@ Public Class StageEvent_ThisEventDispose
     ''' <value></value>
     ''' <returns>カテゴリID</returns>
     ''' <remarks>インデックス enCategoryType で取得します</remarks>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

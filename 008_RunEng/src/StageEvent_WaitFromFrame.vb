@@ -73,7 +73,7 @@ Public Class StageEvent_WaitFromFrame
             Return IStageEvent.EventTypeInfo.Command
         End Get
     End Property
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Return EventEngine.CAT_FLOW
         End Get

@@ -118,7 +118,7 @@ Public Class StageEvent_EndWhile
         End Get
     End Property
 
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             ' Same mapping as the loop start: 0 gives Controller, 1 gives Repeat, and any other
             ' index returns 0.

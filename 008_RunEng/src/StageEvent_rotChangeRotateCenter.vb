@@ -88,7 +88,7 @@ Public Class StageEvent_rotChangeRotateCenter
     ''' Any index other than 0 or 1 returns 0, the default Integer. Keep in step with
     ''' CategoryLength.
     ''' </summary>
-    Public ReadOnly Property Category(index As Integer) As Integer
+    Public ReadOnly Property Category(index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

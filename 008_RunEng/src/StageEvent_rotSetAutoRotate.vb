@@ -83,7 +83,7 @@ Public Class StageEvent_rotSetAutoRotate
     ''' Index 0 gives 1 and index 1 gives 9, matching CategoryLength 2; any other index returns
     ''' the Integer default 0.
     ''' </summary>
-    Public ReadOnly Property Category(ByVal index As Integer) As Integer
+    Public ReadOnly Property Category(ByVal index As Integer) As Integer Implements IStageEvent.Category
         Get
             Select Case index
                 Case 0

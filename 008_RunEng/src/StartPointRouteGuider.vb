@@ -113,6 +113,20 @@ Public Class StartPointRouteGuider
         End Try
     End Sub
 
+    Private Const ROUTE_NAME As String = "開始地点設定"
+    ''' <summary>編集項目との受け渡し用の値。この移動は1フレームで終わるため使いません</summary>
+    Private MaxVelocity As Double
+    Private Accelelation As Double
+    Private InitialVelocity As Double
+    <NonSerialized()> Private chpPoint As DxLib.DxVector.CHIP
+
+    ''' <summary>
+    ''' ルート一覧に登録するための既定のルート(CreateMe と同じ、絶対座標(0,0))
+    ''' </summary>
+    Public Sub New()
+        Me.New(0, 0, Nothing)
+    End Sub
+
     Public Sub New(setEndX As Integer, setEndY As Integer, setMoveItem As IRouteControlParts)
         Me.Visible = False
         lID = 5

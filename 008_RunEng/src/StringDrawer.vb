@@ -186,7 +186,7 @@ Public Class StringDrawer
     ''' GetFontSizeCommand(20) returns "[s20]". GetFontColorCommand(-1) returns "[c-1]".
     ''' </summary>
     Public Shared Function GetFontSizeCommand(ByVal setSize As Integer) As String
-        Dim buffer As New Text.StringBuilder
+        Dim buffer As New System.Text.StringBuilder
         buffer.Append(CMD_START)
         buffer.Append(CMD_FONTSIZE)
         buffer.Append(CStr(setSize))
@@ -195,7 +195,7 @@ Public Class StringDrawer
     End Function
 
     Public Shared Function GetFontColorCommand(ByVal setColor As Integer) As String
-        Dim buffer As New Text.StringBuilder
+        Dim buffer As New System.Text.StringBuilder
         buffer.Append(CMD_START)
         buffer.Append(CMD_FONTCOLOR)
         buffer.Append(setColor)

@@ -29,6 +29,13 @@ Public Class Vector
     End Sub
 
     ''' <summary>
+    ''' 零ベクトル(0,0)を作ります。
+    ''' </summary>
+    Public Sub New()
+        Me.New(0, 0)
+    End Sub
+
+    ''' <summary>
     ''' A Nothing operand on either side makes = return False and &lt;&gt; return True, even when
     ''' both are Nothing.
     ''' </summary>
@@ -92,7 +99,10 @@ Public Class Vector
     End Function
 
 
-    Public Event ChangeValue(ByVal sender As Object, ByVal e As vecChangeValueEventArgs)
+    ''' <summary>
+    ''' 購読者は複製(DeepClone)には引き継がれません。購読側がシリアル化できない型でも複製できます。
+    ''' </summary>
+    <NonSerialized()> Public Event ChangeValue(ByVal sender As Object, ByVal e As vecChangeValueEventArgs)
 
     Public Property X1 As Double
         Get

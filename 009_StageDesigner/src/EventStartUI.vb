@@ -114,7 +114,7 @@ Public Class EventStartUI
     Private Sub SetSelectedItem(ByVal findItem As RunEng.EventStartList.EventStartListItem)
 
         For Cnt As Integer = 0 To lShowEventStartList.Count - 1
-            If lShowEventStartList(Cnt) Is findItem Then
+            If lShowEventStartList.Item(Cnt) Is findItem Then
                 Me.SelectedIndex = Cnt
                 Exit For
 

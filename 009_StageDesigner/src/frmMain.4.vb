@@ -593,7 +593,7 @@ Partial Public Class frmMain
         EditObjectEvent.UpdateEventBlockList()
     End Sub
     'フォームが閉じられた
-    Private Sub frmEditEventBlock_FormClosed()
+    Private Sub frmEditEventBlock_FormClosed() Handles frmEditEventBlock.FormClosed
         flgShowEditEventBlockForm = False
     End Sub
 #End Region

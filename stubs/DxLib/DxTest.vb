@@ -13,12 +13,13 @@ Public Class DxTest
     Private lTarget As Control
     Private lBack As Bitmap
     Private lGraph As Graphics
+    Private lFront As Bitmap              ' the frame last shown (window's thread only)
+    Private flgPresentPending As Integer
     Private ReadOnly lLock As New Object
     Private lBackColor As Color = Color.Black
     Private lZoom As Single = 1.0F
     Private lCameraX As Single
     Private lCameraY As Single
-    Private lZVal As Integer
     Private ReadOnly lTextures As New List(Of TEXTURE)
 
     Public Sub New(ByVal hWnd As IntPtr)
@@ -30,6 +31,7 @@ Public Class DxTest
     ''' </summary>
     Public Function InitDevice() As Integer
         lTarget = Control.FromHandle(lhWnd)
+        If lTarget IsNot Nothing Then AddHandler lTarget.Paint, AddressOf Target_Paint
         Return If(lTarget Is Nothing AndAlso lhWnd = IntPtr.Zero, 1, 0)
     End Function
 
@@ -46,8 +48,10 @@ Public Class DxTest
         lCameraY = y
     End Sub
 
+    ''' <summary>
+    ''' Chips are drawn in call order (painter's order), so there is no depth counter to reset.
+    ''' </summary>
     Public Sub initZVal()
-        lZVal = 0
     End Sub
 
 #Region "Chips"
@@ -255,6 +259,8 @@ Public Class DxTest
                 If lBack IsNot Nothing Then lBack.Dispose()
                 lBack = New Bitmap(Math.Max(1, sz.Width), Math.Max(1, sz.Height), PixelFormat.Format32bppPArgb)
                 lGraph = Graphics.FromImage(lBack)
+                lGraph.InterpolationMode = InterpolationMode.NearestNeighbor
+                lGraph.PixelOffsetMode = PixelOffsetMode.Half
             End If
             lGraph.Clear(lBackColor)
         End SyncLock
@@ -290,32 +296,45 @@ Public Class DxTest
                 Dim src As New RectangleF(Math.Min(chip.SrcX1, chip.SrcX2), Math.Min(chip.SrcY1, chip.SrcY2),
                                           Math.Abs(chip.SrcX2 - chip.SrcX1), Math.Abs(chip.SrcY2 - chip.SrcY1))
                 If src.Width <= 0 OrElse src.Height <= 0 Then Exit Sub
+                ' A quad of no area (zero width or height) shows nothing.
+                If Math.Abs((pts(1).X - pts(0).X) * (pts(3).Y - pts(0).Y) - (pts(1).Y - pts(0).Y) * (pts(3).X - pts(0).X)) < 0.0001F Then Exit Sub
                 Dim cm As New ColorMatrix()
                 cm.Matrix00 = chip.ColorR / 255.0F
                 cm.Matrix11 = chip.ColorG / 255.0F
                 cm.Matrix22 = chip.ColorB / 255.0F
                 cm.Matrix33 = a / 255.0F
-                Using ia As New ImageAttributes()
+                ' The source rect is drawn into a w x h rect that a matrix maps onto the quad's corners.
+                Dim w As Integer = CInt(Math.Ceiling(src.Width)), h As Integer = CInt(Math.Ceiling(src.Height))
+                Dim saved As Matrix = lGraph.Transform
+                Using ia As New ImageAttributes(), m As New Matrix(New RectangleF(0, 0, w, h), New PointF() {pts(0), pts(1), pts(3)})
                     ia.SetColorMatrix(cm)
                     ia.SetWrapMode(WrapMode.TileFlipXY)
-                    Dim dest() As PointF = {pts(0), pts(1), pts(3)}
-                    lGraph.DrawImage(chip.Texture.Image, dest, src, GraphicsUnit.Pixel, ia)
+                    lGraph.Transform = m
+                    lGraph.SetClip(New Rectangle(0, 0, w, h))   ' libgdiplus draws past the source rect otherwise
+                    lGraph.DrawImage(chip.Texture.Image, New Rectangle(0, 0, w, h), src.X, src.Y, src.Width, src.Height, GraphicsUnit.Pixel, ia)
+                    lGraph.ResetClip()
+                    lGraph.Transform = saved
                 End Using
+                saved.Dispose()
             End If
         End SyncLock
     End Sub
 
     ''' <summary>
-    ''' Ends the frame and shows the back buffer on the window, on the window's own thread.
+    ''' Ends the frame and shows the back buffer on the window, on the window's own thread. The
+    ''' frame stays shown: the window's Paint draws it again.
     ''' </summary>
     Public Sub RenderEnd()
-        Dim front As Bitmap
-        SyncLock lLock
-            If lBack Is Nothing Then Exit Sub
-            front = CType(lBack.Clone(), Bitmap)
-        End SyncLock
         Dim ctl As Control = lTarget
         If ctl Is Nothing Then ctl = Control.FromHandle(lhWnd)
+        If ctl IsNot Nothing AndAlso (ctl.IsDisposed OrElse Not ctl.IsHandleCreated) Then Exit Sub
+        ' A frame still waiting for the window's thread is not queued behind again.
+        If ctl IsNot Nothing AndAlso ctl.InvokeRequired AndAlso Threading.Interlocked.Exchange(flgPresentPending, 1) = 1 Then Exit Sub
+        Dim front As Bitmap
+        SyncLock lLock
+            If lBack Is Nothing Then flgPresentPending = 0 : Exit Sub
+            front = CType(lBack.Clone(), Bitmap)
+        End SyncLock
         If ctl Is Nothing Then
             Try
                 Using g As Graphics = Graphics.FromHwnd(lhWnd)
@@ -324,13 +343,11 @@ Public Class DxTest
             Catch ex As Exception
             End Try
             front.Dispose()
-            Exit Sub
-        End If
-        If ctl.IsDisposed OrElse Not ctl.IsHandleCreated Then front.Dispose() : Exit Sub
-        If ctl.InvokeRequired Then
+        ElseIf ctl.InvokeRequired Then
             Try
                 ctl.BeginInvoke(New Action(Of Control, Bitmap)(AddressOf Present), ctl, front)
             Catch ex As Exception
+                flgPresentPending = 0
                 front.Dispose()
             End Try
         Else
@@ -338,7 +355,10 @@ Public Class DxTest
         End If
     End Sub
 
-    Private Shared Sub Present(ByVal ctl As Control, ByVal front As Bitmap)
+    Private Sub Present(ByVal ctl As Control, ByVal front As Bitmap)
+        flgPresentPending = 0
+        If lFront IsNot Nothing Then lFront.Dispose()
+        lFront = front
         Try
             If Not ctl.IsDisposed Then
                 Using g As Graphics = ctl.CreateGraphics()
@@ -346,9 +366,11 @@ Public Class DxTest
                 End Using
             End If
         Catch ex As Exception
-        Finally
-            front.Dispose()
         End Try
+    End Sub
+
+    Private Sub Target_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+        If lFront IsNot Nothing Then e.Graphics.DrawImageUnscaled(lFront, 0, 0)
     End Sub
 
     Private Function TargetSize() As Size
@@ -360,6 +382,7 @@ Public Class DxTest
 #End Region
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If lTarget IsNot Nothing Then RemoveHandler lTarget.Paint, AddressOf Target_Paint
         Cleanup(True)
         GC.SuppressFinalize(Me)
     End Sub

@@ -11,8 +11,6 @@ Public Class DxAudioPack
     ''' </summary>
     Public Event StopEvent()
 
-    Private Shared flgInit As Boolean
-
     Private lFileName As String = ""
     Private lVolume As Single = 1.0F
     Private lPlayThread As Thread
@@ -20,15 +18,16 @@ Public Class DxAudioPack
     Private flgPlaying As Boolean
 
     ''' <summary>
-    ''' Starts the (silent) audio engine. 0 = OK.
+    ''' Starts the audio engine. There is no device to open here, so it always succeeds: 0 = OK.
     ''' </summary>
     Public Shared Function Init() As Integer
-        flgInit = True
         Return 0
     End Function
 
+    ''' <summary>
+    ''' Ends the audio engine; with no device there is nothing to release.
+    ''' </summary>
     Public Shared Sub Cleanup()
-        flgInit = False
     End Sub
 
     Public Property LoopPlayEn As Boolean
