@@ -182,7 +182,7 @@ Public Class EventEngine
             .ResetCounter()
             .RunProject = lRunProject
             For i As Integer = 0 To setEventList.Count - 1
-                setEventList(i).Parameter.OnIntoEvent()
+                setEventList.Item(i).Parameter.OnIntoEvent()
             Next i
             setEventList.lStartTime = StopWatcher.timeGetTime
         End With

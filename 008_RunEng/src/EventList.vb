@@ -84,7 +84,7 @@ Public Class EventList
         n.OutCameraEnable = flgOutCameraEn
         n.ListID = ListID
         For i As Integer = 0 To Count - 1
-            n.Add(CType(Me(i).DeepClone, EventList.EventListItem), True)
+            n.Add(CType(Me.Item(i).DeepClone, EventList.EventListItem), True)
         Next
         Return n
     End Function
@@ -274,10 +274,10 @@ Public Class EventList
         End While
 
         '実行用イベントの呼び出し
-        Dim ids As Integer = Me(RunCounter).EventID
-        Dim pms As EventParameter = Me(RunCounter).Parameter
+        Dim ids As Integer = Me.Item(RunCounter).EventID
+        Dim pms As EventParameter = Me.Item(RunCounter).Parameter
         ' Read before RunCounter moves, so it is the flag of the line run in this call.
-        flgexit = Me(RunCounter).NextRunQuick             'すぐに次フレームへ飛ばす
+        flgexit = Me.Item(RunCounter).NextRunQuick             'すぐに次フレームへ飛ばす
 
         '各種設定
         pms.Map = lMap
@@ -297,7 +297,7 @@ Public Class EventList
         If Not lHitPutObjs Is Nothing Then pms.PutHitObjects = lHitPutObjs
 
         'ブレークポイント処理
-        If Me(RunCounter).BreakPoint Then
+        If Me.Item(RunCounter).BreakPoint Then
             RunProject.SetBreakPoint(Me, RunCounter)
             ' Cleared again so the RaiseError(Me) check after the event reflects only that event.
             ' The breakpoint line itself still runs in this call.
@@ -323,7 +323,7 @@ Public Class EventList
             '抜け出してるイベント内でエラーなら大元でもエラー
             If RunProject.RaisedError Then Return RunInfo.Done
         Else
-            Dim lev As IStageEvent = leventdb.Item(ids).RunEventObject
+            Dim lev As IStageEvent = leventdb(ids).RunEventObject
             Dim errrun As Boolean = False
             ' rt keeps its default value when Invoke throws. errrun carries that case to the check
             ' below.
@@ -474,7 +474,7 @@ Public Class EventList
                 Exit While
             End If
 
-            Dim ev As Integer = Me(RunCounter).EventID
+            Dim ev As Integer = Me.Item(RunCounter).EventID
             If ev = -1 Then Continue While
             Dim etp As IStageEvent.EventTypeInfo = leventdb(ev).RunEventObject.EventType
             If etp = IStageEvent.EventTypeInfo.EndIfMark Or etp = IStageEvent.EventTypeInfo.EndWhileMark Then
@@ -660,7 +660,7 @@ Public Class EventList
                 ' Filled in here only in edit mode, when it is still unset and a project is
                 ' attached.
                 If (setDBVal.ReferenceEventBase Is Nothing And flgEditMode) AndAlso Not lParam.RunProject Is Nothing Then
-                    setDBVal.ReferenceEventBase = lParam.RunProject.EventBlocks.Item(lInsideEventBlockID).Events.Datas
+                    setDBVal.ReferenceEventBase = lParam.RunProject.EventBlocks(lInsideEventBlockID).Events.Datas
                 End If
                 setDBVal.MakeList()     '更新
             End If
@@ -688,7 +688,7 @@ Public Class EventList
                     End If
                     Try
                         If Not lParam.RunProject Is Nothing Then
-                            setDBVal.ReferenceEventBase = lParam.RunProject.EventBlocks.Item(value).Events.Datas
+                            setDBVal.ReferenceEventBase = lParam.RunProject.EventBlocks(value).Events.Datas
                         End If
                     Catch
 
@@ -700,7 +700,7 @@ Public Class EventList
         Public Sub SetReferenceEventBase(ByVal setProject As Projects, ByVal flgForceSettings As Boolean)
             If Not setDBVal Is Nothing Then
                 If flgForceSettings Or (setDBVal.ReferenceEventBase Is Nothing) Then
-                    Dim outevl As EventStartList.EventStartListItem = setProject.EventBlocks.Item(lInsideEventBlockID)
+                    Dim outevl As EventStartList.EventStartListItem = setProject.EventBlocks(lInsideEventBlockID)
                     If Not outevl Is Nothing Then
                         setDBVal.ReferenceEventBase = outevl.Events.Datas
                     End If
@@ -756,7 +756,7 @@ Public Class EventList
         ''' </summary>
         Public Sub SetEvent(ByRef setProject As Projects, ByRef setMap As Maps, ByVal setListName As String, ByRef setPutObj As MapPutObject, ByVal setEventItem As EventList, Optional ByVal setHitObj As MapPutObject = Nothing)
             lRunInsideEventEngine = New EventEngine
-            Dim outevl As EventStartList.EventStartListItem = setProject.EventBlocks.Item(lInsideEventBlockID)
+            Dim outevl As EventStartList.EventStartListItem = setProject.EventBlocks(lInsideEventBlockID)
             Dim flg As Boolean = False
             If outevl Is Nothing Then
                 flg = True

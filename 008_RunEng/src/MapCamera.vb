@@ -126,13 +126,13 @@ Public Class MapCamera
     Public Sub RenderCameraRouteLines(ByVal lShowDevice As DxDrawSet)
         Dim iX As Integer
         For iX = 0 To lCameraRoutes.Count - 1
-            lCameraRoutes(iX).Route.RenderLines(lShowDevice)
+            lCameraRoutes.Item(iX).Route.RenderLines(lShowDevice)
         Next
     End Sub
     Public Sub RenderCameraRouteMarks(ByVal lShowDevice As DxDrawSet)
         Dim iX As Integer
         For iX = 0 To lCameraRoutes.Count - 1
-            lCameraRoutes(iX).RenderMarker(lShowDevice)
+            lCameraRoutes.Item(iX).RenderMarker(lShowDevice)
         Next
     End Sub
 

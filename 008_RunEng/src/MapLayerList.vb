@@ -39,7 +39,7 @@ Public Class MapLayerList
         If Not Me.disposedValue Then
             If disposing Then
                 For i As Integer = 0 To Me.Count - 1
-                    Me(i).Dispose()
+                    Me.Item(i).Dispose()
                 Next
 
             End If

@@ -61,8 +61,8 @@ Public Class MapList : Inherits ItemManageList(Of MapListItem) : Implements IDis
         ' stop, so the last match wins.
         Dim SearchId As Integer = -1
         For i As Integer = 0 To Count - 1
-            If Me(i).FullFileName = FullFileName Then
-                SearchId = Me(i).ID
+            If Me.Item(i).FullFileName = FullFileName Then
+                SearchId = Me.Item(i).ID
             End If
         Next
         Return SearchId
@@ -76,8 +76,8 @@ Public Class MapList : Inherits ItemManageList(Of MapListItem) : Implements IDis
         ' different folders both match, and the later one is returned.
         Dim SearchId As Integer = -1
         For i As Integer = 0 To Count - 1
-            If Me(i).FileName = setMap.FileName Then
-                SearchId = Me(i).ID
+            If Me.Item(i).FileName = setMap.FileName Then
+                SearchId = Me.Item(i).ID
             End If
         Next
         Return SearchId
@@ -89,8 +89,8 @@ Public Class MapList : Inherits ItemManageList(Of MapListItem) : Implements IDis
     Public Function SearchMapInfoFromMap(ByVal setMap As Maps) As MapListItem
         Dim val As MapListItem = Nothing
         For i As Integer = 0 To Count - 1
-            If Me(i).FileName = setMap.FileName Then
-                val = Me(i)
+            If Me.Item(i).FileName = setMap.FileName Then
+                val = Me.Item(i)
             End If
         Next
         Return val
@@ -119,7 +119,7 @@ Public Class MapList : Inherits ItemManageList(Of MapListItem) : Implements IDis
     ''' Needs at least one item, because an empty list gives index -1.
     ''' </summary>
     Public Function MapOfLastIndex() As MapListItem
-        MapOfLastIndex = Me(Count - 1)
+        MapOfLastIndex = Me.Item(Count - 1)
     End Function
 
 #Region "デストラクタ"
@@ -133,8 +133,8 @@ Public Class MapList : Inherits ItemManageList(Of MapListItem) : Implements IDis
         If Not Me.disposedValue Then
 
             For i As Integer = 0 To Me.Count - 1
-                Me(i).Dispose()
-                Me(i) = Nothing
+                Me.Item(i).Dispose()
+                Me.Item(i) = Nothing
             Next
         End If
         Me.disposedValue = True

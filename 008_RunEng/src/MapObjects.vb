@@ -79,22 +79,22 @@ Public Class MapObjects
         End With
     End Sub
     Private Sub EntryEventStartFromList()
-        EventStart_PushKey = lEventStartInformation(0)
-        EventStart_TrafficHit = lEventStartInformation(2)
-        EventStart_ObjectHitOut = lEventStartInformation(ID_OBJHITLEFT)
-        EventStart_CreatePutObject = lEventStartInformation(ID_OBJHITRIGHT)
-        EventStart_While = lEventStartInformation(ID_KEYUP)
-        EventStart_ObjectHit_Left = lEventStartInformation(ID_OBJHITBOTTOM)
-        EventStart_ObjectHit_Right = lEventStartInformation(ID_OBJHITTOP)
-        EventStart_ObjectHit_Bottom = lEventStartInformation(9)
-        EventStart_ObjectHit_Top = lEventStartInformation(8)
-        EventStart_ObjectHit = lEventStartInformation(7)
-        EventStart_Traffic_Left = lEventStartInformation(6)
-        EventStart_Traffic_Right = lEventStartInformation(5)
-        EventStart_Traffic_Bottom = lEventStartInformation(4)
-        EventStart_Traffic_Top = lEventStartInformation(3)
-        EventStart_KeyUp = lEventStartInformation(1)
-        EventStart_Death = lEventStartInformation(ID_OBJHITOUT)
+        EventStart_PushKey = lEventStartInformation.Item(0)
+        EventStart_TrafficHit = lEventStartInformation.Item(2)
+        EventStart_ObjectHitOut = lEventStartInformation.Item(ID_OBJHITLEFT)
+        EventStart_CreatePutObject = lEventStartInformation.Item(ID_OBJHITRIGHT)
+        EventStart_While = lEventStartInformation.Item(ID_KEYUP)
+        EventStart_ObjectHit_Left = lEventStartInformation.Item(ID_OBJHITBOTTOM)
+        EventStart_ObjectHit_Right = lEventStartInformation.Item(ID_OBJHITTOP)
+        EventStart_ObjectHit_Bottom = lEventStartInformation.Item(9)
+        EventStart_ObjectHit_Top = lEventStartInformation.Item(8)
+        EventStart_ObjectHit = lEventStartInformation.Item(7)
+        EventStart_Traffic_Left = lEventStartInformation.Item(6)
+        EventStart_Traffic_Right = lEventStartInformation.Item(5)
+        EventStart_Traffic_Bottom = lEventStartInformation.Item(4)
+        EventStart_Traffic_Top = lEventStartInformation.Item(3)
+        EventStart_KeyUp = lEventStartInformation.Item(1)
+        EventStart_Death = lEventStartInformation.Item(ID_OBJHITOUT)
     End Sub
     ''' <summary>
     ''' Shared by both constructors, and runs after the full path is known.
@@ -295,7 +295,7 @@ Public Class MapObjects
             getStr = setFile.ReadLine
             If getStr = "[EOF]" Then Exit While
             Animations.Add(CInt(getStr))
-            Animations(getNo).Name = setFile.ReadLine
+            Animations.Item(getNo).Name = setFile.ReadLine
             Dim _
                 fx As Integer,
                 fy As Integer,
@@ -307,11 +307,11 @@ Public Class MapObjects
             ' The line holds "ID,StringTag". getCount receives the number of fields read, and the
             ' tag is set only when there are at least two.
             Dim ary As String() = LoadCommaCmd.InputLoadStr(getLoadAry, 2, getCount)
-            Animations(getNo).ID = CInt(ary(0))
+            Animations.Item(getNo).ID = CInt(ary(0))
             If (getCount > 1) Then
-                Animations(getNo).StringTag = ary(1)
+                Animations.Item(getNo).StringTag = ary(1)
             End If
-            Animations(getNo).NextEventStartID = CInt(setFile.ReadLine)
+            Animations.Item(getNo).NextEventStartID = CInt(setFile.ReadLine)
             Dim i As Integer = 0
             ' Each frame is exactly 17 lines: number, x, y, width, height, cycle, split flag, four
             ' split lines, loop flag and five reserve lines. The split and loop settings belong to
@@ -327,19 +327,19 @@ Public Class MapObjects
                 w = CInt(setFile.ReadLine)
                 h = CInt(setFile.ReadLine)
                 cycle = CInt(setFile.ReadLine)
-                Animations(getNo).AnimationRects.Add(fx, fy, w, h, cycle, num)
-                Animations(getNo).SplitEnable = CBool(setFile.ReadLine)
+                Animations.Item(getNo).AnimationRects.Add(fx, fy, w, h, cycle, num)
+                Animations.Item(getNo).SplitEnable = CBool(setFile.ReadLine)
                 Dim splitLine As New ObjectAnimationInfo.SplitLine
                 splitLine.XLeft = CInt(setFile.ReadLine)
                 splitLine.XRight = CInt(setFile.ReadLine)
                 splitLine.YTop = CInt(setFile.ReadLine)
                 splitLine.YBottom = CInt(setFile.ReadLine)
-                Animations(getNo).PictureSplitLines = splitLine
+                Animations.Item(getNo).PictureSplitLines = splitLine
                 ' Files written before the loop flag existed hold "(Reserve Space)" here, and
                 ' LoopPlay keeps its default.
                 getStr = setFile.ReadLine '追加　旧Ver.には無い
                 If getStr <> "(Reserve Space)" Then
-                    Animations(getNo).LoopPlay = CBool(getStr)
+                    Animations.Item(getNo).LoopPlay = CBool(getStr)
                 End If
                 setFile.ReadLine() 'ereserve1
                 setFile.ReadLine() 'ereserve2
@@ -410,7 +410,7 @@ Public Class MapObjects
                 routestr &= getStr & vbNewLine
             End While
             lRoutes.Add("NewRoute")
-            lRoutes(lRoutes.Count - 1).InputLoadStr(routestr)
+            lRoutes.Item(lRoutes.Count - 1).InputLoadStr(routestr)
         End While
         lRoutes.InitializeIdManages()
         ' The trailing physics and rotation fields are optional. A file that ends early, or has an
@@ -502,23 +502,23 @@ Public Class MapObjects
         Dim i As Integer, j As Integer, k As Integer
         For i = 0 To Animations.Count - 1
             ' This is the value the reader passes to Animations.Add.
-            setFile.WriteLine(Animations(i).PictureID)
-            setFile.WriteLine(Animations(i).Name)
-            setFile.WriteLine(Animations(i).ID & "," & Animations(i).StringTag)
-            setFile.WriteLine(Animations(i).NextEventStartID)
-            For j = 0 To Animations(i).AnimationRects.Count - 1
-                setFile.WriteLine(Animations(i).AnimationRects(j).ID)
-                setFile.WriteLine(Animations(i).AnimationRects(j).X)
-                setFile.WriteLine(Animations(i).AnimationRects(j).Y)
-                setFile.WriteLine(Animations(i).AnimationRects(j).Width)
-                setFile.WriteLine(Animations(i).AnimationRects(j).Height)
-                setFile.WriteLine(Animations(i).AnimationRects(j).FrameCycle)
-                setFile.WriteLine(Animations(i).SplitEnable)
-                setFile.WriteLine(Animations(i).PictureSplitLines.XLeft)
-                setFile.WriteLine(Animations(i).PictureSplitLines.XRight)
-                setFile.WriteLine(Animations(i).PictureSplitLines.YTop)
-                setFile.WriteLine(Animations(i).PictureSplitLines.YBottom)
-                setFile.WriteLine(Animations(i).LoopPlay) '追加　ループ再生有無
+            setFile.WriteLine(Animations.Item(i).PictureID)
+            setFile.WriteLine(Animations.Item(i).Name)
+            setFile.WriteLine(Animations.Item(i).ID & "," & Animations.Item(i).StringTag)
+            setFile.WriteLine(Animations.Item(i).NextEventStartID)
+            For j = 0 To Animations.Item(i).AnimationRects.Count - 1
+                setFile.WriteLine(Animations.Item(i).AnimationRects.Item(j).ID)
+                setFile.WriteLine(Animations.Item(i).AnimationRects.Item(j).X)
+                setFile.WriteLine(Animations.Item(i).AnimationRects.Item(j).Y)
+                setFile.WriteLine(Animations.Item(i).AnimationRects.Item(j).Width)
+                setFile.WriteLine(Animations.Item(i).AnimationRects.Item(j).Height)
+                setFile.WriteLine(Animations.Item(i).AnimationRects.Item(j).FrameCycle)
+                setFile.WriteLine(Animations.Item(i).SplitEnable)
+                setFile.WriteLine(Animations.Item(i).PictureSplitLines.XLeft)
+                setFile.WriteLine(Animations.Item(i).PictureSplitLines.XRight)
+                setFile.WriteLine(Animations.Item(i).PictureSplitLines.YTop)
+                setFile.WriteLine(Animations.Item(i).PictureSplitLines.YBottom)
+                setFile.WriteLine(Animations.Item(i).LoopPlay) '追加　ループ再生有無
                 '予約分
                 setFile.WriteLine("(Reserve Space)")       'reserve
                 setFile.WriteLine("(Reserve Space)")       'reserve
@@ -530,7 +530,7 @@ Public Class MapObjects
         Next
         setFile.WriteLine("[EOF]")
         For i = 0 To HitRects.Count - 1
-            Dim setInfo As RectInfo = HitRects(i)
+            Dim setInfo As RectInfo = HitRects.Item(i)
             setFile.WriteLine(CMD_RECTSTART)
             setFile.WriteLine(setInfo.OutputSaveStr)
             setFile.WriteLine(CMD_RECTEND)
@@ -552,7 +552,7 @@ Public Class MapObjects
         ' Each route is followed by "[EOF]", and the section by one more, matching the reader's
         ' two loops.
         For i = 0 To lRoutes.Count - 1
-            setFile.WriteLine(lRoutes(i).OutputSaveStr)
+            setFile.WriteLine(lRoutes.Item(i).OutputSaveStr)
             setFile.WriteLine("[EOF]")
         Next
         setFile.WriteLine("[EOF]")

@@ -2114,7 +2114,7 @@ Partial Public Class MapPutObject
                 If Me.lShowAnimationObject.SplitEnable AndAlso Me.ObjectInformation.Animations.Count > 0 Then
 
 
-                    With Me.ObjectInformation.Animations(0).AnimationRects.Item(0)
+                    With Me.ObjectInformation.Animations.Item(0).AnimationRects.Item(0)
 
                         Select Case l
                             Case 0, 1, 2
@@ -2319,14 +2319,14 @@ Partial Public Class MapPutObject
         ph = iH
 
         Dim StrangeW As Integer, StrangeH As Integer
-        If Me.ObjectInformation.Animations(0) IsNot Nothing Then
-            pRes = PictureResourceList.IDPicture(Me.ObjectInformation.Animations(0).PictureID)
+        If Me.ObjectInformation.Animations.Item(0) IsNot Nothing Then
+            pRes = PictureResourceList.IDPicture(Me.ObjectInformation.Animations.Item(0).PictureID)
             bufTx = pRes(lShowDevice.DxObj)
             If setTexB = -1 Then
-                setTexX = Me.ObjectInformation.Animations(0).AnimationRects.Item(0).X
-                setTexB = Me.ObjectInformation.Animations(0).AnimationRects.Item(0).Bottom
-                setTexY = Me.ObjectInformation.Animations(0).AnimationRects.Item(0).Y
-                setTexR = Me.ObjectInformation.Animations(0).AnimationRects.Item(0).Right
+                setTexX = Me.ObjectInformation.Animations.Item(0).AnimationRects.Item(0).X
+                setTexB = Me.ObjectInformation.Animations.Item(0).AnimationRects.Item(0).Bottom
+                setTexY = Me.ObjectInformation.Animations.Item(0).AnimationRects.Item(0).Y
+                setTexR = Me.ObjectInformation.Animations.Item(0).AnimationRects.Item(0).Right
             End If
             StrangeW = setTexR - setTexX
             StrangeH = setTexB - setTexY
@@ -2392,7 +2392,7 @@ Partial Public Class MapPutObject
 
 
             If Me.ObjectInformation.Animations.Count > 0 Then
-                pRes = PictureResourceList.IDPicture(Me.ObjectInformation.Animations(0).PictureID)
+                pRes = PictureResourceList.IDPicture(Me.ObjectInformation.Animations.Item(0).PictureID)
                 If Not pRes.ErrorFlag Then
                     If lObjectInfo.WrapMode Then
                         CheckWrap_NonSplit(True)
@@ -2417,7 +2417,7 @@ Partial Public Class MapPutObject
         End If
 
         If flgSkip AndAlso Me.ObjectInformation.Animations.Count > 0 Then
-            SplitPres = PictureResourceList.IDPicture(Me.ObjectInformation.Animations(0).PictureID)
+            SplitPres = PictureResourceList.IDPicture(Me.ObjectInformation.Animations.Item(0).PictureID)
             If SplitPres.ErrorFlag Then Exit Sub
 
             CheckWrap_Split(True)
@@ -2431,7 +2431,7 @@ Partial Public Class MapPutObject
         ' A NextEventStartID of 1 or more queues that event when the animation ends.
         If Me.lShowAnimationObject.NextEventStartID >= 1 Then
             Dim getID As Integer = lShowAnimationObject.NextEventStartID
-            Dim getESI As EventStartList.EventStartListItem = ObjectInformation.EventStartInformation.Item(getID)
+            Dim getESI As EventStartList.EventStartListItem = ObjectInformation.EventStartInformation(getID)
             If getESI IsNot Nothing Then
                 Projects.RunEventEngine.IntoEventPool(AddressOf getEndEvent_EndAnimation, getESI.Events.DeepClone(), getESI.Name, lMap, Me, Nothing)
 
@@ -2686,7 +2686,7 @@ Partial Public Class MapPutObject
         ' A NextEventStartId of 1 or more queues that event.
         If Me.lRoutes.Item(Index).NextEventStartId >= 1 Then
             Dim getID As Integer = lRoutes.Item(Index).NextEventStartId
-            Dim getESI As EventStartList.EventStartListItem = Me.ObjectInformation.EventStartInformation.Item(getID)
+            Dim getESI As EventStartList.EventStartListItem = Me.ObjectInformation.EventStartInformation(getID)
             If getESI IsNot Nothing Then
                 Projects.RunEventEngine.IntoEventPool(AddressOf getEventEnd_NextRoute, getESI.Events.DeepClone(), getESI.Name, lMap, Me, Nothing)
 
@@ -3580,7 +3580,7 @@ Partial Public Class MapPutObject
                 exmObjRect.X += X
                 exmObjRect.Y += Y
 
-                Dim myObj As RectInfo = CType(Me.lHitRects(i), RectInfo)
+                Dim myObj As RectInfo = CType(Me.lHitRects.Item(i), RectInfo)
                 flgObjR = False
 
                 ' Example: rect X 40, Right 71, xOffset 3, EditWidth 16. StartX = Floor(43 / 16) =

@@ -675,33 +675,33 @@ Public Class Maps
         'ファイル書き込み
         For i As Integer = 0 To Layer.Count - 1
             '基本のレイヤー情報保存
-            FilePutObject(1, Layer(i).Name)
+            FilePutObject(1, Layer.Item(i).Name)
             ' Field order is name, EditWidth, EditHeight, EditCanvasWidth, EditCanvasHeight, ID,
             ' matching the loaders' ew, eh, nw, nh, layernum.
-            FilePutObject(1, Layer(i).EditWidth)
-            FilePutObject(1, Layer(i).EditHeight)
-            FilePutObject(1, Layer(i).EditCanvasWidth)
-            FilePutObject(1, Layer(i).EditCanvasHeight)
-            FilePutObject(1, Layer(i).ID)
+            FilePutObject(1, Layer.Item(i).EditWidth)
+            FilePutObject(1, Layer.Item(i).EditHeight)
+            FilePutObject(1, Layer.Item(i).EditCanvasWidth)
+            FilePutObject(1, Layer.Item(i).EditCanvasHeight)
+            FilePutObject(1, Layer.Item(i).ID)
 
             'マップセーブ
-            For x As Integer = 0 To Layer(i).EditCanvasWidth - 1
-                For y As Integer = 0 To Layer(i).EditCanvasHeight - 1
+            For x As Integer = 0 To Layer.Item(i).EditCanvasWidth - 1
+                For y As Integer = 0 To Layer.Item(i).EditCanvasHeight - 1
                     'データがあるかないか確認後保存
-                    If Layer(i).MapData(x, y) Is Nothing Then
+                    If Layer.Item(i).MapData(x, y) Is Nothing Then
                         ' A cell is either a single "-" token or three tokens: X, Y and chip ID.
                         ' Loaders read the first token and take the other two only when it is not
                         ' "-".
                         FilePutObject(1, "-")
-                    ElseIf Layer(i).MapData(x, y).ChipPicture Is Nothing Then
+                    ElseIf Layer.Item(i).MapData(x, y).ChipPicture Is Nothing Then
                         FilePutObject(1, "-")
                     Else
                         'データの書き込み
-                        FilePutObject(1, Layer(i).MapData(x, y).PicturePointX)
-                        FilePutObject(1, Layer(i).MapData(x, y).PicturePointY)
+                        FilePutObject(1, Layer.Item(i).MapData(x, y).PicturePointX)
+                        FilePutObject(1, Layer.Item(i).MapData(x, y).PicturePointY)
                         '書き込み
-                        If Layer(i).MapData(x, y).ChipPicture IsNot Nothing Then
-                            FilePutObject(1, Layer(i).MapData(x, y).ChipPicture.ID)
+                        If Layer.Item(i).MapData(x, y).ChipPicture IsNot Nothing Then
+                            FilePutObject(1, Layer.Item(i).MapData(x, y).ChipPicture.ID)
                         Else
                             FilePutObject(1, IDState.ID_OK)
 
@@ -718,10 +718,10 @@ Public Class Maps
             Next
 
             '後方情報
-            FilePutObject(1, Layer(i).Rank)
+            FilePutObject(1, Layer.Item(i).Rank)
             ' Loaders read exactly three trailing fields and then four reserve tokens per layer.
-            FilePutObject(1, Layer(i).InfiniteLoopEnable)
-            FilePutObject(1, Layer(i).ScrollScale)
+            FilePutObject(1, Layer.Item(i).InfiniteLoopEnable)
+            FilePutObject(1, Layer.Item(i).ScrollScale)
             '予約スペース
             FilePutObject(1, "(Reserve Space)")
             FilePutObject(1, "(Reserve Space)")
@@ -820,28 +820,28 @@ Public Class Maps
         'ファイル書き込み
         For i As Integer = 0 To Layer.Count - 1
             '基本のレイヤー情報保存
-            wr.WriteLine(Layer(i).Name)
-            wr.WriteLine(Layer(i).EditWidth)
-            wr.WriteLine(Layer(i).EditHeight)
-            wr.WriteLine(Layer(i).EditCanvasWidth)
-            wr.WriteLine(Layer(i).EditCanvasHeight)
-            wr.WriteLine(Layer(i).ID)
+            wr.WriteLine(Layer.Item(i).Name)
+            wr.WriteLine(Layer.Item(i).EditWidth)
+            wr.WriteLine(Layer.Item(i).EditHeight)
+            wr.WriteLine(Layer.Item(i).EditCanvasWidth)
+            wr.WriteLine(Layer.Item(i).EditCanvasHeight)
+            wr.WriteLine(Layer.Item(i).ID)
 
             'マップセーブ
-            For x As Integer = 0 To Layer(i).EditCanvasWidth - 1
-                For y As Integer = 0 To Layer(i).EditCanvasHeight - 1
+            For x As Integer = 0 To Layer.Item(i).EditCanvasWidth - 1
+                For y As Integer = 0 To Layer.Item(i).EditCanvasHeight - 1
                     'データがあるかないか確認後保存
-                    If Layer(i).MapData(x, y) Is Nothing Then
+                    If Layer.Item(i).MapData(x, y) Is Nothing Then
                         wr.WriteLine("-")
-                    ElseIf Layer(i).MapData(x, y).ChipPicture Is Nothing Then
+                    ElseIf Layer.Item(i).MapData(x, y).ChipPicture Is Nothing Then
                         wr.WriteLine("-")
                     Else
                         'データの書き込み
-                        wr.WriteLine(Layer(i).MapData(x, y).PicturePointX)
-                        wr.WriteLine(Layer(i).MapData(x, y).PicturePointY)
+                        wr.WriteLine(Layer.Item(i).MapData(x, y).PicturePointX)
+                        wr.WriteLine(Layer.Item(i).MapData(x, y).PicturePointY)
                         '書き込み
-                        If Layer(i).MapData(x, y).ChipPicture IsNot Nothing Then
-                            wr.WriteLine(Layer(i).MapData(x, y).ChipPicture.ID)
+                        If Layer.Item(i).MapData(x, y).ChipPicture IsNot Nothing Then
+                            wr.WriteLine(Layer.Item(i).MapData(x, y).ChipPicture.ID)
                         Else
                             wr.WriteLine(IDState.ID_OK)
 
@@ -858,9 +858,9 @@ Public Class Maps
             Next
 
             '後方情報
-            wr.WriteLine(Layer(i).Rank)
-            wr.WriteLine(Layer(i).InfiniteLoopEnable)
-            wr.WriteLine(Layer(i).ScrollScale)
+            wr.WriteLine(Layer.Item(i).Rank)
+            wr.WriteLine(Layer.Item(i).InfiniteLoopEnable)
+            wr.WriteLine(Layer.Item(i).ScrollScale)
             '予約スペース
             wr.WriteLine("(Reserve Space)")
             wr.WriteLine("(Reserve Space)")
@@ -1000,10 +1000,10 @@ Public Class Maps
                                 'チップの読み込み
                                 FileGetObject(1, chipIdx)
                                 '元もとの解像度
-                                Layer(newlyrnum).MapData(x, y).Width = CUShort(Layer(newlyrnum).EditWidth)
-                                Layer(newlyrnum).MapData(x, y).Height = CUShort(Layer(newlyrnum).EditHeight)
-                                Layer(newlyrnum).MapData(x, y).PicturePointX = CInt(data)
-                                Layer(newlyrnum).MapData(x, y).PicturePointY = CInt(pointY)
+                                Layer.Item(newlyrnum).MapData(x, y).Width = CUShort(Layer.Item(newlyrnum).EditWidth)
+                                Layer.Item(newlyrnum).MapData(x, y).Height = CUShort(Layer.Item(newlyrnum).EditHeight)
+                                Layer.Item(newlyrnum).MapData(x, y).PicturePointX = CInt(data)
+                                Layer.Item(newlyrnum).MapData(x, y).PicturePointY = CInt(pointY)
                                 'チップの設定
                                 Dim chipProv As MapChips = Projects.ChipPictures(chipIdx)
 
@@ -1012,7 +1012,7 @@ Public Class Maps
                                 ' of LoadMap.
                                 If chipProv IsNot Nothing Then
                                     '設定
-                                    Layer(newlyrnum).MapData(x, y).ChipPicture = chipProv
+                                    Layer.Item(newlyrnum).MapData(x, y).ChipPicture = chipProv
                                 Else
                                     Dim temperrmsgDescription As String
 
@@ -1022,7 +1022,7 @@ Public Class Maps
 
                                     Projects.LoadErrors.IntoError("マップチップが存在しません。", temperrmsgDescription)
 
-                                    Layer(newlyrnum).MapData(x, y) = Nothing
+                                    Layer.Item(newlyrnum).MapData(x, y) = Nothing
                                 End If
 
                             End If
@@ -1030,9 +1030,9 @@ Public Class Maps
                     Next
 
                     'その他情報
-                    FileGetObject(1, Layer(newlyrnum).Rank)
-                    FileGetObject(1, Layer(newlyrnum).InfiniteLoopEnable)
-                    FileGetObject(1, Layer(newlyrnum).ScrollScale)
+                    FileGetObject(1, Layer.Item(newlyrnum).Rank)
+                    FileGetObject(1, Layer.Item(newlyrnum).InfiniteLoopEnable)
+                    FileGetObject(1, Layer.Item(newlyrnum).ScrollScale)
 
                     '予約領域読み込み
                     FileGetObject(1, reserveStr)
@@ -1143,12 +1143,12 @@ Public Class Maps
                     If data <> "-" Then
 
                         '元もとの解像度
-                        Layer(newlyrnum).MapData(rnum, cx).Width = CUShort(Layer(newlyrnum).EditWidth)
-                        Layer(newlyrnum).MapData(rnum, cx).Height = CUShort(Layer(newlyrnum).EditHeight)
+                        Layer.Item(newlyrnum).MapData(rnum, cx).Width = CUShort(Layer.Item(newlyrnum).EditWidth)
+                        Layer.Item(newlyrnum).MapData(rnum, cx).Height = CUShort(Layer.Item(newlyrnum).EditHeight)
                         'X軸位置
-                        Layer(newlyrnum).MapData(rnum, cx).PicturePointX = CInt(data)
+                        Layer.Item(newlyrnum).MapData(rnum, cx).PicturePointX = CInt(data)
                         'Y軸位置
-                        FileGetObject(1, Layer(newlyrnum).MapData(rnum, cx).PicturePointY)
+                        FileGetObject(1, Layer.Item(newlyrnum).MapData(rnum, cx).PicturePointY)
                         'チップの読み込みと設定
                         Dim chipIdx As Integer
                         FileGetObject(1, chipIdx)
@@ -1156,7 +1156,7 @@ Public Class Maps
 
                         If chipProv IsNot Nothing Then
                             '設定
-                            Layer(newlyrnum).MapData(rnum, cx).ChipPicture = chipProv
+                            Layer.Item(newlyrnum).MapData(rnum, cx).ChipPicture = chipProv
                         Else
                             Dim temperrmsgDescription As String
 
@@ -1166,16 +1166,16 @@ Public Class Maps
 
                             Projects.LoadErrors.IntoError("マップチップが存在しません。", temperrmsgDescription)
 
-                            Layer(newlyrnum).MapData(rnum, cx) = Nothing
+                            Layer.Item(newlyrnum).MapData(rnum, cx) = Nothing
                         End If
                     End If
                 Next
             Next
 
             'その他情報
-            FileGetObject(1, Layer(newlyrnum).Rank)
-            FileGetObject(1, Layer(newlyrnum).InfiniteLoopEnable)
-            FileGetObject(1, Layer(newlyrnum).ScrollScale)
+            FileGetObject(1, Layer.Item(newlyrnum).Rank)
+            FileGetObject(1, Layer.Item(newlyrnum).InfiniteLoopEnable)
+            FileGetObject(1, Layer.Item(newlyrnum).ScrollScale)
 
             '予約領域読み込み
             FileGetObject(1, reserveStr)
@@ -1297,16 +1297,16 @@ Public Class Maps
                             'チップの読み込み
                             Dim chipIdx As Integer = CInt(stmRead.ReadLine)
                             '元もとの解像度
-                            Layer(layercount).MapData(op, cy).Width = CUShort(Layer(layercount).EditWidth)
-                            Layer(layercount).MapData(op, cy).Height = CUShort(Layer(layercount).EditHeight)
+                            Layer.Item(layercount).MapData(op, cy).Width = CUShort(Layer.Item(layercount).EditWidth)
+                            Layer.Item(layercount).MapData(op, cy).Height = CUShort(Layer.Item(layercount).EditHeight)
                             'X軸位置
-                            Layer(layercount).MapData(op, cy).PicturePointX = CInt(oneLine)
-                            Layer(layercount).MapData(op, cy).PicturePointY = CInt(rnum)
+                            Layer.Item(layercount).MapData(op, cy).PicturePointX = CInt(oneLine)
+                            Layer.Item(layercount).MapData(op, cy).PicturePointY = CInt(rnum)
                             'チップの設定
                             Dim chipProv As MapChips = Projects.ChipPictures(chipIdx)
                             If chipProv IsNot Nothing Then
                                 '設定
-                                Layer(layercount).MapData(op, cy).ChipPicture = chipProv
+                                Layer.Item(layercount).MapData(op, cy).ChipPicture = chipProv
                             Else
                                 Dim errorTitle As String, errorDescription As String
                                 errorTitle = "マップチップが存在しません。"
@@ -1316,16 +1316,16 @@ Public Class Maps
 
                                 Projects.LoadErrors.IntoError(errorTitle, errorDescription)
 
-                                Layer(layercount).MapData(op, cy) = Nothing
+                                Layer.Item(layercount).MapData(op, cy) = Nothing
                             End If
                         End If
                     Next
                 Next
 
                 'その他情報
-                Layer(layercount).Rank = CInt(stmRead.ReadLine)
-                Layer(layercount).InfiniteLoopEnable = CBool(stmRead.ReadLine)
-                Layer(layercount).ScrollScale = CDbl(stmRead.ReadLine)
+                Layer.Item(layercount).Rank = CInt(stmRead.ReadLine)
+                Layer.Item(layercount).InfiniteLoopEnable = CBool(stmRead.ReadLine)
+                Layer.Item(layercount).ScrollScale = CDbl(stmRead.ReadLine)
                 '予約領域読み込み
                 moveValStr = stmRead.ReadLine
                 moveValStr = stmRead.ReadLine
@@ -1407,9 +1407,9 @@ Public Class Maps
         For i = 0 To PutObjects.Count - 1
             ' Comparisons are strict, so an object exactly on the camera's left or top edge is not
             ' counted.
-            If Camera.X < PutObjects(i).X And Camera.X + Camera.RenderWidth > PutObjects(i).X And _
-                Camera.Y < PutObjects(i).Y And Camera.Y + Camera.RenderHeight > PutObjects(i).Y Then
-                ObjectsInCamera.Add(PutObjects(i))
+            If Camera.X < PutObjects.Item(i).X And Camera.X + Camera.RenderWidth > PutObjects.Item(i).X And _
+                Camera.Y < PutObjects.Item(i).Y And Camera.Y + Camera.RenderHeight > PutObjects.Item(i).Y Then
+                ObjectsInCamera.Add(PutObjects.Item(i))
             End If
         Next
 
@@ -1419,12 +1419,12 @@ Public Class Maps
     Public Sub SetRenderOffset(ByVal setX As Integer, ByVal setY As Integer)
         'レイヤーを調べる
         For i As Integer = 0 To Layer.Count - 1
-            For x As Integer = 0 To Layer(i).EditCanvasWidth - 1
-                For y As Integer = 0 To Layer(i).EditCanvasHeight - 1
+            For x As Integer = 0 To Layer.Item(i).EditCanvasWidth - 1
+                For y As Integer = 0 To Layer.Item(i).EditCanvasHeight - 1
                     ' The cell position is the offset plus the index times the map's block size.
                     ' For example, setX 100, x 3 and EditWidth 32 give Left 196.
-                    Layer(i).MapData(x, y).Left = setX + (x * EditWidth)
-                    Layer(i).MapData(x, y).Top = setY + (y * EditHeight)
+                    Layer.Item(i).MapData(x, y).Left = setX + (x * EditWidth)
+                    Layer.Item(i).MapData(x, y).Top = setY + (y * EditHeight)
                 Next
             Next
         Next
@@ -1435,12 +1435,12 @@ Public Class Maps
     Public Sub SetAlphaForAll(ByRef setAlpha As Integer)
         '全レイヤー
         For i As Integer = 0 To lLayer.Count - 1
-            lLayer(i).Alpha = setAlpha
+            lLayer.Item(i).Alpha = setAlpha
         Next
 
         '全配置オブジェクト
         For i As Integer = 0 To lPutObjects.Count - 1
-            lPutObjects(i).Alpha = setAlpha
+            lPutObjects.Item(i).Alpha = setAlpha
         Next
 
 
@@ -1518,7 +1518,7 @@ Public Class Maps
         ' Rank.
         For i = 0 To SortLayerIndex.Count - 1
             For o = i To SortLayerIndex.Count - 1
-                If Layer(SortLayerIndex(i)).Rank > Layer(SortLayerIndex(o)).Rank Then
+                If Layer.Item(SortLayerIndex(i)).Rank > Layer.Item(SortLayerIndex(o)).Rank Then
                     tVal = SortLayerIndex(o)
                     SortLayerIndex(o) = SortLayerIndex(i)
                     SortLayerIndex(i) = tVal
@@ -1714,9 +1714,9 @@ Public Class Maps
         For ii = 0 To Layer.Count - 1
             ' ii is the draw slot and i the layer index. lObjectSortList is indexed by ii.
             i = SortLayerIndex.Item(ii)
-            If Layer(i).flgDrawEnable Then
+            If Layer.Item(i).flgDrawEnable Then
                 'オブジェクトのリストを参照
-                Layer(i).RenderChips(Camera.X, Camera.Y, tmpx, tmpy, ChangeLockCamera, flgLockCamera)
+                Layer.Item(i).RenderChips(Camera.X, Camera.Y, tmpx, tmpy, ChangeLockCamera, flgLockCamera)
                 'レンダー
                 For n = 0 To lObjectSortList(ii).Count - 1
                     ' The For bound is evaluated once, while dead objects are removed inside the

@@ -294,7 +294,7 @@ End Class
 
         ' The source rectangle is copied onto a bitmap cleared to black. Transparent pixels of the
         ' frame therefore come out black on g.
-        srcPct = PictureResourceList.ResourceItems.Item(lPictureID).PictureBitMap
+        srcPct = PictureResourceList.ResourceItems(lPictureID).PictureBitMap
         srcBmp = New System.Drawing.Bitmap(Me.lAnimationRects.Item(Frame).Width, Me.lAnimationRects.Item(Frame).Height)
         srcRect = New System.Drawing.Rectangle(CInt(Me.lAnimationRects.Item(Frame).X), CInt(Me.lAnimationRects.Item(Frame).Y), Me.lAnimationRects.Item(Frame).Width, Me.lAnimationRects.Item(Frame).Height)
         srcGrp = System.Drawing.Graphics.FromImage(srcBmp)

@@ -49,7 +49,7 @@ Public Class Param_HitRectInfo
 
     Public Function GetRect(putobj As MapPutObject) As RectInfo
         Dim ret As RectInfo = CType(putobj.lHitRects. _
-                                    Item(RectID), RectInfo)
+                                    SearchIDItem(RectID), RectInfo)
 
 
         If ret IsNot Nothing Then
@@ -68,7 +68,7 @@ Public Class Param_HitRectInfo
 
     Public Function GetRect(obj As MapObjects) As RectInfo
         Dim ret As RectInfo = CType(obj.HitRects. _
-                                    Item(RectID), RectInfo)
+                                    SearchIDItem(RectID), RectInfo)
 
 
         If ret IsNot Nothing Then

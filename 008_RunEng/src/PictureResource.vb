@@ -459,7 +459,7 @@ Public Class PictureResourceList : Implements IDisposable
 
     Public Shared ReadOnly Property IDPicture(ByVal ID As Integer) As PictureResource
         Get
-            Return ResourceItems.Item(ID)
+            Return ResourceItems(ID)
         End Get
     End Property
 

@@ -487,7 +487,7 @@ Public Class Projects
                             Dim setCopyLayer As Integer = -1
                             Dim MinRank As Integer
                             Dim MaxTypeLayer1Id As Integer = 0
-                            MinRank = bufMap.Layer(0).Rank
+                            MinRank = bufMap.Layer.Item(0).Rank
                             Dim MaxTypeLayer2Id As Integer = 0
                             Dim MinTypeLayerID As Integer = 0
                             Dim equalRankCheck As Boolean = False
@@ -1194,7 +1194,7 @@ Public Class Projects
                 ObjectFileList.Add(BufObjFile)
                 ' The ID is set by index j, which holds only if Add appends each object at the end
                 ' of the list.
-                ObjectFileList(j).ID = CInt(b.ReadLine())
+                ObjectFileList.Item(j).ID = CInt(b.ReadLine())
                 j += 1
             Loop
             WaitInfo.SetWaitMsg("マップリストを読み込んでいます...")
@@ -1297,9 +1297,9 @@ Public Class Projects
             For i = 0 To PictureResourceList.ResourceItems.Count - 1
                 ' Only pictures with SaveEnable are written, so the others are dropped from the
                 ' project file.
-                If PictureResourceList.ResourceItems(i).SaveEnable = True Then
-                    b.WriteLine(PictureResourceList.ResourceItems(i).FileName)
-                    b.WriteLine(PictureResourceList.ResourceItems(i).ID)
+                If PictureResourceList.ResourceItems.Item(i).SaveEnable = True Then
+                    b.WriteLine(PictureResourceList.ResourceItems.Item(i).FileName)
+                    b.WriteLine(PictureResourceList.ResourceItems.Item(i).ID)
                 End If
             Next
         Else
@@ -1310,15 +1310,15 @@ Public Class Projects
 
         b.WriteLine("[EOF]")
         For bfs = 0 To ObjectFileList.Count - 1
-            b.WriteLine(ObjectFileList(bfs).FileName)
-            b.WriteLine(ObjectFileList(bfs).ID)
+            b.WriteLine(ObjectFileList.Item(bfs).FileName)
+            b.WriteLine(ObjectFileList.Item(bfs).ID)
         Next
         b.WriteLine("[EOF]")
         For bps = 0 To MapFileList.Count - 1
             ' ".map" is added here because the list keeps file names without it.
-            b.WriteLine(MapFileList(bps).FileName & ".map")
-            b.WriteLine(CStr(MapFileList(bps).ID) & "," & MapFileList(bps).StringTag)
-            b.WriteLine(MapFileList(bps).GroupId)
+            b.WriteLine(MapFileList.Item(bps).FileName & ".map")
+            b.WriteLine(CStr(MapFileList.Item(bps).ID) & "," & MapFileList.Item(bps).StringTag)
+            b.WriteLine(MapFileList.Item(bps).GroupId)
         Next
 
         b.WriteLine("[EOF]")
@@ -1331,7 +1331,7 @@ Public Class Projects
         b.Dispose()
 
         For Bufn = 0 To ObjectFileList.Count - 1
-            ObjectFileList(Bufn).Save()
+            ObjectFileList.Item(Bufn).Save()
         Next
 
         lChipPictures.Save(ResourcePath & "MapChip.chp")

@@ -101,14 +101,14 @@ Public Class PutObjectList
         Dim cntID As Integer = 0
         Do
             SetRunObject = True
-            With Me(cntID)
+            With Me.Item(cntID)
                 ' Objects with OutCameraActivate skip the camera test and always run. Their
                 ' IsCameraIn is left as it was, and HitChk ignores it for them.
                 If Not .ObjectInformation.OutCameraActivate Then
 
                     'カメラの範囲内に収まっているオブジェクトをあらかじめ判定しておく
                     SetRunObject = True
-                    With Me(cntID)
+                    With Me.Item(cntID)
                         Dim Point1, Point2, Point3, Point4 As Point
 
                         Point1.X = .X + .Width
@@ -130,7 +130,7 @@ Public Class PutObjectList
                             ' RunObj is filled before the death check. An object removed
                             ' further down therefore stays in RunObj and still gets AddSpeed
                             ' and CheckMoveGroupItem this frame.
-                            RunObj.Add(Me(cntID))
+                            RunObj.Add(Me.Item(cntID))
                         End If
 
                         'カメラ範囲内かどうかを設定する
@@ -141,7 +141,7 @@ Public Class PutObjectList
                         End If
                     End With
                 Else
-                    RunObj.Add(Me(cntID))
+                    RunObj.Add(Me.Item(cntID))
                 End If
 
                 'もうすでに死亡しているなら、この後の処理を行わない。
@@ -169,8 +169,8 @@ Public Class PutObjectList
                         If RemoveObjFlag Then
                             ' StringEng is disposed before RemoveAt, while the object can
                             ' still be reached by index.
-                            If Me(cntID).StringEng IsNot Nothing Then
-                                Me(cntID).StringEng.Dispose()
+                            If Me.Item(cntID).StringEng IsNot Nothing Then
+                                Me.Item(cntID).StringEng.Dispose()
                             End If
                             Me.RemoveAt(cntID)
                         End If
@@ -318,14 +318,14 @@ Public Class PutObjectList
         For cntID As Integer = 0 To Me.Count - 1
             'オブジェクトのチェック
             camIn = True
-            If Not Me(cntID).ObjectInformation.OutCameraActivate Then
-                camIn = Me(cntID).IsCameraIn
+            If Not Me.Item(cntID).ObjectInformation.OutCameraActivate Then
+                camIn = Me.Item(cntID).IsCameraIn
             End If
 
             If camIn Then
                 ' Only ret is used; chk is discarded.
-                Me(cntID).HitObjectCheck(chk, ret)
-                If ret Then hitObjs.Add(Me(cntID))
+                Me.Item(cntID).HitObjectCheck(chk, ret)
+                If ret Then hitObjs.Add(Me.Item(cntID))
             End If
         Next
     End Sub
@@ -1404,7 +1404,7 @@ Public Class PutObjectList
             ' RefObjectList; only Add(X, Y, ObjectID) and InputLoadStr pass it on.
             Objects = value
             For cntID As Integer = 0 To Count - 1
-                Me(cntID).RefObjectList = Objects
+                Me.Item(cntID).RefObjectList = Objects
             Next
         End Set
     End Property
@@ -1435,14 +1435,14 @@ Public Class PutObjectList
         End With
 
         MyBase.Add(NewMapPutObj)
-        If Me(Me.Count - 1).ObjectInformation Is Nothing Then
+        If Me.Item(Me.Count - 1).ObjectInformation Is Nothing Then
             Add = AddResult.Err
             Me.RemoveAt(Me.Count - 1)
         Else
             Add = AddResult.OK
 
-            If Me(Me.Count - 1).TraceEnable Then
-                SetTraceObject(Me(Me.Count - 1))
+            If Me.Item(Me.Count - 1).TraceEnable Then
+                SetTraceObject(Me.Item(Me.Count - 1))
             End If
 
         End If
@@ -1465,7 +1465,7 @@ Public Class PutObjectList
 
     Public Overrides Sub OnAdd(ByVal ListIndex As Integer)
         ' Without a map, no render rank is set.
-        If lMap IsNot Nothing Then lMap.SetRenderPutObjRank(Me(ListIndex))
+        If lMap IsNot Nothing Then lMap.SetRenderPutObjRank(Me.Item(ListIndex))
     End Sub
 
     ''' <summary>

@@ -135,7 +135,7 @@ Imports System.Runtime.InteropServices.DllImportAttribute
     Public Function GetEventStartItem(ByVal refStartList As EventStartList) As EventStartList.EventStartListItem
         Dim rItem As EventStartList.EventStartListItem
 
-        rItem = refStartList.Item(Me.lEventStartID)
+        rItem = refStartList(Me.lEventStartID)
         If Not rItem Is Nothing Then
             If rItem.StringTag <> Me.lStartItemStrTag Then
                 If (rItem.StringTag <> "[---none---]") And (Me.lStartItemStrTag <> "[---none---]") Then

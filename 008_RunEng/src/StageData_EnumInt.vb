@@ -40,7 +40,7 @@ Public Class StageData_EnumInt
 
             If (Me.lEnumItem IsNot Nothing) Then
                 For I = 0 To Me.lEnumItem.Count - 1
-                    .lEnumItem.add(Me.lEnumItem(I).Clone())
+                    .lEnumItem.add(Me.lEnumItem.Item(I).Clone())
                 Next
             End If
         End With
@@ -228,9 +228,9 @@ Public Class StageData_EnumInt
             outStr &= lEnumItem.Count & vbCrLf
 
             For I = 0 To lEnumItem.Count - 1
-                outStr &= lEnumItem(I).Name & vbCrLf
-                outStr &= lEnumItem(I).Value & vbCrLf
-                outStr &= lEnumItem(I).ID & vbCrLf
+                outStr &= lEnumItem.Item(I).Name & vbCrLf
+                outStr &= lEnumItem.Item(I).Value & vbCrLf
+                outStr &= lEnumItem.Item(I).ID & vbCrLf
             Next
         End If
 

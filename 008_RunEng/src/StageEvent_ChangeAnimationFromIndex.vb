@@ -40,7 +40,7 @@
                 Return IStageEvent.RunInfo.Done
             End If
 
-            Dim animID As Integer = item.ObjectInformation.Animations(index).ID
+            Dim animID As Integer = item.ObjectInformation.Animations.Item(index).ID
 
             item.ShowAnimationId = animID
         Next

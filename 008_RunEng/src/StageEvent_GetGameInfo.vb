@@ -51,9 +51,9 @@ Public Class StageEvent_GetGameInfo
             ' Both map sizes are taken from the first layer only, so the map must have at least
             ' one layer.
             Case Param_GetGameInfo.DataInfo.MapSizeX
-                reval = inpData.Map.Layer(0).EditCanvasWidth
+                reval = inpData.Map.Layer.Item(0).EditCanvasWidth
             Case Param_GetGameInfo.DataInfo.MapSizeY
-                reval = inpData.Map.Layer(0).EditCanvasHeight
+                reval = inpData.Map.Layer.Item(0).EditCanvasHeight
             Case Param_GetGameInfo.DataInfo.TimeFromStart
                 reval = inpData.RunProject.TimeBetweenStart
         End Select

@@ -63,7 +63,7 @@ Public Class StageEvent_ObjectCreate
 
         ' The last entry is taken as the object just added, which relies on Add appending to
         ' the end.
-        Dim buf As MapPutObject = MyParam.Map.PutObjects(MyParam.Map.PutObjects.Count - 1)
+        Dim buf As MapPutObject = MyParam.Map.PutObjects.Item(MyParam.Map.PutObjects.Count - 1)
 
         buf.SetupLoadPutObj(True)
         ' The tag joins the current time text, the tick count and the counter. The data item

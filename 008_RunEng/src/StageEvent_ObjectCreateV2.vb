@@ -46,7 +46,7 @@ Public Class StageEvent_ObjectCreateV2
         End If
         ' This assumes Add appends the new object at the end of PutObjects. If Add ever
         ' inserts elsewhere, the wrong object would be configured here.
-        Dim putobj = p.Map.PutObjects(p.Map.PutObjects.Count - 1)
+        Dim putobj = p.Map.PutObjects.Item(p.Map.PutObjects.Count - 1)
         putobj.SetupLoadPutObj(True)
         ' The tag joins the current date and time, the milliseconds from timeGetTime and a
         ' shared counter. The counter keeps tags apart for objects created within the same

@@ -138,7 +138,6 @@ Partial Public Class EditEvent
             Return lEditEventList
         End Get
         Set(value As RunEng.EventList)
-            lEditOutsideEventList = True
             SetEventList(value)
         End Set
     End Property
@@ -152,7 +151,6 @@ Partial Public Class EditEvent
             Dim beforeID As Integer = -1
             If cmbEventStart.SelectedStartItem IsNot Nothing Then beforeID = cmbEventStart.SelectedStartItem.ID
             lStartInfo = value
-            lEditOutsideEventList = False
             cmbEventStart.ShowEventStartList = value
             If value Is Nothing Then
                 cmbEventStart.Items.Clear()
@@ -409,9 +407,9 @@ Partial Public Class EditEvent
 
     Private Sub EventEditHistory_Changed(sender As Object, e As EventArgs) Handles EventEditHistory.UndoItemAdd, EventEditHistory.UndoItemNone, EventEditHistory.RedoItemAdd, EventEditHistory.RedoItemNone
         btnUndo.Enabled = EventEditHistory.CanUndo
-        mnuUndo.Enabled = btnUndo.Enabled
+        mnuUndo.Enabled = EventEditHistory.CanUndo
         btnRedo.Enabled = EventEditHistory.CanRedo
-        mnuRedo.Enabled = btnRedo.Enabled
+        mnuRedo.Enabled = EventEditHistory.CanRedo
     End Sub
 #End Region
 
@@ -473,10 +471,10 @@ Partial Public Class EditEvent
         Dim block As RunEng.EventStartList.EventStartListItem = lstEventBlocks.SelectedEventBlock
         If block Is Nothing Then Exit Sub
         DoEdit("イベントブロック「" & block.Name & "」の追加", Sub()
-                                                          Dim index As Integer = -1
-                                                          EventFlow.AddEventBlock(block, rdoInsert.Checked, index)
-                                                          SelectRow(index)
-                                                      End Sub)
+            Dim index As Integer = -1
+            EventFlow.AddEventBlock(block, rdoInsert.Checked, index)
+            SelectRow(index)
+        End Sub)
     End Sub
 
     Private Sub btnComment_Click(sender As Object, e As EventArgs) Handles btnComment.Click
@@ -485,13 +483,13 @@ Partial Public Class EditEvent
             If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
             ' 1 行を 1 つのコメントコマンドにする
             DoEdit("コメントの追加", Sub()
-                                    For Each line As String In dlg.CommentLineList
-                                        Dim item As RunEng.EventList.EventListItem = AddCommand(FindPart(GetType(RunEng.StageEvent_Comment)))
-                                        item.Parameter.lEditListItem(0).setValue = line
-                                        item.Parameter.AcceptEdit(0)
-                                    Next
-                                    EventFlow.UpdateList()
-                                End Sub)
+                For Each line As String In dlg.CommentLineList
+                    Dim item As RunEng.EventList.EventListItem = AddCommand(FindPart(GetType(RunEng.StageEvent_Comment)))
+                    item.Parameter.lEditListItem(0).setValue = line
+                    item.Parameter.AcceptEdit(0)
+                Next
+                EventFlow.UpdateList()
+            End Sub)
         End Using
     End Sub
 
@@ -500,9 +498,9 @@ Partial Public Class EditEvent
         Using dlg As New frmEditExpression(lEditProject, lEditEventList, lEditObject)
             If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
             DoEdit("プログラム計算の追加", Sub()
-                                          AddCommand(FindPart(GetType(RunEng.StageEvent_IntDataBaseProgramCalc))).Parameter = dlg.OutputEventParam
-                                          EventFlow.UpdateList()
-                                      End Sub)
+                AddCommand(FindPart(GetType(RunEng.StageEvent_IntDataBaseProgramCalc))).Parameter = dlg.OutputEventParam
+                EventFlow.UpdateList()
+            End Sub)
         End Using
     End Sub
 
@@ -549,11 +547,11 @@ Partial Public Class EditEvent
     Private Sub btnAllSerial_Click(sender As Object, e As EventArgs) Handles btnAllSerial.Click, btnAllPararel.Click
         Dim pararel As Boolean = sender Is btnAllPararel
         DoEdit(If(pararel, "全コマンドの並列化", "全コマンドの直列化"), Sub()
-                                                                 For i As Integer = 0 To lEditEventList.Count - 1
-                                                                     SetRunQuick(lEditEventList.Item(i), pararel)
-                                                                 Next
-                                                                 EventFlow.UpdateList()
-                                                             End Sub)
+            For i As Integer = 0 To lEditEventList.Count - 1
+                SetRunQuick(lEditEventList.Item(i), pararel)
+            Next
+            EventFlow.UpdateList()
+        End Sub)
     End Sub
 
     ''' <summary>行番号欄のクリック：左ボタンで並列/直列、右ボタンで一時停止ポイントを切り替えます。</summary>
@@ -561,22 +559,23 @@ Partial Public Class EditEvent
         Dim item As RunEng.EventList.EventListItem = lEditEventList.Item(e.Index)
         If item Is Nothing Then Exit Sub
         DoEdit("実行設定の変更", Sub()
-                                  If e.MouseButton = MouseButtons.Right Then
-                                      item.BreakPoint = Not item.BreakPoint
-                                  Else
-                                      SetRunQuick(item, Not item.NextRunQuick)
-                                  End If
-                                  EventFlow.UpdateList()
-                              End Sub)
+            If e.MouseButton = MouseButtons.Right Then
+                item.BreakPoint = Not item.BreakPoint
+            Else
+                SetRunQuick(item, Not item.NextRunQuick)
+            End If
+            EventFlow.UpdateList()
+        End Sub)
     End Sub
 
     Private Sub mnuSetBreakpoint_Click(sender As Object, e As EventArgs) Handles mnuSetBreakpoint.Click
         DoEdit("一時停止ポイントの設定", Sub()
-                                      For Each row As ProgramListUI.ProgramListItem In EventFlow.SelectedItems
-                                          CType(row.Tag, RunEng.EventList.EventListItem).BreakPoint = Not CType(row.Tag, RunEng.EventList.EventListItem).BreakPoint
-                                      Next
-                                      EventFlow.UpdateList()
-                                  End Sub)
+            For Each row As ProgramListUI.ProgramListItem In EventFlow.SelectedItems
+                Dim item As RunEng.EventList.EventListItem = row.Tag
+                item.BreakPoint = Not item.BreakPoint
+            Next
+            EventFlow.UpdateList()
+        End Sub)
     End Sub
 
     Private Sub EventFlow_SelectedIndexChanged(sender As Object, e As EventArgs) Handles EventFlow.SelectedIndexChanged
@@ -623,19 +622,19 @@ Partial Public Class EditEvent
     Private Sub PasteCommand()
         If lEditEventList Is Nothing OrElse CopyEventBuffer.Count = 0 Then Exit Sub
         DoEdit("貼り付け", Sub()
-                              Dim pasted As New List(Of RunEng.EventList.EventListItem)
-                              Dim index As Integer = -1
-                              For Each item As RunEng.EventList.EventListItem In CopyEventBuffer
-                                  EventFlow.AddEventListItem(item, rdoInsert.Checked, True, index)
-                                  pasted.Add(lEditEventList.Item(index))
-                              Next
-                              If CopySource IsNot lEditEventList Then
-                                  copyProc = New CopyEventTools.CopyEvent
-                                  copyProc.LinkEventDataItem(LinkList(CopyEventBuffer, CopyEventData), CopyObjectData, LinkList(pasted, lEditEventList.Datas), lEditObject)
-                                  EditLocalDB.UpdateList()
-                              End If
-                              SelectRow(index)
-                          End Sub)
+            Dim pasted As New List(Of RunEng.EventList.EventListItem)
+            Dim index As Integer = -1
+            For Each item As RunEng.EventList.EventListItem In CopyEventBuffer
+                EventFlow.AddEventListItem(item, rdoInsert.Checked, True, index)
+                pasted.Add(lEditEventList.Item(index))
+            Next
+            If CopySource IsNot lEditEventList Then
+                copyProc = New CopyEventTools.CopyEvent
+                copyProc.LinkEventDataItem(LinkList(CopyEventBuffer, CopyEventData), CopyObjectData, LinkList(pasted, lEditEventList.Datas), lEditObject)
+                EditLocalDB.UpdateList()
+            End If
+            SelectRow(index)
+        End Sub)
     End Sub
 
     ''' <summary>CopyEvent は 2 つのイベントを行ごとに対応させるので、コマンドの並びだけのイベントを作ります。</summary>
@@ -718,7 +717,6 @@ Partial Public Class EditEvent
             si.Events = New RunEng.EventList
             si.Events.ListID = si.ID
         End If
-        lEditOutsideEventList = False
         SetEventList(si.Events)
         btnMultiRun_Obj.Checked = si.MultiRunEnable_Obj
         btnMultiRun_PutObj.Checked = si.MultiRunEnable_PutObj

@@ -48,9 +48,8 @@ Public Class DataStoreTests
             IO.File.Delete(file)
 
             Assert.Equal(src.OutputSaveStr(False), loaded.OutputSaveStr(False))
-            Assert.Equal({StageDatabaseItem.DataType.Int, StageDatabaseItem.DataType.Dbl, StageDatabaseItem.DataType.Str,
-                          StageDatabaseItem.DataType.ConnectPoint, StageDatabaseItem.DataType.None},
-                         Enumerable.Range(0, 5).Select(Function(n) loaded(n).DataTypeIs))
+            Assert.Equal({"Int", "Dbl", "Str", "ConnectPoint", "None"},
+                         Enumerable.Range(0, 5).Select(Function(n) loaded(n).DataTypeIs.ToString))
             Assert.Equal("a" & vbCrLf & "b", CType(loaded(2).Value, StageData_String).Value)
             Assert.Equal(4, CType(loaded(3).Value, StageData_ConnectPoint).Value.ConnectPointID)
             ' IDs survive, so an ID path taken from the source finds the loaded item in its own base.
