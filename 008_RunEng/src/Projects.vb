@@ -1180,6 +1180,7 @@ Public Class Projects
                 Loop
             Else
                 PictureResourceList.LoadBinary(lImgPackFullName)
+                b.ReadLine() ' SaveProject writes [EOF] after [pbin] too
             End If
 
             WaitInfo.SetWaitMsg("オブジェクトを読み込んでいます...")
@@ -1265,6 +1266,8 @@ Public Class Projects
             If lTrace IsNot Nothing Then lTrace.Clear()
             If StageDatas IsNot Nothing Then StageDatas.Clear()
             If lEventBlocks IsNot Nothing Then lEventBlocks.Clear()
+            ObjectFileList.Clear() : MapFileList.Clear() : CommandFileList.Clear()
+            PictureResourceList.ResourceItems.Clear() : lChipPictures.Clear() : StageKey.Clear() : lStageEnumList.Clear()
         End Try
         Return rv
     End Function

@@ -155,7 +155,7 @@ Partial Class DataItemViewer
         '
         Me.lstObjects.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lstObjects.EditEnable = False
-        Me.lstObjects.dz = Nothing
+        Me.lstObjects.ObjectFileList = Nothing
         Me.lstObjects.EditProject = Nothing
         Me.lstObjects.Location = New System.Drawing.Point(0, 0)
         Me.lstObjects.Name = "lstObjects"

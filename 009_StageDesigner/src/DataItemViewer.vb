@@ -17,7 +17,7 @@ Public Class DataItemViewer
             Me.PutObjs.RunProject = lRunProject
 
             Me.lstObjects.EditProject = Me.lRunProject
-            Me.lstObjects.dz = Me.lRunProject.ObjectFileList
+            Me.lstObjects.ObjectFileList = Me.lRunProject.ObjectFileList
         End Set
     End Property
 

@@ -1846,7 +1846,7 @@ Public Class EditEventParameter
                     Dim selectobj As New EditObjectList
                     With selectobj
                         .EditEnable = False
-                        .dz = lEditProject.ObjectFileList
+                        .ObjectFileList = lEditProject.ObjectFileList
                     End With
 
                     Dim diag As New frmStandardDiag(selectobj)
@@ -2670,7 +2670,7 @@ Public Class EditEventParameter
         If lSelectedEditItem Is Nothing Then Exit Sub
         Dim diag As frmStandardDiag
         Dim setobj As New EditObjectList
-        setobj.dz = lEditProject.ObjectFileList
+        setobj.ObjectFileList = lEditProject.ObjectFileList
 
         diag = New frmStandardDiag(setobj)
 

@@ -408,7 +408,7 @@ Public Class EditIfParameterInformation
     Private Sub setObject()
         Dim lobject As Param_If_Object = lsetCompVal
         Dim editList As New EditObjectList
-        editList.EditObjectSet = lEditProject.ObjectFileList
+        editList.ObjectFileList = lEditProject.ObjectFileList
         Dim editdiag As New frmStandardDiag(editList)
 
         editdiag.Information = "設定するオブジェクトを選択してください。"

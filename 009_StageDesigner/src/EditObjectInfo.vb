@@ -232,7 +232,7 @@ Public Class EditObjectInfo
     Private Sub btnSetColorFromObj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSetColorFromObj.Click
         ' The picker lists the project's ObjectFileList, and its selection supplies the colour.
         Dim fLib As New EditObjectList
-        fLib.ItemManageList = lEditProject.ObjectFileList
+        fLib.ObjectFileList = lEditProject.ObjectFileList
 
         Using dlgSelect As New frmStandardDiag(fLib)
             dlgSelect.Information = "色情報を参照するオブジェクトを選択してください。"

@@ -76,7 +76,7 @@ Partial Class EditSounds
         'btnAddSound
         '
         Me.btnAddSound.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.btnAddSound.Image = My.Resources.Resources.CD
+        Me.btnAddSound.Image = My.Resources.Resources.CD.ToBitmap()
         Me.btnAddSound.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btnAddSound.Name = "btnAddSound"
         Me.btnAddSound.Text = "サウンドファイル（wav・ogg）をプロジェクトに追加します。"
@@ -115,7 +115,7 @@ Partial Class EditSounds
         '
         'btnSetRule
         '
-        Me.btnSetRule.Image = My.Resources.Resources.Ref2
+        Me.btnSetRule.Image = My.Resources.Resources.Ref2.ToBitmap()
         Me.btnSetRule.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btnSetRule.Name = "btnSetRule"
         Me.btnSetRule.Text = "ルールを適用"

@@ -97,7 +97,7 @@ Partial Class ObjectMotionList
         'btnEditRoute
         '
         Me.btnEditRoute.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.btnEditRoute.Image = My.Resources.Resources.Walk1
+        Me.btnEditRoute.Image = My.Resources.Resources.Walk1.ToBitmap()
         Me.btnEditRoute.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btnEditRoute.Name = "btnEditRoute"
         Me.btnEditRoute.Text = "選択されているモーションの移動経路を編集します。"

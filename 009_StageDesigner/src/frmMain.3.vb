@@ -79,8 +79,8 @@ Partial Public Class frmMain
                         End If
                     End If
 
-                    EditObjects.dz = EditProjects.ObjectFileList
-                    PutObjects.dz = EditProjects.ObjectFileList
+                    EditObjects.ObjectFileList = EditProjects.ObjectFileList
+                    PutObjects.ObjectFileList = EditProjects.ObjectFileList
 
                     EditSoundUI.EditSoundData = Projects.SoundDatas
 

@@ -100,7 +100,7 @@ Partial Class lstPutObjectProperty
         'btnCameraFocus
         '
         Me.btnCameraFocus.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.btnCameraFocus.Image = My.Resources.Resources.Monitor
+        Me.btnCameraFocus.Image = My.Resources.Resources.Monitor.ToBitmap()
         Me.btnCameraFocus.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btnCameraFocus.Name = "btnCameraFocus"
         Me.btnCameraFocus.Text = "選択されている配置オブジェクトにカメラを追従させます（もう一度押すと解除）。"
@@ -108,7 +108,7 @@ Partial Class lstPutObjectProperty
         'btnDataItem
         '
         Me.btnDataItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.btnDataItem.Image = My.Resources.Resources.lst
+        Me.btnDataItem.Image = My.Resources.Resources.lst.ToBitmap()
         Me.btnDataItem.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btnDataItem.Name = "btnDataItem"
         Me.btnDataItem.Text = "選択されている配置オブジェクトのデータアイテムの初期値を設定します。"

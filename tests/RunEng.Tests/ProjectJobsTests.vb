@@ -1,0 +1,307 @@
+' The engine's jobs as the editor and RunWnd use them: a project made with Projects.New (edit mode),
+' saved, opened again from its file (play mode) and played with RunLoop on a window.
+Public Class ProjectJobsTests
+    Implements IDisposable
+
+    Private ReadOnly lDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+    Private ReadOnly lPrj As String = IO.Path.Combine(lDir, "Game.prj", "Game.prj")
+    Private lFlag, lCount, lTrace As StageDatabaseItem
+    Private lMap2ID As Integer
+    Private lGame As Projects
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If lGame IsNot Nothing Then lGame.Dispose()
+        Try
+            IO.Directory.Delete(lDir, True)
+        Catch
+        End Try
+    End Sub
+
+    ' The picture MapEditTools adds to the shared pictures once per process (ID 30, not saved).
+    Private Shared lMarker As PictureResource
+
+    ' The lists a new process starts without; Projects keeps them Shared and loads them only while empty.
+    Private Shared Sub ClearSharedLists()
+        If lMarker Is Nothing Then lMarker = PictureResourceList.ResourceItems(30)
+        PictureResourceList.ResourceItems.Clear()
+        Projects.ChipPictures?.Clear()
+        Projects.SoundDatas?.Clear()
+    End Sub
+
+#Region "Building a project as the editor does"
+    Private Shared Function DbItem(p As Projects, name As String, value As Integer) As StageDatabaseItem
+        Dim item As New StageDatabaseItem With {.Name = name, .StringTag = StageDatabaseItem.MakeStringTag()}
+        item.Value = New StageData_Int With {.Value = value}
+        p.StageDatas.Add(item, True)
+        Return item
+    End Function
+
+    Private Shared Sub SetEdit(q As EventParameter, row As Integer, value As Object)
+        q.Item(row).setValue = value
+        Assert.Equal(EventParameter.AcceptInfo.OK, q.AcceptEdit(row))
+    End Sub
+
+    Private Shared Sub AddEvent(ev As EventList, id As Integer, Optional setup As Action(Of EventParameter) = Nothing)
+        Dim item As New EventList.EventListItem(0, True)
+        item.EventID = id
+        item.Parameter = EventEngine.EventDB(id).RunEventObject.CreateParamObject(True)
+        If setup IsNot Nothing Then setup(item.Parameter)
+        ev.Add(item)
+    End Sub
+
+    Private Shared Function DbRef(item As StageDatabaseItem) As StageEventParam_DataBase
+        Dim r As New StageEventParam_DataBase
+        r.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
+        r.SetDataItem(item, item.ParentBase)
+        Return r
+    End Function
+
+    ' Condition "item op value" for If / While.
+    Private Shared Sub SetCondition(q As EventParameter, item As StageDatabaseItem, op As Param_If.CompareParam, value As Integer)
+        Dim c1 As New Param_If_IntFromDataBase
+        c1.ReferenceDataParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
+        c1.ReferenceDataParam.SetDataItem(item, item.ParentBase)
+        SetEdit(q, 0, c1) : SetEdit(q, 1, op) : SetEdit(q, 2, New Param_If_Int With {.IntValue = value})
+    End Sub
+
+    ' item = item * mul + add, as two data item events.
+    Private Shared Sub AddCalc(ev As EventList, item As StageDatabaseItem, mul As Integer, add As Integer)
+        For Each e In {New With {.ID = 66, .V = mul}, New With {.ID = 65, .V = add}}
+            Dim v As Integer = e.V
+            AddEvent(ev, e.ID, Sub(q)
+                                   SetEdit(q, 0, DbRef(item)) : SetEdit(q, 2, DbRef(item)) : SetEdit(q, 3, v)
+                               End Sub)
+        Next
+    End Sub
+
+    Private Shared Function MakeMap(p As Projects, name As String, chip As MapChips, floorRow As Integer) As Maps
+        p.AddMapDataBase(name & ".map")
+        Dim m As Maps = p.MapFileList.MapOfLastIndex().NewMap(10 * 32, 8 * 32, 32, 32, Nothing)
+        m.LayerAdd("layer1")
+        For x = 0 To 9
+            m.Layer.Item(0).PutChip(x, floorRow, 0, 0, chip)
+            m(x, floorRow) = Maps.TH_NOT
+        Next
+        Return m
+    End Function
+
+    ' 10 x 8 cells of 32: stage1 (floor on row 7) and stage2 (floor on row 5), each with the object
+    ' "player" placed at (96, 64); its create event is filled by makeEvents.
+    Private Sub MakeProject(makeEvents As Action(Of EventList, MapObjects))
+        ClearSharedLists()
+        If lMarker IsNot Nothing Then PictureResourceList.ResourceItems.Add(lMarker)
+        Dim p As New Projects(lPrj, True, True)
+        Projects.DisplaySizeWidth = 320 : Projects.DisplaySizeHeight = 256 : Projects.GravityAcceleration = 0.25
+        Using bmp As New Bitmap(64, 32)
+            Using g = Graphics.FromImage(bmp)
+                g.Clear(Color.ForestGreen) : g.FillRectangle(Brushes.Red, 32, 0, 32, 32)
+            End Using
+            bmp.Save(IO.Path.Combine(p.ProjectPath, "Resources", "Pictures", "chips.png"))
+        End Using
+        PictureResourceList.Add("chips.png")
+        Dim picID As Integer = PictureResourceList.ResourceItems.Item(PictureResourceList.ResourceItems.Count - 1).ID
+        Dim chip As New MapChips(picID, -1, True, 32, 32)
+        Projects.ChipPictures.Add(chip)
+        lFlag = DbItem(p, "Flag", 1) : lCount = DbItem(p, "Count", 0) : lTrace = DbItem(p, "Trace", 0)
+
+        p.ObjectFileList.Add("player", 32, 32)
+        Dim obj As MapObjects = p.ObjectFileList.Item(0)
+        obj.Name = "player"
+        obj.HitRects.Add(0, 0, 32, 32)
+        obj.Animations.Add(picID)
+        obj.Animations.Item(0).AnimationRects.Add(32, 0, 32, 32, 100)
+        Dim maps = {MakeMap(p, "stage1", chip, 7), MakeMap(p, "stage2", chip, 5)}
+        lMap2ID = p.MapFileList.Item(1).ID
+        Dim ev As New EventList
+        makeEvents(ev, obj)
+        obj.EventStart_CreatePutObject.Events = ev
+        For Each m In maps
+            Assert.Equal(PutObjectList.AddResult.OK, m.PutObjects.Add(96, 64, obj.ID))
+            m.PutObjects.Item(0).StringTag = m.FileName & Now.Ticks   ' as MapEditInterface.PutObjectIntoMap
+            m.SaveMap()
+        Next
+        p.StartupMapID = p.MapFileList.Item(0).ID
+        p.SaveProject()
+        p.Dispose()
+    End Sub
+
+    Private Shared Function DataValue(p As Projects, name As String) As Integer
+        For i = 0 To p.StageDatas.Count - 1
+            If p.StageDatas(i).Name = name Then Return CType(p.StageDatas(i).Value, StageData_Int).Value
+        Next
+        Return -1
+    End Function
+
+    Private Shared Function RunningMap(p As Projects) As Maps
+        Return p.RunMaps.FirstOrDefault(Function(m) m IsNot Nothing)
+    End Function
+#End Region
+
+    ' Opens the saved file as RunWnd does (into lGame) and plays it on a window until done(lGame) or
+    ' the time is up. Returns True when RunLoop ended by itself; either way it told GameStopMethod.
+    Private Function Play(done As Func(Of Projects, Boolean), Optional ms As Integer = 5000) As Boolean
+        ClearSharedLists()
+        lGame = New Projects(lPrj, True, False)
+        Assert.Equal(Projects.LOADERR_NONE, lGame.LoadError)
+        Dim game As Projects = lGame, stopped As Boolean = False
+        game.GameStopMethod = Sub() stopped = True
+        Using f As New Form With {.ClientSize = New Size(320, 256)}
+            Dim h As IntPtr = f.Handle
+            Dim th As New Threading.Thread(Sub() game.RunLoop(h))
+            th.Start()
+            Dim sw = Stopwatch.StartNew()
+            While th.IsAlive AndAlso sw.ElapsedMilliseconds < ms AndAlso Not (RunningMap(game) IsNot Nothing AndAlso done(game))
+                Threading.Thread.Sleep(5)
+            End While
+            Dim ended As Boolean = Not th.IsAlive
+            game.LoopStop()
+            Assert.True(th.Join(3000))
+            Assert.True(stopped)
+            Return ended
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CreatedProjectSavesAndOpensAgainUnchanged()
+        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        Dim copy As String = lDir & "-copy"
+        My.Computer.FileSystem.CopyDirectory(lDir, copy)
+        Try
+            ClearSharedLists()
+            Dim p As New Projects(IO.Path.Combine(copy, "Game.prj", "Game.prj"), True, True)
+            Assert.Equal(Projects.LOADERR_NONE, p.LoadError)
+            Assert.Equal({"player"}, p.ObjectFileList.Select(Function(o As MapObjects) o.Name))
+            Assert.Equal({"stage1", "stage2"}, p.MapFileList.Select(Function(m As MapListItem) m.FileName))
+            Assert.Equal(1, DataValue(p, "Flag"))
+            ' Written again from what was read, every file comes out the same.
+            For Each mi As MapListItem In p.MapFileList
+                Dim m As New Maps(mi.ID, mi.StringTag, False, mi.FullFileName, True, Nothing, p.ObjectFileList, p.MapFileList)
+                m.SaveMap()
+            Next
+            p.ObjectFileList.Item(0).AllSaveReserve()
+            p.SaveProject()
+            p.Dispose()
+            For Each f In IO.Directory.GetFiles(lDir, "*", IO.SearchOption.AllDirectories)
+                ' Loading gives the shared object data its root folder, which a new project has not got yet.
+                If f.EndsWith("ObjItemDataBase.sdb") Then Continue For
+                Assert.Equal(IO.File.ReadAllBytes(f), IO.File.ReadAllBytes(f.Replace(lDir, copy)))
+            Next
+        Finally
+            IO.Directory.Delete(copy, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FileOfNewerVersionIsRefused()
+        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        Dim lines = IO.File.ReadAllLines(lPrj)
+        lines(0) = "StageDesigner/ProjectFile/" & (CLng(Define.AppVersion) + 1)
+        IO.File.WriteAllLines(lPrj, lines)
+        ClearSharedLists()
+        Dim p As New Projects(lPrj, True, True)
+        Assert.Equal(Projects.LOADERR_FILEVER, p.LoadError)
+        Assert.Equal(0, p.ObjectFileList.Count)
+        Assert.Equal(0, p.MapFileList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub OlderFileLoadsAndBrokenFileLeavesNothingLoaded()
+        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        Dim lines = IO.File.ReadAllLines(lPrj)
+        lines(0) = "StageDesigner/ProjectFile/1"
+        IO.File.WriteAllLines(lPrj, lines)
+        ClearSharedLists()
+        Dim p As New Projects(lPrj, True, True)
+        Assert.Equal(Projects.LOADERR_FILEVER_OLD, p.LoadError)
+        Assert.Equal(2, p.MapFileList.Count)
+        Assert.Equal(1, Projects.ChipPictures.Count)
+
+        ' A bad group ID on the last map: everything read before it is let go again.
+        lines(Array.IndexOf(lines, "stage2.map") + 2) = "x"
+        IO.File.WriteAllLines(lPrj, lines)
+        ClearSharedLists()
+        p = New Projects(lPrj, True, True)
+        Assert.Equal(Projects.LOADERR_SOMETHING, p.LoadError)
+        Assert.Equal({0, 0, 0, 0}, {p.MapFileList.Count, p.ObjectFileList.Count, PictureResourceList.ResourceItems.Count, p.StageDatas.Count})
+    End Sub
+
+    <Fact>
+    Public Sub FramesMoveObjectBySpeedAndGravityAndStopItOnSolidChip()
+        MakeProject(Sub(ev, ob) AddEvent(ev, 57, Sub(q) SetEdit(q, 2, 2)))
+        Dim inAir As New List(Of Vector)
+        Dim landed As Func(Of Projects, Boolean) =
+            Function(g)
+                Dim o As MapPutObject = RunningMap(g).PutObjects.Item(0)
+                If o.Y < 7 * 32 - 32 Then inAir.Add(New Vector(o.SpeedVector.X1, o.SpeedVector.Y1))
+                Return o.Y = 7 * 32 - 32 AndAlso o.X > 120
+            End Function
+        Play(landed)
+        Dim obj As MapPutObject = RunningMap(lGame).PutObjects.Item(0)
+        Assert.Equal(7 * 32 - 32, obj.Y)            ' resting on the floor row, not through it
+        Assert.True(obj.X > 120)
+        Assert.Contains(inAir, Function(v) v.X1 = 2 AndAlso v.Y1 > 1 AndAlso v.Y1 <= 6)   ' falling, up to MaxVelocityY
+        Assert.True(obj.SpeedVector.Y1 <= Projects.GravityAcceleration)
+    End Sub
+
+    <Fact>
+    Public Sub EventListRunsIfElseWhileAndWaitInOrder()
+        MakeProject(Sub(ev, ob)
+                        AddEvent(ev, 1, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
+                        AddCalc(ev, lTrace, 10, 1)
+                        AddEvent(ev, 3)
+                        AddCalc(ev, lTrace, 10, 2)
+                        AddEvent(ev, 2)
+                        AddEvent(ev, 5, Sub(q) SetCondition(q, lCount, Param_If.CompareParam.Below, 3))
+                        AddCalc(ev, lCount, 1, 1)
+                        AddCalc(ev, lTrace, 10, 3)
+                        AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 100))
+                        AddEvent(ev, 6)
+                        AddCalc(ev, lTrace, 10, 4)
+                    End Sub)
+        Dim took As Integer
+        Play(Function(g)
+                 took = g.TimeBetweenStart
+                 Return DataValue(g, "Trace") = 13334
+             End Function)
+        Assert.Equal(13334, DataValue(lGame, "Trace"))   ' If branch, three loops, then past EndWhile
+        Assert.Equal(3, DataValue(lGame, "Count"))
+        Assert.True(took >= 300)                      ' three waits of 100 ms
+    End Sub
+
+    <Fact>
+    Public Sub MapChangeLoadsTheOtherMap()
+        MakeProject(Sub(ev, ob) AddEvent(ev, 39, Sub(q) SetEdit(q, 0, New Param_MapInfo With {.MapID = lMap2ID})))
+        Play(Function(g) RunningMap(g).FileName = "stage2")
+        Dim running = lGame.RunMaps.Where(Function(m) m IsNot Nothing).ToList
+        Assert.Equal({"stage2"}, running.Select(Function(m) m.FileName))
+        Assert.Equal(1, running(0).PutObjects.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GameEndStopsRunLoop()
+        MakeProject(Sub(ev, ob)
+                        AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 200))
+                        AddEvent(ev, 25)
+                    End Sub)
+        Assert.True(Play(Function(g) False))
+        Assert.True(lGame.IsEndGameReserved)
+    End Sub
+
+    <Fact>
+    Public Sub SetMotionPlaysTheObjectsMotionFromWhereItStands()
+        MakeProject(Sub(ev, ob)
+                        ob.Routes.Add("right")
+                        ob.Routes.Item(0).Add(New LineRouteGuider_v2(2, 1, 2, False, 64, 0, Nothing, RouteStack.PositionUnitMode.Relativity))
+                        AddEvent(ev, 14, Sub(q) SetEdit(q, 0, New Param_Motion With {.MotionID = ob.Routes.Item(0).ID}))
+                    End Sub)
+        Dim xs As New List(Of Integer)
+        Play(Function(g)
+                 xs.Add(RunningMap(g).PutObjects.Item(0).X)
+                 Return xs.Count > 20 AndAlso xs.Last >= 96 + 64 - 2 AndAlso xs(xs.Count - 20) = xs.Last
+             End Function)
+        ' Stepped along the route at its speed of 2 and stopped at its end (the last step of 2 is
+        ' dropped when the finished route resets the position).
+        Assert.InRange(xs.Last, 96 + 64 - 2, 96 + 64)
+        Assert.True(xs.Distinct.Count > 20)
+    End Sub
+End Class
