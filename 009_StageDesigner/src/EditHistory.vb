@@ -35,10 +35,13 @@ Public Class EditHistory
         End If
     End Sub
 
-    ''' <summary>選択した操作とそれ以降の操作をすべて元に戻す</summary>
+    ''' <summary>選択した操作とそれ以降の操作を、新しいものから順に一つずつ元に戻す</summary>
     Private Sub UndoToSelected()
         If lHistories Is Nothing OrElse lstHistory.SelectedIndices.Count = 0 Then Exit Sub
-        lHistories.Undo(lstHistory.SelectedIndices(0))
+        Dim idx As Integer = lstHistory.SelectedIndices(0)
+        Do While lHistories.Groups.Count > idx
+            lHistories.UndoOneStep()
+        Loop
         UpdateList()
     End Sub
 

@@ -101,9 +101,9 @@ Public Class lstPutObjs
             lSelectedPutObject = value
             Try
                 For i As Integer = 0 To Me.Items.Count - 1
-                    ' Row i is assumed to show refMap.PutObjects(i); a row past the end of
-                    ' PutObjects throws and falls into the rebuild below.
-                    If refMap.PutObjects(i) Is lSelectedPutObject Then
+                    ' Row i is assumed to show refMap.PutObjects.Item(i); with no map set this
+                    ' throws and falls into the rebuild below.
+                    If refMap.PutObjects.Item(i) Is lSelectedPutObject Then
                         Me.Items(i).Selected = True
                         Me.Items(i).BackColor = lSelectColor
                     Else
@@ -225,16 +225,16 @@ Public Class lstPutObjs
         ' 配置オブジェクトリストにアクセスし、ＩＮデックスの一つ一つにアクセスして
         ' リストの内容を書き換える
         For i As Integer = 0 To refMap.PutObjects.Count - 1
-            If refMap.PutObjects(i).Name <> "" Then
-                Me.Items.Add(refMap.PutObjects(i).Name)
+            If refMap.PutObjects.Item(i).Name <> "" Then
+                Me.Items.Add(refMap.PutObjects.Item(i).Name)
             Else
                 Me.Items.Add("(設定されていません)")
             End If
-            Me.Items(i).SubItems.Add(refMap.PutObjects(i).ObjectInformation.Name)
-            Dim strPos As String = "(" & refMap.PutObjects(i).X & "," & refMap.PutObjects(i).Y & ")"
+            Me.Items(i).SubItems.Add(refMap.PutObjects.Item(i).ObjectInformation.Name)
+            Dim strPos As String = "(" & refMap.PutObjects.Item(i).X & "," & refMap.PutObjects.Item(i).Y & ")"
             Me.Items(i).SubItems.Add(strPos)
-            Me.Items(i).SubItems.Add(refMap.PutObjects(i).ID)
-            If refMap.PutObjects(i) Is refMap.Camera.FocusObject Then
+            Me.Items(i).SubItems.Add(refMap.PutObjects.Item(i).ID)
+            If refMap.PutObjects.Item(i) Is refMap.Camera.FocusObject Then
                 Me.Items(i).SubItems.Add("●")
             Else
                 Me.Items(i).SubItems.Add("")
@@ -282,7 +282,7 @@ Public Class lstPutObjs
                 If Me.Items(idx).Selected Then
                     Me.Items(idx).BackColor = lSelectColor
                     ' 選択された配置オブジェクトを設定
-                    Me.SetSelectPutObj(refMap.PutObjects(idx))
+                    Me.SetSelectPutObj(refMap.PutObjects.Item(idx))
                 End If
             Next
 
@@ -298,7 +298,7 @@ Public Class lstPutObjs
 
                     '設定されていない場合、アイテムを選択状態にする
                     Me.Items(0).BackColor = Me.lSelectColor
-                    Me.SetSelectPutObj(refMap.PutObjects(0))
+                    Me.SetSelectPutObj(refMap.PutObjects.Item(0))
 
                     '選択地形変更通知
                     RaiseEvent SelectedObjChanged(Me, New EventArgs)

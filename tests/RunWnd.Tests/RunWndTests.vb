@@ -31,6 +31,20 @@ Public Class RunWndTests
         p.SaveProject()
     End Sub
 
+    ''' <summary>
+    ''' Message boxes are modal: a timer ticking inside their loop notes each caption and closes the box.
+    ''' </summary>
+    Private Shared Function StartBoxCloser(ByVal captions As List(Of String)) As Timer
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If f.Modal Then captions.Add(f.Text) : f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Return closer
+    End Function
+
     Private Shared Function PumpUntil(ByVal cond As Func(Of Boolean)) As Boolean
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Do Until cond() OrElse sw.ElapsedMilliseconds > 10000
@@ -43,42 +57,39 @@ Public Class RunWndTests
     <Fact>
     Public Sub StartMapRunsFramesUntilGameEnd()
         MakeGame(True)
-        Try
-            Dim frm As New RunWnd.frmReleaseRunGame1
-            frm.Show()
-            Assert.Equal(New Size(200, 100), frm.ClientSize)
-            ' RunFPS counts the frames of the last full second.
-            Assert.True(PumpUntil(Function() RunEng.Projects.RunningProject IsNot Nothing AndAlso RunEng.Projects.RunningProject.RunFPS > 0))
-            Dim ev As New RunEng.StageEvent_GameEnd
-            ev.Invoke(New RunEng.StageEvent_GameEnd.Param_GameEndEvent With {.RunProject = RunEng.Projects.RunningProject})
-            Assert.True(PumpUntil(Function() frm.IsDisposed))
-        Finally
-            RemoveGame()
-        End Try
+        Dim captions As New List(Of String)
+        Using StartBoxCloser(captions)
+            Try
+                Dim frm As New RunWnd.frmReleaseRunGame1
+                frm.Show()
+                Assert.Equal(New Size(200, 100), frm.ClientSize)
+                ' RunFPS counts the frames of the last full second.
+                Assert.True(PumpUntil(Function() RunEng.Projects.RunningProject IsNot Nothing AndAlso RunEng.Projects.RunningProject.RunFPS > 0))
+                Dim ev As New RunEng.StageEvent_GameEnd
+                ev.Invoke(New RunEng.StageEvent_GameEnd.Param_GameEndEvent With {.RunProject = RunEng.Projects.RunningProject})
+                Assert.True(PumpUntil(Function() frm.IsDisposed))
+                Assert.Empty(captions)
+            Finally
+                RemoveGame()
+            End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub NoStartMapSaysSoAndRunsNothing()
         MakeGame(False)
         Dim captions As New List(Of String)
-        ' The message box is modal: a timer running inside its loop notes and closes it.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                        If f.Modal Then captions.Add(f.Text) : f.Close()
-                                    Next
-                                End Sub
-        Try
-            closer.Start()
-            Dim frm As New RunWnd.frmReleaseRunGame1
-            frm.Show()
-            Assert.Equal({"エラー"}, captions.ToArray())
-            Threading.Thread.Sleep(500)
-            Assert.Null(RunEng.Projects.RunningProject)
-            frm.Close()
-        Finally
-            closer.Dispose()
-            RemoveGame()
-        End Try
+        Using StartBoxCloser(captions)
+            Try
+                Dim frm As New RunWnd.frmReleaseRunGame1
+                frm.Show()
+                Assert.Equal({"エラー"}, captions.ToArray())
+                Threading.Thread.Sleep(500)
+                Assert.Null(RunEng.Projects.RunningProject)
+                frm.Close()
+            Finally
+                RemoveGame()
+            End Try
+        End Using
     End Sub
 End Class

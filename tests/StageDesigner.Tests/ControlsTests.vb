@@ -25,13 +25,13 @@ Public Class ControlsTests
         Return c
     End Function
 
-    ''' <summary>コントロールが次に開く名称入力ダイアログに name を入力して OK を押します。</summary>
-    Private Shared Sub AnswerName(name As String)
+    ''' <summary>ボタンを押し、それで開く名称入力ダイアログに name を入力して OK を押します。</summary>
+    Private Shared Sub ClickAndAnswer(c As Control, button As String, name As String)
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms
                                      If TypeOf f Is frmInputDiag Then
-                                         tmr.Dispose()
+                                         tmr.Stop()
                                          f.Controls.Find("txtInput", True)(0).Text = name
                                          CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
                                          Exit For
@@ -39,6 +39,8 @@ Public Class ControlsTests
                                  Next
                              End Sub
         tmr.Start()
+        Click(c, button)
+        tmr.Dispose()
     End Sub
 
     Private Shared Function NewObject() As MapObjects
@@ -50,8 +52,8 @@ Public Class ControlsTests
         Dim proj As New Projects(IO.Path.Combine(Dir, "flag", "test.prj"), False, True)
         Dim ed = Host(New EditFlag)
         ed.EditProject = proj  ' frmMain.SetupProject と同じく、プロジェクトだけを渡す
-        AnswerName("Enemies") : Click(ed, "btnAddDataBase")
-        AnswerName("HP") : Click(ed, "btnAddDataItem")
+        ClickAndAnswer(ed, "btnAddDataBase", "Enemies")
+        ClickAndAnswer(ed, "btnAddDataItem", "HP")
         Dim child As StageDatabase = proj.StageDatas.ChildItem(0)
         Assert.Equal("Enemies", child.Name)
         Dim item As StageDatabaseItem = child(0)
@@ -72,6 +74,7 @@ Public Class ControlsTests
     Public Sub PutObjectProperty_ListsPlacedObjects_AndChangesThemWithUndo()
         Dim obj = NewObject()
         obj.Name = "Enemy"
+        MapEditInterface.EditProjects = New Projects(IO.Path.Combine(Dir, "put", "test.prj"), False, True)
         Dim map As New Maps(1, "tag", True, IO.Path.Combine(Dir, "map.map"), 320, 240, 32, 32, False, Nothing, Nothing)
         For Each n In {"A", "B"}
             Dim po As New MapPutObject(Nothing, True) With {.Name = n}
@@ -107,14 +110,14 @@ Public Class ControlsTests
         AddHandler lst.ChangeSelectedObject, Sub(s, e) selected = e.SelectedObject
         AddHandler lst.UpdateObjects, Sub(s, e) updated += 1
 
-        AnswerName("Enemy") : Click(lst, "btnNewObject")
+        ClickAndAnswer(lst, "btnNewObject", "Enemy")
         Assert.Equal(1, proj.ObjectFileList.Count)
         Dim obj As MapObjects = proj.ObjectFileList.Item(0)
         Assert.Equal("Enemy", obj.Name)
         Assert.Same(obj, selected)
         Assert.Same(obj, lst.SelectedObject)
 
-        AnswerName("Boss") : Click(lst, "btnRenameObject")
+        ClickAndAnswer(lst, "btnRenameObject", "Boss")
         Assert.Equal("Boss", obj.Name)
         Assert.Equal(2, updated)
     End Sub
@@ -146,7 +149,7 @@ Public Class ControlsTests
         Assert.Same(obj.Routes.Item(0), lst.SelectedRoute)
         Assert.True(renders > 0)
 
-        AnswerName("Jump") : Click(lst, "btnNewMotion")
+        ClickAndAnswer(lst, "btnNewMotion", "Jump")
         Assert.Equal(2, obj.Routes.Count)
         Assert.Equal("Jump", lst.SelectedRoute.Name)
         Assert.NotEqual(Param_Motion.TAGSTATE_NONE, lst.SelectedRoute.MotionIdentity.StringTag)
@@ -209,7 +212,7 @@ Public Class ControlsTests
         Dim updates As Integer = 0
         AddHandler ui.UpdateChips, Sub(s, e) updates += 1
         Ctl(Of ListView)(ui, "lstChips").Items(0).Selected = True
-        AnswerName("Sand") : Click(ui, "btnRenameChip")
+        ClickAndAnswer(ui, "btnRenameChip", "Sand")
         Assert.Equal("Sand", chip.Name)
         Assert.Equal(1, updates)
     End Sub
