@@ -14,7 +14,7 @@ Partial Public Class frmReleaseRunGame1
     End Sub
 
     Private Sub frmRunGame_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        runFileName = System.IO.Path.Combine(Application.StartupPath, "RunGame.prj")
+        runFileName = Application.StartupPath & "\RunGame.prj"
         playGameProject = New RunEng.Projects(runFileName, True, False)
 
         ' If either size is zero, both fall back to 320×240.

@@ -6,7 +6,7 @@ Public Class Form1
     ''' Relative to the current directory, not this executable's folder, so the tool must be started
     ''' from its own folder.
     ''' </summary>
-    Private Const DIR_PROC As String = "testprograms"
+    Private ReadOnly DIR_PROC As String = System.IO.Path.GetFullPath("testprograms")
     Private Const OUTFILE_G As String = "ResultGraphicTest.chk"
     Private Const OUTFILE_S As String = "ResultAudioTest.chk"
 
@@ -17,7 +17,7 @@ Public Class Form1
     'グラフィックのチェック
     Private Sub btnTestGraphic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestGraphic.Click
 
-        Dim checkerOutFile As String = System.IO.Path.Combine(DIR_PROC, OUTFILE_G)
+        Dim checkerOutFile As String = DIR_PROC & "\" & OUTFILE_G
 
         'チェックを行う前に以前のファイルを削除
         If System.IO.File.Exists(checkerOutFile) Then
@@ -28,7 +28,7 @@ Public Class Form1
         Dim CheckerProc As System.Diagnostics.Process = New System.Diagnostics.Process
 
         '作業は"testprograms"ディレクトリで行う
-        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(System.IO.Path.GetFullPath(System.IO.Path.Combine(DIR_PROC, "DxGraphicTest.exe")))
+        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(DIR_PROC & "\DxGraphicTest.exe")
         '作業ディレクトリを変更する
         CheckerProc.StartInfo.WorkingDirectory = DIR_PROC
         ' The executable is named by its full path: Mono looks a bare name up in the current
@@ -68,7 +68,7 @@ Public Class Form1
     'サウンドのチェック
     Private Sub btnTestSound_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestSound.Click
 
-        Dim checkerOutFile As String = System.IO.Path.Combine(DIR_PROC, OUTFILE_S)
+        Dim checkerOutFile As String = DIR_PROC & "\" & OUTFILE_S
 
         'チェックを行う前に以前のファイルを削除
         If System.IO.File.Exists(checkerOutFile) Then
@@ -77,7 +77,7 @@ Public Class Form1
         Dim CheckerProc As System.Diagnostics.Process = New System.Diagnostics.Process
 
         '作業は"testprograms"ディレクトリで行う
-        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(System.IO.Path.GetFullPath(System.IO.Path.Combine(DIR_PROC, "DxAudioTest.exe")))
+        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(DIR_PROC & "\DxAudioTest.exe")
         '作業ディレクトリを変更する
         CheckerProc.StartInfo.WorkingDirectory = DIR_PROC
         ' Same rules as the graphic check.

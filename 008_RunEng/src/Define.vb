@@ -7,13 +7,13 @@ Public Module Define
 
 #Region "バージョン"
     ''' <summary>
-    ''' エンジン(RunEng.dll)のバージョン番号を区切り無しで並べた数字の文字列です(1.2.3.4 なら "1234")。
+    ''' 実行中のアプリケーションのバージョン番号を区切り無しで並べた数字の文字列です(1.2.3.4 なら "1234")。
     ''' Projects.LoadProject がプロジェクトファイルのヘッダと比べる値と同じ作り方をしているため、
-    ''' エディタとプレイヤーのどちらで保存したファイルも同じ版として読み込まれます。
+    ''' 同じアプリケーションで保存したファイルは同じ版として読み込まれます。
     ''' </summary>
     Public ReadOnly Property AppVersion() As String
         Get
-            With GetType(Define).Assembly.GetName().Version
+            With My.Application.Info.Version
                 Return .Major & .Minor & .Build & .Revision
             End With
         End Get
@@ -24,7 +24,7 @@ Public Module Define
     ''' </summary>
     Public ReadOnly Property AppVersion_addBugFixStr() As String
         Get
-            With GetType(Define).Assembly.GetName().Version
+            With My.Application.Info.Version
                 Return "Ver " & .Major & "." & .Minor & "." & .Build & " (BugFix " & .Revision & ")"
             End With
         End Get
