@@ -28,11 +28,11 @@ Public Class Form1
         Dim CheckerProc As System.Diagnostics.Process = New System.Diagnostics.Process
 
         '作業は"testprograms"ディレクトリで行う
-        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(DIR_PROC & "\DxGraphicTest.exe")
+        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(System.IO.Path.Combine(DIR_PROC, "DxGraphicTest.exe"))
         '作業ディレクトリを変更する
         CheckerProc.StartInfo.WorkingDirectory = DIR_PROC
         ' The executable is named by its full path: Mono looks a bare name up in the current
-        ' directory, not in WorkingDirectory.
+        ' directory, not in WorkingDirectory, and takes a "\" in it for part of the file name.
         CheckerProc.Start()
         ' Blocks the UI thread; the form is unresponsive until the test program exits.
         CheckerProc.WaitForExit()
@@ -77,7 +77,7 @@ Public Class Form1
         Dim CheckerProc As System.Diagnostics.Process = New System.Diagnostics.Process
 
         '作業は"testprograms"ディレクトリで行う
-        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(DIR_PROC & "\DxAudioTest.exe")
+        CheckerProc.StartInfo = New System.Diagnostics.ProcessStartInfo(System.IO.Path.Combine(DIR_PROC, "DxAudioTest.exe"))
         '作業ディレクトリを変更する
         CheckerProc.StartInfo.WorkingDirectory = DIR_PROC
         ' Same rules as the graphic check.

@@ -34,7 +34,7 @@ Public Class MapCombo
             ' Returns 0 when nothing is selected. The items must be rebuilt with UpdateList
             ' whenever MapFileList changes.
             If MyBase.SelectedIndex >= 0 Then
-                Return CType(lRefProject.MapFileList(MyBase.SelectedIndex), RunEng.MapListItem).ID
+                Return CType(lRefProject.MapFileList.Item(MyBase.SelectedIndex), RunEng.MapListItem).ID
             End If
 
             Return 0
@@ -49,7 +49,7 @@ Public Class MapCombo
 
         ' This needs RefProject to be set.
         For inti As Integer = 0 To lRefProject.MapFileList.Count - 1
-            mItem = CType(lRefProject.MapFileList(inti), RunEng.MapListItem)
+            mItem = CType(lRefProject.MapFileList.Item(inti), RunEng.MapListItem)
 
             Items.Add(mItem.FileName)
         Next

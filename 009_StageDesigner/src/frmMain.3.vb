@@ -66,7 +66,7 @@ Partial Public Class frmMain
                                                     "このファイルを読み込むには、最新のステージデザイナーをご使用ください。", "バージョン違い", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End Select
                             EditProjects.Dispose()
-                            Return OpenProjResult.OpenSuccess
+                            Return OpenProjResult.None
                         ElseIf EditProjects.LoadError = Projects.LOADERR_FILEVER_OLD Then
                             WaitDiagClose = True
                             Dim VerDiff As New frmVerDiffDiag(IO.Path.GetDirectoryName(InputStr))

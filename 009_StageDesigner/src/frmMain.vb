@@ -154,7 +154,7 @@ Partial Public Class frmMain
     Private PlayingGame As Boolean
 
 
-    Private setText As StringBuilder
+    Private setText As New StringBuilder
 #End Region
 
 #Region "マップタブローカル変数"
@@ -165,9 +165,9 @@ Partial Public Class frmMain
 #End Region
 
     ''' <summary>
-    ''' Boolean fields start False, so this flag stays False until code sets it.
+    ''' True until the first activation has restored the saved splitter positions.
     ''' </summary>
-    Private flgFirst As Boolean
+    Private flgFirst As Boolean = True
 
 #Region "マップステージ固有ローカル変数"
 

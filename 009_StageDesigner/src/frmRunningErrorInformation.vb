@@ -178,8 +178,8 @@ Public Class frmRunningErrorInformation
 
         Try
 
-            ' 送信先のアドレス
-            Dim strURL As String = "http://bugreport.example/bug_ups/get_buginfo.php"
+            ' 送信先のアドレス（設定 BugReportURL）
+            Dim strURL As String = My.Settings.BugReportURL
 
             Dim myClient As New System.Net.WebClient()
 

@@ -49,7 +49,7 @@ Public Class FormsTests
     Public Sub EditRoute_EditsRouteOfPlacedObject_RaisesChangeRouteAndEndEdit()
         Dim putObj As New MapPutObject(Nothing, True)
         Dim route As RouteInformation = putObj.Routes
-        Dim kind As RouteStack = CType(RouteInformation.RouteList(0), RouteStack)
+        Dim kind As RouteStack = RouteInformation.RouteList.Item(0)
         route.Add(kind.CreateMe(True))
         route.Add(kind.CreateMe(True))
         route.NavigateItem = putObj

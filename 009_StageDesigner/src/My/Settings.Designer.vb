@@ -439,6 +439,15 @@ Namespace My
                 Me("InputObj_SkipMode") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:50714/bug_ups/get_buginfo.php")>  _
+        Public ReadOnly Property BugReportURL() As String
+            Get
+                Return CType(Me("BugReportURL"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,143 @@
+Imports RunEng
+Imports StageDesigner
+
+''' <summary>
+''' テストプレイ（frmRunGame）・デバッグウインドウのブレークポイント・ゲームの発行（ReleaseGame）を、
+''' エディタが呼ぶとおりに、保存したプロジェクトで確かめます。
+''' </summary>
+Public Class PlayReleaseTests
+    Implements IDisposable
+
+    Private ReadOnly lDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+    Private ReadOnly lPrj As String = IO.Path.Combine(lDir, "Game", "Game.prj")
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            IO.Directory.Delete(lDir, True)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 10×8 マス（32）のマップ1枚と、そこに置いたオブジェクト player（生成時イベント commands）のプロジェクトを保存し、
+    ''' 編集用に開き直したものを返します。
+    ''' </summary>
+    Private Function MakeGame(ParamArray commands As Integer()) As Projects
+        ClearShared()
+        Dim p As New Projects(lPrj, True, True)
+        Projects.DisplaySizeWidth = 320 : Projects.DisplaySizeHeight = 256
+        p.ObjectFileList.Add("player", 32, 32)
+        Dim obj As MapObjects = p.ObjectFileList.Item(0)
+        obj.Name = "player"
+        Dim ev As New EventList
+        For Each id In commands
+            Dim item As New EventList.EventListItem(0, True) With {.EventID = id}
+            item.Parameter = EventEngine.EventDB(id).RunEventObject.CreateParamObject(True)
+            ev.Add(item)
+        Next
+        obj.EventStart_CreatePutObject.Events = ev
+        p.AddMapDataBase("stage1.map")
+        Dim m As Maps = p.MapFileList.MapOfLastIndex().NewMap(320, 256, 32, 32, Nothing)
+        m.LayerAdd("layer1")
+        m.PutObjects.Add(96, 64, obj.ID)
+        m.PutObjects.Item(0).StringTag = "player" & Now.Ticks
+        m.SaveMap()
+        p.StartupMapID = p.MapFileList.Item(0).ID
+        p.SaveProject()
+        p.Dispose()
+        ClearShared()
+        MapEditInterface.EditProjects = New Projects(lPrj, True, True)
+        Return MapEditInterface.EditProjects
+    End Function
+
+    ' Projects keeps the pictures and chips Shared and loads them only while empty; the marker (ID 30) is added once per process.
+    Private Shared lMarker As PictureResource
+    Private Shared Sub ClearShared()
+        If lMarker Is Nothing Then lMarker = PictureResourceList.ResourceItems(30)
+        PictureResourceList.ResourceItems.Clear()
+        If lMarker IsNot Nothing Then PictureResourceList.ResourceItems.Add(lMarker)
+        Projects.ChipPictures?.Clear()
+    End Sub
+
+    ''' <summary>frmMain.PlayGame と同じく frmRunGame を作って開始し、終了コールバックまで（最長 ms）待ちます。</summary>
+    Private Shared Function PlayUntilEnd(prj As String, debugWindow As Boolean, ms As Integer) As Boolean
+        EditInformation.ShowDebugWindow = debugWindow
+        Dim ended As Boolean = False
+        Dim diag As New frmRunGame(prj)
+        diag.GameStart(Sub() ended = True)
+        Dim sw = Stopwatch.StartNew()
+        While Not ended AndAlso sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
+        If Not ended Then diag.GameStop()
+        Return ended
+    End Function
+
+    <Fact>
+    Public Sub TestPlay_RunsSavedProject_UntilGameEndEvent_ThenCallsEditorBack()
+        MakeGame(11, 25)   ' 100ms 待って、ゲーム終了
+        Assert.True(PlayUntilEnd(lPrj, False, 5000))
+    End Sub
+
+    <Fact>
+    Public Sub Breakpoint_StopsEventAtItsLine_NextStepsToFollowingLine()
+        Dim p = MakeGame(11, 11, 25)
+        p.ObjectFileList.Item(0).EventStart_CreatePutObject.Events.Item(1).BreakPoint = True
+        p.ObjectFileList.Item(0).AllSaveReserve()
+        p.SaveProject()
+        DataItemViewer.BreakPointEnable = True
+        ' 一時停止中に開くビューアで、止まった行を記録して「次のイベントを実行する」を押します。
+        Dim lines As New List(Of Integer)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f In Application.OpenForms.OfType(Of DataItemViewer).ToArray()
+                                     If Not f.Visible Then Continue For
+                                     Dim running As EventList = Projects.RunEventEngine.EventPool(0)
+                                     lines.Add(running.NowRunLine)
+                                     Dim bar As ToolStrip = f.Controls.Find("ToolStrip1", True)(0)
+                                     bar.Items("btnNext").PerformClick()
+                                 Next
+                             End Sub
+        tmr.Start()
+        Assert.True(PlayUntilEnd(lPrj, True, 10000))
+        tmr.Dispose()
+        Assert.Equal({1, 2}, lines)
+    End Sub
+
+    <Fact>
+    Public Sub Release_WritesFolderThatTheEngineOpensAndPlays()
+        Dim p = MakeGame(11, 25)
+        Dim out As String = IO.Path.Combine(lDir, "out")
+        IO.Directory.CreateDirectory(out)
+        ' 発行は起動フォルダー（テストではランナーのフォルダー）から実行ファイルを写すので、ないものをそこへ置きます。
+        Dim own As String = IO.Path.GetDirectoryName(GetType(frmRunGame).Assembly.Location)
+        Dim placed As New List(Of String)
+        For Each f In IO.Directory.GetFiles(own)
+            Dim dest As String = IO.Path.Combine(Application.StartupPath, IO.Path.GetFileName(f))
+            If Not IO.File.Exists(dest) Then IO.File.Copy(f, dest) : placed.Add(dest)
+        Next
+        Dim boxes As Integer = 0
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If f.Modal Then Console.WriteLine(f.Text & String.Join("|", f.Controls.Cast(Of Control).Select(Function(c) c.Text))) : f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            ReleaseGame.ReleaseGameFromProject(p, out)
+        Finally
+            closer.Dispose()
+            placed.ForEach(Sub(f) IO.File.Delete(f))
+        End Try
+        Dim game As String = IO.Path.Combine(out, "Game.prj")
+        For Each f In IO.Directory.GetFileSystemEntries(out, "*", IO.SearchOption.AllDirectories) : Console.WriteLine(f) : Next
+        For Each f In {"RunGame.prj", "RunWnd.exe", "RunEng.dll", "RunEng.dll.config", "libwin32stub.so", "NVorbis.dll", "System.Resources.Extensions.dll"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(game, f)), f)
+        Next
+        p.Dispose()
+        ClearShared()
+        Assert.True(PlayUntilEnd(IO.Path.Combine(game, "RunGame.prj"), False, 5000))
+    End Sub
+End Class
