@@ -23,11 +23,13 @@ Public Class AnimationList
     End Property
 
     ''' <summary>編集用ツールバーを表示するか</summary>
+    Private flgEditEnable As Boolean = True
     Public Property EditEnable As Boolean
         Get
-            Return tolEditTools.Visible
+            Return flgEditEnable
         End Get
         Set(ByVal value As Boolean)
+            flgEditEnable = value
             tolEditTools.Visible = value
         End Set
     End Property

@@ -57,7 +57,7 @@ Public Class DataItemViewer
     Private BreakLine As Integer = 0
     Private RunLineColor As Color = Color.Gold
 
-    Private Shared flgBreakPointRcvEn As Boolean
+    Private Shared flgBreakPointRcvEn As Boolean = True
 
     Public Sub SendBreakPoint(ByVal RunList As RunEng.EventList, ByVal Pos As Integer)
         ' The flag is shared by all viewers. When breakpoints are ignored, the running code gets

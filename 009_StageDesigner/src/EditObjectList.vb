@@ -41,11 +41,13 @@ Public Class EditObjectList
         End Set
     End Property
 
+    Private flgEditEnable As Boolean = True
     Public Property EditEnable As Boolean
         Get
-            Return tolEditTools.Visible
+            Return flgEditEnable
         End Get
         Set(ByVal value As Boolean)
+            flgEditEnable = value
             tolEditTools.Visible = value
         End Set
     End Property

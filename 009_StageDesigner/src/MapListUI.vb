@@ -55,7 +55,7 @@ Public Class MapListUI
                 Dim lID As Integer = CInt(MyBase.SelectedNode.Tag)
                 ' A new Maps object is constructed on every read of this property, so read it once
                 ' and keep the result.
-                Dim lItem As New RunEng.Maps(lEditProject.MapFileList(lID).ID, lEditProject.MapFileList(lID).StringTag, True, lEditProject.MapFileList(lID).FullFileName, False, Nothing, lEditProject.ObjectFileList, lEditProject.MapFileList)
+                Dim lItem As New RunEng.Maps(lEditProject.MapFileList.Item(lID).ID, lEditProject.MapFileList.Item(lID).StringTag, True, lEditProject.MapFileList.Item(lID).FullFileName, False, Nothing, lEditProject.ObjectFileList, lEditProject.MapFileList)
                 If lItem Is Nothing Then
                     Return Nothing
                 End If
@@ -77,7 +77,7 @@ Public Class MapListUI
                 Dim lID As Integer = CInt(MyBase.SelectedNode.Tag)
                 ' Tag is a position in MapFileList, not an ID. If that list changes, call
                 ' UpdateMapList again before relying on the selection.
-                Dim lItem As MapListItem = lEditProject.MapFileList(lID)
+                Dim lItem As MapListItem = lEditProject.MapFileList.Item(lID)
                 If lItem Is Nothing Then
                     Return Nothing
                 End If
@@ -109,7 +109,7 @@ Public Class MapListUI
 
         Dim i As Integer
         For i = 0 To lEditProject.MapFileList.Count - 1
-            Dim lItem As MapListItem = lEditProject.MapFileList(i)
+            Dim lItem As MapListItem = lEditProject.MapFileList.Item(i)
             Dim lFolder As New TreeNode
             For lg As Integer = 0 To lEditProject.MapGroups.Count - 1
                 Dim lg1 As MapGroupDataItem = Nodes(lg).Tag

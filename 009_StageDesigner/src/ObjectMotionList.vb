@@ -44,11 +44,13 @@ Public Class ObjectMotionList
         End Set
     End Property
 
+    Private flgShowEditButtons As Boolean = True
     Public Property ShowEditButtons As Boolean
         Get
-            Return tolEditTools.Visible
+            Return flgShowEditButtons
         End Get
         Set(ByVal value As Boolean)
+            flgShowEditButtons = value
             tolEditTools.Visible = value
         End Set
     End Property

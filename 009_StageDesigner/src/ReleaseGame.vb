@@ -11,6 +11,9 @@ Public Class ReleaseGame
     Const FN_RELEASE_SEDLL As String = "XAudioPack.dll"                                 'sedll
     Const FN_RELEASE_ENGDLL As String = "RunEng.dll"                                    'エンジンdll
     Const FN_RELEASE_COMMONPROC As String = "CommonProc.dll"
+    'スタンドイン・NuGetのdllとMono用のdllmap設定
+    Shared ReadOnly FN_RELEASE_LIBS As String() = {"NVorbis.dll", "System.Memory.dll", "System.Buffers.dll", "System.Numerics.Vectors.dll",
+        "System.Runtime.CompilerServices.Unsafe.dll", "System.ValueTuple.dll", "System.Resources.Extensions.dll", "libwin32stub.so", "RunEng.dll.config"}
 
     ''' <summary>
     ''' プロジェクトからゲームを発行する
@@ -80,6 +83,9 @@ Public Class ReleaseGame
                 IO.File.Copy(Application.StartupPath & "\" & FN_RELEASE_ENGDLL, savedir & "\" & FN_RELEASE_ENGDLL)
                 IO.File.Copy(Application.StartupPath & "\" & FN_RELEASE_EXE, savedir & "\" & FN_RELEASE_EXE)
                 IO.File.Copy(Application.StartupPath & "\" & FN_RELEASE_COMMONPROC, savedir & "\" & FN_RELEASE_COMMONPROC)
+                For Each fn As String In FN_RELEASE_LIBS
+                    IO.File.Copy(Application.StartupPath & "\" & fn, savedir & "\" & fn)
+                Next
                 MessageBox.Show("ゲームは以下の場所に正しく発行されました。" & vbCrLf & savedir, "",
                                 System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch

@@ -338,5 +338,6 @@ Partial Public Class frmMain
                 Exit While
             End If
         End While
+        wyd.Dispose()
     End Sub
 End Class

@@ -20,11 +20,13 @@ Public Class lstPutObjectProperty
         EditEnable = False
     End Sub
 
+    Private flgEditEnable As Boolean = True
     Public Property EditEnable As Boolean
         Get
-            Return tolEditTools.Visible
+            Return flgEditEnable
         End Get
         Set(ByVal value As Boolean)
+            flgEditEnable = value
             tolEditTools.Visible = value
             spcMain.Panel2Collapsed = Not value
         End Set

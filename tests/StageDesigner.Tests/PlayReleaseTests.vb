@@ -81,28 +81,27 @@ Public Class PlayReleaseTests
     End Sub
 
     <Fact>
-    Public Sub Breakpoint_StopsEventAtItsLine_NextStepsToFollowingLine()
-        Dim p = MakeGame(11, 11, 25)
+    Public Sub Breakpoint_StopsEventAtItsLine_AndNextStepsLineByLine()
+        Dim p = MakeGame(11, 57, 57, 25)
         p.ObjectFileList.Item(0).EventStart_CreatePutObject.Events.Item(1).BreakPoint = True
         p.ObjectFileList.Item(0).AllSaveReserve()
         p.SaveProject()
-        DataItemViewer.BreakPointEnable = True
         ' 一時停止中に開くビューアで、止まった行を記録して「次のイベントを実行する」を押します。
         Dim lines As New List(Of Integer)
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
                                  For Each f In Application.OpenForms.OfType(Of DataItemViewer).ToArray()
-                                     If Not f.Visible Then Continue For
+                                     Dim bar As ToolStrip = f.Controls.Find("ToolStrip1", True)(0)
+                                     If Not f.Visible OrElse Not bar.Items("btnNext").Enabled Then Continue For
                                      Dim running As EventList = Projects.RunEventEngine.EventPool(0)
                                      lines.Add(running.NowRunLine)
-                                     Dim bar As ToolStrip = f.Controls.Find("ToolStrip1", True)(0)
                                      bar.Items("btnNext").PerformClick()
                                  Next
                              End Sub
         tmr.Start()
         Assert.True(PlayUntilEnd(lPrj, True, 10000))
         tmr.Dispose()
-        Assert.Equal({1, 2}, lines)
+        Assert.Equal({1, 2, 3}, lines)
     End Sub
 
     <Fact>
@@ -113,7 +112,7 @@ Public Class PlayReleaseTests
         ' 発行は起動フォルダー（テストではランナーのフォルダー）から実行ファイルを写すので、ないものをそこへ置きます。
         Dim own As String = IO.Path.GetDirectoryName(GetType(frmRunGame).Assembly.Location)
         Dim placed As New List(Of String)
-        For Each f In IO.Directory.GetFiles(own)
+        For Each f In IO.Directory.GetFiles(own).Where(Function(n) Not n.Contains("StageDesigner") AndAlso Not n.EndsWith(".pdb"))
             Dim dest As String = IO.Path.Combine(Application.StartupPath, IO.Path.GetFileName(f))
             If Not IO.File.Exists(dest) Then IO.File.Copy(f, dest) : placed.Add(dest)
         Next
@@ -132,7 +131,6 @@ Public Class PlayReleaseTests
             placed.ForEach(Sub(f) IO.File.Delete(f))
         End Try
         Dim game As String = IO.Path.Combine(out, "Game.prj")
-        For Each f In IO.Directory.GetFileSystemEntries(out, "*", IO.SearchOption.AllDirectories) : Console.WriteLine(f) : Next
         For Each f In {"RunGame.prj", "RunWnd.exe", "RunEng.dll", "RunEng.dll.config", "libwin32stub.so", "NVorbis.dll", "System.Resources.Extensions.dll"}
             Assert.True(IO.File.Exists(IO.Path.Combine(game, f)), f)
         Next
