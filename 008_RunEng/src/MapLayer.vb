@@ -109,7 +109,8 @@ Public Class MapLayer
             SetAlpha(lAlpha)
         End Set
     End Property
-    Private lScrollScale As Double
+    ' 1 scrolls with the map; the layer dialog accepts 0.1 and up.
+    Private lScrollScale As Double = 1
     Property ScrollScale As Double
         Get
             Return lScrollScale

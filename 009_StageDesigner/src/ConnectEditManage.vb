@@ -136,9 +136,9 @@ Public Class ConnectEditManage
                 Dim reDo As New ArrayList
                 unDo.Add(EditMap.ConnectPoints)
                 ' The point just added is read back as the last element of the list.
-                unDo.Add(EditMap.ConnectPoints(EditMap.ConnectPoints.Count - 1))
+                unDo.Add(EditMap.ConnectPoints.Item(EditMap.ConnectPoints.Count - 1))
                 reDo.Add(EditMap.ConnectPoints)
-                reDo.Add(EditMap.ConnectPoints(EditMap.ConnectPoints.Count - 1))
+                reDo.Add(EditMap.ConnectPoints.Item(EditMap.ConnectPoints.Count - 1))
                 ' Undo removes this same object and redo adds it back, so both lists hold the list
                 ' first and the point second.
                 HistoryList.Add(unDo, reDo, AddressOf Me.undo_DelPoint, AddressOf Me.undo_PutPointFromPoint)

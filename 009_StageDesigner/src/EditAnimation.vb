@@ -121,7 +121,7 @@ Public Class EditAnimation
         Dim playIndex As Integer
 
         flg = False
-        Me.lEditObject.Animations(playIndex).ResetFrameCounter()
+        Me.lEditObject.Animations.Item(playIndex).ResetFrameCounter()
 
         ' With no selection nothing plays and the timer stays off.
         If Me.mainAnimationList.SelectedIndex <> -1 Then
@@ -191,7 +191,7 @@ Public Class EditAnimation
 
             ' Any drawing failure stops playback instead of failing again on every tick.
             Try
-                Me.lEditObject.Animations(Me.playIndex).CheckAndDrawAnimation(g, posX, posY)
+                Me.lEditObject.Animations.Item(Me.playIndex).CheckAndDrawAnimation(g, posX, posY)
             Catch
                 Me.StopAnimation()
             End Try

@@ -193,16 +193,16 @@ Public Class EditHitRect
                     ' A new rectangle starts at 0,0 with size 20×20 and is appended as the last
                     ' HitRects entry.
                     EditObject.HitRects.Add(0, 0, 20, 20, -1)
-                    EditObject.HitRects(EditObject.HitRects.Count - 1).Name = _
+                    EditObject.HitRects.Item(EditObject.HitRects.Count - 1).Name = _
                         Dia.txtInput.Text
-                    EditObject.HitRects(EditObject.HitRects.Count - 1).CreateNewStringTag()
+                    EditObject.HitRects.Item(EditObject.HitRects.Count - 1).CreateNewStringTag()
                     If HitRectEdit = "通行の判定矩形" Then
-                        EditObject.HitRects(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.Traffic
+                        EditObject.HitRects.Item(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.Traffic
                         ' Switching the edited type makes the view list this type, so the new
                         ' rectangle is its last item and can be selected below.
                         lEditRectType = RectInfo.RectType.Traffic
                     Else
-                        EditObject.HitRects(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.ObjHit
+                        EditObject.HitRects.Item(EditObject.HitRects.Count - 1).RectangleType = RectInfo.RectType.ObjHit
                         lEditRectType = RectInfo.RectType.ObjHit
                     End If
 
@@ -373,14 +373,14 @@ Public Class EditHitRect
     Public Sub ReturnRectPictureDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles frmSelecteDiag.ClosedForm
         ' With nothing picked the current background is kept.
         If lstAnimation.SelectedIndex < 0 Then Exit Sub
-        Dim BufBitmap As New Bitmap(lEditObject.Animations(lstAnimation.SelectedIndex).FullPictureFileName)
+        Dim BufBitmap As Bitmap = ImageLoad.LoadBitmap(lEditObject.Animations.Item(lstAnimation.SelectedIndex).FullPictureFileName)
 
         If b IsNot Nothing Then
             b.Dispose()
         End If
         ' Sized to the first frame rect of the chosen animation. For a frame at X=64, Y=0, 32×48,
         ' b is 32×48 and holds sheet pixels 64–95 by 0–47 at 1:1.
-        b = New Bitmap(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Width, lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Height)
+        b = New Bitmap(lEditObject.Animations.Item(lstAnimation.SelectedIndex).AnimationRects.Item(0).Width, lEditObject.Animations.Item(lstAnimation.SelectedIndex).AnimationRects.Item(0).Height)
         Dim g As Graphics = Graphics.FromImage(b)
         Dim d As Rectangle
         Try
@@ -392,8 +392,8 @@ Public Class EditHitRect
                 d.Width = b.Width
                 d.Height = b.Height
 
-                g.DrawImage(BufBitmap, d, CInt(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).X), CInt(lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Y), _
-                lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Width, lEditObject.Animations(lstAnimation.SelectedIndex).AnimationRects(0).Height, GraphicsUnit.Pixel)
+                g.DrawImage(BufBitmap, d, CInt(lEditObject.Animations.Item(lstAnimation.SelectedIndex).AnimationRects.Item(0).X), CInt(lEditObject.Animations.Item(lstAnimation.SelectedIndex).AnimationRects.Item(0).Y), _
+                lEditObject.Animations.Item(lstAnimation.SelectedIndex).AnimationRects.Item(0).Width, lEditObject.Animations.Item(lstAnimation.SelectedIndex).AnimationRects.Item(0).Height, GraphicsUnit.Pixel)
                 If Me.RectHits.Items.Count >= 0 Then
                     RectHits.Items(0).ShowBitmap = b
 

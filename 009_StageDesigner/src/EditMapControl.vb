@@ -444,10 +444,10 @@ Public Class EditMapControl
         Loop
 
         For i As Integer = 0 To Math.Min(startPos.Count, putObjs.Count) - 1
-            putObjs(i).X = startPos(i).X
-            putObjs(i).Y = startPos(i).Y
-            putObjs(i).InitializePositionVector()
-            putObjs(i).InitializeMoveVector()
+            putObjs.Item(i).X = startPos(i).X
+            putObjs.Item(i).Y = startPos(i).Y
+            putObjs.Item(i).InitializePositionVector()
+            putObjs.Item(i).InitializeMoveVector()
         Next
         RoutePlaying = False
         Flip(True)

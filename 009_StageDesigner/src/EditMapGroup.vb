@@ -35,7 +35,7 @@ Public Class EditMapGroup
             Else
                 ' The loop does not stop on a match, so a duplicated item selects its last index.
                 For cnt As Integer = 0 To lEditMapGroup.Count - 1
-                    If value Is lEditMapGroup(cnt) Then
+                    If value Is lEditMapGroup.Item(cnt) Then
                         cmbMapGroup.SelectedIndex = cnt
                     End If
                 Next

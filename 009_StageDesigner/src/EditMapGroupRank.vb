@@ -101,7 +101,7 @@ Public Class EditMapGroupRank
         'Pjマップグループ使用チェック
         Dim isDeleteOK As Boolean = True
         For i As Integer = 0 To Me.lEditProject.MapFileList.Count - 1
-            Dim mapItem As MapListItem = Me.lEditProject.MapFileList(i)
+            Dim mapItem As MapListItem = Me.lEditProject.MapFileList.Item(i)
 
             For j As Integer = 0 To Me.lEditProject.MapGroups.Count - 1
                 If itm.ID = mapItem.GroupId Then isDeleteOK = False
@@ -141,8 +141,8 @@ Public Class EditMapGroupRank
         For i As Integer = 0 To Me.lEditMapGroup.Count - 1
             Dim itm As New ListViewItem
             itm.Text = Me.lEditMapGroup.Item(i).Name
-            itm.Tag = Me.lEditMapGroup(i)
-            itm.SubItems.Add(Me.lEditMapGroup(i).ID)
+            itm.Tag = Me.lEditMapGroup.Item(i)
+            itm.SubItems.Add(Me.lEditMapGroup.Item(i).ID)
             Me.lstMapGroups.Items.Add(itm)
         Next
 

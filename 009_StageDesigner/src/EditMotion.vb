@@ -86,8 +86,8 @@ Public Class EditMotion
     Private Sub cmbMotionEditMap_SelectedIndexChanged(ByVal sender As Object, ByVal e As MapComboBox.SelectedMapEventArgs) Handles cmbMotionEditMap.SelectedMapChanged
         If e.Index >= 0 Then
             With MotionEditMapControl
-                .LoadMap(MapEditInterface.EditProjects.MapFileList(e.Index).FullFileName, picCambus, lShowDevice)
-                LoadMapID = MapEditInterface.EditProjects.MapFileList(e.Index).ID
+                .LoadMap(MapEditInterface.EditProjects.MapFileList.Item(e.Index).FullFileName, picCambus, lShowDevice)
+                LoadMapID = MapEditInterface.EditProjects.MapFileList.Item(e.Index).ID
                 .PutObject() = lEditObject
                 .Enabled = True
                 .MapEditMode = EditMapControl.EditMode.ObjectPutandMove
@@ -231,7 +231,7 @@ Public Class EditMotion
 
     Private Sub btnPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         With Me.MotionEditMapControl
-            .EditInterface.EditMap.Camera.FocusObject = Me.MotionEditMapControl.EditInterface.EditMap.PutObjects(0)
+            .EditInterface.EditMap.Camera.FocusObject = Me.MotionEditMapControl.EditInterface.EditMap.PutObjects.Item(0)
             .StartSimulate()
         End With
     End Sub

@@ -464,7 +464,7 @@ SKIPED:
         lblDebugInfo.Visible = True
     End Sub
 
-    Private Sub chkRotateEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkRotateEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRotateEnable.CheckedChanged
         If lEditObject Is Nothing Then
             Exit Sub
         End If
@@ -483,7 +483,7 @@ SKIPED:
 
     End Sub
 
-    Private Sub txtRotateDegree_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRotateDegree_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRotateDegree.TextChanged
         Try
             txtRotateDegree.BackColor = Color.White
             ' Degrees typed are stored as radians, e.g. 90 becomes π/2 ≈ 1.5708. Non-numeric text
@@ -496,7 +496,7 @@ SKIPED:
         End Try
     End Sub
 
-    Private Sub txtRotateCenterX_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRotateCenterX_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRotateCenterX.TextChanged
         Try
             txtRotateCenterX.BackColor = Color.White
             lEditObject.RotateCenterX = txtRotateCenterX.Text
@@ -507,7 +507,7 @@ SKIPED:
         End Try
     End Sub
 
-    Private Sub txtRotateCenterY_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRotateCenterY_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRotateCenterY.TextChanged
         Try
             txtRotateCenterY.BackColor = Color.White
             lEditObject.RotateCenterY = txtRotateCenterY.Text
@@ -518,7 +518,7 @@ SKIPED:
         End Try
     End Sub
 
-    Private Sub chkRotCenterEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkRotCenterEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRotCenterEnable.CheckedChanged
         If lEditObject Is Nothing Then
             Exit Sub
         End If
@@ -533,7 +533,7 @@ SKIPED:
         picObjAnimation.Render(True)
     End Sub
 
-    Private Sub chkAutoRotEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAutoRotEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoRotEnable.CheckedChanged
         If lEditObject Is Nothing Then
             Exit Sub
         End If
@@ -548,7 +548,7 @@ SKIPED:
         picObjAnimation.Render(True)
     End Sub
 
-    Private Sub txtRotateVelocity_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRotateVelocity_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRotateVelocity.TextChanged
         Try
             txtRotateVelocity.BackColor = Color.White
             ' The same degree-to-radian conversion applies per frame, e.g. 2 deg/f becomes about
@@ -561,7 +561,7 @@ SKIPED:
         End Try
     End Sub
 
-    Private Sub txtRotateAcceleration_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRotateAcceleration_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRotateAcceleration.TextChanged
         Try
             txtRotateAcceleration.BackColor = Color.White
             lEditObject.RotateAcceleration = txtRotateAcceleration.Text * (Math.PI / 180.0)
@@ -572,7 +572,7 @@ SKIPED:
         End Try
     End Sub
 
-    Private Sub txtAutoRotMaxVelocity_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtAutoRotMaxVelocity_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAutoRotMaxVelocity.TextChanged
         Try
             txtAutoRotMaxVelocity.BackColor = Color.White
             lEditObject.RotateMaxVelocity = txtAutoRotMaxVelocity.Text * (Math.PI / 180.0)

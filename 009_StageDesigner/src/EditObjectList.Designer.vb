@@ -28,6 +28,7 @@ Partial Class EditObjectList
         Me.btnDeleteObject = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.btnExportObjects = New System.Windows.Forms.ToolStripButton()
+        Me.btnImportObjects = New System.Windows.Forms.ToolStripButton()
         Me.tolEditTools.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -40,7 +41,7 @@ Partial Class EditObjectList
         '
         'tolEditTools
         '
-        Me.tolEditTools.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNewObject, Me.btnCopyObject, Me.btnRenameObject, Me.btnDeleteObject, Me.ToolStripSeparator1, Me.btnExportObjects})
+        Me.tolEditTools.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNewObject, Me.btnCopyObject, Me.btnRenameObject, Me.btnDeleteObject, Me.ToolStripSeparator1, Me.btnExportObjects, Me.btnImportObjects})
         Me.tolEditTools.Name = "tolEditTools"
         Me.tolEditTools.TabIndex = 0
         '
@@ -88,6 +89,14 @@ Partial Class EditObjectList
         Me.btnExportObjects.Name = "btnExportObjects"
         Me.btnExportObjects.Text = "オブジェクトをファイルに書き出します。"
         '
+        'btnImportObjects
+        '
+        Me.btnImportObjects.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnImportObjects.Image = My.Resources.Resources.folder_with_box
+        Me.btnImportObjects.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnImportObjects.Name = "btnImportObjects"
+        Me.btnImportObjects.Text = "書き出したオブジェクトをファイルから取り込みます。"
+        '
         'EditObjectList
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
@@ -110,5 +119,6 @@ Partial Class EditObjectList
     Friend WithEvents btnDeleteObject As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents btnExportObjects As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnImportObjects As System.Windows.Forms.ToolStripButton
 
 End Class

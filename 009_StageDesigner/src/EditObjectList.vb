@@ -2,7 +2,7 @@ Imports RunEng
 
 ''' <summary>
 ''' プロジェクトのオブジェクト（種類）の一覧。分類タグ（CategoryTag）ごとのフォルダにまとめて表示し、
-''' 作成・複製・名称変更・削除・書き出しを行う。EditEnable が False の間は選択だけを行う
+''' 作成・複製・名称変更・削除・書き出し・取り込みを行う。EditEnable が False の間は選択だけを行う
 ''' </summary>
 Public Class EditObjectList
     Private lObjectFileList As ObjectList
@@ -196,6 +196,31 @@ Public Class EditObjectList
         End Using
     End Sub
 
+    ''' <summary>書き出し先の一覧ファイル（OutObjectPackageList）から、オブジェクトとそのイベントブロックを取り込む</summary>
+    Private Sub ImportObjects()
+        If lEditProject Is Nothing Then Exit Sub
+        Using dlgOpen As New OpenFileDialog
+            dlgOpen.Filter = "オブジェクト一覧ファイル(*.lst)|*.lst"
+            dlgOpen.Title = "オブジェクトの取り込み"
+            If IO.Directory.Exists(EditInformation.ObjectImportFolder) Then dlgOpen.InitialDirectory = EditInformation.ObjectImportFolder
+            If dlgOpen.ShowDialog <> DialogResult.OK Then Exit Sub
+            Using dlgMode As New frmSetConflictMode_ObjIO("オブジェクト", True)
+                If dlgMode.ShowDialog <> DialogResult.OK Then Exit Sub
+                Dim lIO As New ObjectIO(lEditProject, dlgMode.ConflictModeIs, dlgMode.SameNameModeIs, dlgMode.SkipConnectIs)
+                If lIO.ImportObjects(dlgOpen.FileName) Then
+                    ObjectsChanged(Nothing, "オブジェクトを取り込みました。")
+                    RaiseEvent UpdateCommonEventRequest(Me, New EventArgs)
+                Else
+                    MessageBox.Show("オブジェクトを取り込めませんでした。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
+            End Using
+        End Using
+    End Sub
+
+    Private Sub btnImportObjects_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnImportObjects.Click
+        ImportObjects()
+    End Sub
+
     Private Sub btnNewObject_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewObject.Click
         NewObject()
     End Sub
@@ -231,11 +256,11 @@ Public Class EditObjectList
         OnDoubleClick(e)
     End Sub
 
-    Private Sub ToolButtons_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnNewObject.MouseMove, btnCopyObject.MouseMove, btnRenameObject.MouseMove, btnDeleteObject.MouseMove, btnExportObjects.MouseMove
+    Private Sub ToolButtons_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnNewObject.MouseMove, btnCopyObject.MouseMove, btnRenameObject.MouseMove, btnDeleteObject.MouseMove, btnExportObjects.MouseMove, btnImportObjects.MouseMove
         RaiseEvent SendEditMessage(Me, New EditInfoEventArgs(CType(sender, ToolStripItem).Text))
     End Sub
 
-    Private Sub ToolButtons_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewObject.MouseLeave, btnCopyObject.MouseLeave, btnRenameObject.MouseLeave, btnDeleteObject.MouseLeave, btnExportObjects.MouseLeave
+    Private Sub ToolButtons_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewObject.MouseLeave, btnCopyObject.MouseLeave, btnRenameObject.MouseLeave, btnDeleteObject.MouseLeave, btnExportObjects.MouseLeave, btnImportObjects.MouseLeave
         RaiseEvent SendEditMessage(Me, New EditInfoEventArgs("操作待ち"))
     End Sub
 End Class

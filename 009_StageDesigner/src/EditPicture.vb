@@ -258,7 +258,7 @@ Public Class EditPicture
                 Try
                     ' The test bitmap is loaded from the copy, not the source. It is disposed in
                     ' Finally so the copied file is not left locked.
-                    bmpLoadtest = New System.Drawing.Bitmap(stxCopyFullFName)
+                    bmpLoadtest = ImageLoad.LoadBitmap(stxCopyFullFName)
 
                     ' Log base 2 has a fractional part unless the side is a power of two. A 100×64
                     ' image gives log2(100) ≈ 6.64, so it warns and suggests 128×64 (2^7 = 128).

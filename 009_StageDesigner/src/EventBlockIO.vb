@@ -167,21 +167,21 @@ Public Class EventBlockIO
             Dim bufDataItem As New CounterList(Of EventBlockIO_ReserveDataItem)
 
             For cnt As Integer = 0 To setBlock.Events.Count - 1
-                If setBlock.Events(cnt).Parameter.lEditListItem IsNot Nothing Then
+                If setBlock.Events.Item(cnt).Parameter.lEditListItem IsNot Nothing Then
                     '何行目で予約が行われたのか記述する
-                    If TypeOf setBlock.Events(cnt).Parameter Is StageEvent_RaiseEvent.Param_RaiseEvent Then
+                    If TypeOf setBlock.Events.Item(cnt).Parameter Is StageEvent_RaiseEvent.Param_RaiseEvent Then
                         Dim pm As StageEvent_RaiseEvent.Param_RaiseEvent
-                        pm = CType(setBlock.Events(cnt).Parameter, StageEvent_RaiseEvent.Param_RaiseEvent)
+                        pm = CType(setBlock.Events.Item(cnt).Parameter, StageEvent_RaiseEvent.Param_RaiseEvent)
                         pm.RunProject = lEditProject
                         pm.SetupList()
-                    ElseIf setBlock.Events(cnt).EventID = -1 Then
-                        setBlock.Events(cnt).Parameter.RunProject = lEditProject
-                        setBlock.Events(cnt).UpdateEventBlockEditParam()
+                    ElseIf setBlock.Events.Item(cnt).EventID = -1 Then
+                        setBlock.Events.Item(cnt).Parameter.RunProject = lEditProject
+                        setBlock.Events.Item(cnt).UpdateEventBlockEditParam()
                     End If
 
-                    For ListCnt As Integer = 0 To setBlock.Events(cnt).Parameter.lEditListItem.Count - 1
+                    For ListCnt As Integer = 0 To setBlock.Events.Item(cnt).Parameter.lEditListItem.Count - 1
                         'データベース項目をシリアライズする
-                        With setBlock.Events(cnt).Parameter.lEditListItem(ListCnt)
+                        With setBlock.Events.Item(cnt).Parameter.lEditListItem(ListCnt)
                             If TypeOf (.setValue) Is StageEventParam_DataBase Then
                                 '何行目で予約が行われたのか記述する
                                 ResistlationReserveDataItem(bufDataItem, CType(.setValue, StageEventParam_DataBase), ListCnt, cnt, EventBlockIO_ReserveDataItem.ParamType.Standard)
@@ -197,9 +197,9 @@ Public Class EventBlockIO
                                 '直接入力をした文字列の中にデータベースが含まれている可能性がある
                                 Dim setCommand As String = CType(.setValue, String)
                                 ResistlationReserveDataItem(bufDataItem, setCommand, ListCnt, cnt)
-                            ElseIf TypeOf setBlock.Events(cnt).Parameter Is Param_If Then
+                            ElseIf TypeOf setBlock.Events.Item(cnt).Parameter Is Param_If Then
                                 'If文だった場合の処理
-                                Dim nowParam As Param_If = CType(setBlock.Events(cnt).Parameter, Param_If)
+                                Dim nowParam As Param_If = CType(setBlock.Events.Item(cnt).Parameter, Param_If)
                                 'Compare1にデータベースがある場合の処理
                                 If TypeOf nowParam.Compare1 Is IParam_If_ReferenceDataBase Then
                                     Dim setOBj As IParam_If_ReferenceDataBase = CType(nowParam.Compare1, IParam_If_ReferenceDataBase)
@@ -213,9 +213,9 @@ Public Class EventBlockIO
                                 ' For an If, the two compares are recorded once and the rest
                                 ' of its list is skipped.
                                 Exit For
-                            ElseIf TypeOf setBlock.Events(cnt).Parameter Is StageEvent_RaiseEvent.Param_RaiseEvent And ListCnt = 0 Then
+                            ElseIf TypeOf setBlock.Events.Item(cnt).Parameter Is StageEvent_RaiseEvent.Param_RaiseEvent And ListCnt = 0 Then
                                 'イベント呼び出しのイベントIDを書き込んでおく
-                                Dim nowParam As StageEvent_RaiseEvent.Param_RaiseEvent = CType(setBlock.Events(cnt).Parameter, StageEvent_RaiseEvent.Param_RaiseEvent)
+                                Dim nowParam As StageEvent_RaiseEvent.Param_RaiseEvent = CType(setBlock.Events.Item(cnt).Parameter, StageEvent_RaiseEvent.Param_RaiseEvent)
                                 Dim setDB As StageEventParam_DataBase = nowParam.SetEvent.lRefDataItem
 
                                 nowParam.RunProject = lEditProject
@@ -544,7 +544,7 @@ Public Class EventBlockIO
                 ' Looks for an earlier list from this import run whose leading names equal
                 ' every name in BaseList. Full lists are compared, root name included.
                 For i As Integer = 0 To bufMadeBaseList.Count - 1
-                    If bufMadeBaseList(i).Count < BaseList.Count Then Continue For
+                    If bufMadeBaseList(i).Count <> BaseList.Count Then Continue For
                     For cnt = 0 To BaseList.Count - 1
                         If BaseList(cnt) = bufMadeBaseList(i)(cnt) Then
                             DataBaseCnt += 1
@@ -607,11 +607,11 @@ Public Class EventBlockIO
                     End If
                     bufMadeBaseIDs.Add(MakeData)
                 Else
-                    ' LastBaseID is -1 when no earlier list matched. The item is then added to
-                    ' no base but is still reserved below.
-                    If LastBaseID >= 0 Then
+                    ' LastBaseID is -1 when no earlier list matched: the item sat in the root
+                    ' database, so it goes to (or is found by name in) this project's root.
+                    If LastBaseID >= 0 OrElse BaseList.Count = 1 Then
                         ' This reuses the deepest base made for the matched list.
-                        Dim setdb As StageDatabase = bufMadeBaseIDs(LastBaseID)(bufMadeBaseIDs(LastBaseID).Length - 1)
+                        Dim setdb As StageDatabase = If(LastBaseID >= 0, bufMadeBaseIDs(LastBaseID)(bufMadeBaseIDs(LastBaseID).Length - 1), lEditProject.StageDatas)
 
                         '同じ名前のデータがすでに存在していた場合は追加せず、その項目を関連付ける
                         For Each item As StageDatabaseItem In setdb
@@ -661,9 +661,9 @@ Public Class EventBlockIO
     Public Function SetReserveDataAddr(ByVal setEventStartItem As EventStartList.EventStartListItem, ByRef bufReserveItemList As CounterList(Of EventBlockIO_ReserveDataItem)) As Boolean
         For Each item As EventBlockIO_ReserveDataItem In bufReserveItemList
             Dim flgDataBaseResist As Boolean = False
-            If TypeOf setEventStartItem.Events(item.Line).Parameter Is StageEvent_RaiseEvent.Param_RaiseEvent Then
+            If TypeOf setEventStartItem.Events.Item(item.Line).Parameter Is StageEvent_RaiseEvent.Param_RaiseEvent Then
                 Dim pm As StageEvent_RaiseEvent.Param_RaiseEvent
-                pm = CType(setEventStartItem.Events(item.Line).Parameter, StageEvent_RaiseEvent.Param_RaiseEvent)
+                pm = CType(setEventStartItem.Events.Item(item.Line).Parameter, StageEvent_RaiseEvent.Param_RaiseEvent)
                 ' ParamNumber 0 of a RaiseEvent is the called event's item. Binding it ends
                 ' the handling of this entry.
                 If item.ParamNumber = 0 Then
@@ -677,15 +677,15 @@ Public Class EventBlockIO
                         flgDataBaseResist = True
                     End If
                 End If
-            ElseIf setEventStartItem.Events(item.Line).EventID = -1 Then
-                setEventStartItem.Events(item.Line).Parameter.RunProject = lEditProject
-                setEventStartItem.Events(item.Line).UpdateEventBlockEditParam()
+            ElseIf setEventStartItem.Events.Item(item.Line).EventID = -1 Then
+                setEventStartItem.Events.Item(item.Line).Parameter.RunProject = lEditProject
+                setEventStartItem.Events.Item(item.Line).UpdateEventBlockEditParam()
             End If
 
             If Not flgDataBaseResist Then
-                If TypeOf (setEventStartItem.Events(item.Line).Parameter) Is Param_If Then
+                If TypeOf (setEventStartItem.Events.Item(item.Line).Parameter) Is Param_If Then
                     'If文だった場合の処理
-                    Dim nowParam As Param_If = CType(setEventStartItem.Events(item.Line).Parameter, Param_If)
+                    Dim nowParam As Param_If = CType(setEventStartItem.Events.Item(item.Line).Parameter, Param_If)
                     Dim DBASERef As StageEventParam_DataBase = Nothing
                     ' The saved ParamType picks which compare gets the item. Any other type
                     ' leaves DBASERef as Nothing.
@@ -698,21 +698,21 @@ Public Class EventBlockIO
                     If DBASERef IsNot Nothing Then
                         DBASERef.SetDataItem(item.DataItem, lEditProject.StageDatas)
                     End If
-                ElseIf TypeOf (setEventStartItem.Events(item.Line).Parameter.EditListItem(item.ParamNumber).setValue) Is StageEventParam_WhoObject Then
-                    With setEventStartItem.Events(item.Line).Parameter.EditListItem(item.ParamNumber)
+                ElseIf TypeOf (setEventStartItem.Events.Item(item.Line).Parameter.EditListItem(item.ParamNumber).setValue) Is StageEventParam_WhoObject Then
+                    With setEventStartItem.Events.Item(item.Line).Parameter.EditListItem(item.ParamNumber)
                         Dim setWhoObject As StageEventParam_WhoObject = CType(.setValue, StageEventParam_WhoObject)
                         Dim setDB As StageEventParam_DataBase = setWhoObject.ReferenceBaseParam
                         setDB.SetDataItem(item.DataItem, lEditProject.StageDatas)
 
                         'パラメータの再計算を行う
-                        setEventStartItem.Events(item.Line).Parameter.AcceptEdit(item.ParamNumber)
+                        setEventStartItem.Events.Item(item.Line).Parameter.AcceptEdit(item.ParamNumber)
                     End With
-                ElseIf setEventStartItem.Events(item.Line).Parameter.lEditListItem(item.ParamNumber).EditMode = EventParameter.EditEventItem.ParamEditMode.Text Then
+                ElseIf setEventStartItem.Events.Item(item.Line).Parameter.lEditListItem(item.ParamNumber).EditMode = EventParameter.EditEventItem.ParamEditMode.Text Then
                     ' The list is rebuilt for each entry because GetImportLinkDataItemFromStr
                     ' only appends.
                     bufLinkDataItemFromStr = New List(Of LinkerInfo_FromStrCmd)
 
-                    Dim setobj As EventParameter.EditEventItem = setEventStartItem.Events(item.Line).Parameter.lEditListItem(item.ParamNumber)
+                    Dim setobj As EventParameter.EditEventItem = setEventStartItem.Events.Item(item.Line).Parameter.lEditListItem(item.ParamNumber)
                     Dim setStr As String = CStr(setobj.setValue)
                     Dim setFuncGetDataBase As New Param_Dummy
 
@@ -743,15 +743,15 @@ Public Class EventBlockIO
                     ' string.
                     Dim writeValue As String = setStr.Replace(setCommand, writeStr)
                     setobj.setValue = writeValue
-                    setEventStartItem.Events(item.Line).Parameter.AcceptEdit(item.ParamNumber)
+                    setEventStartItem.Events.Item(item.Line).Parameter.AcceptEdit(item.ParamNumber)
                 Else
                     ' Any other entry is expected to hold a StageEventParam_DataBase.
-                    With setEventStartItem.Events(item.Line).Parameter.EditListItem(item.ParamNumber)
+                    With setEventStartItem.Events.Item(item.Line).Parameter.EditListItem(item.ParamNumber)
                         Dim setDB As StageEventParam_DataBase = CType(.setValue, StageEventParam_DataBase)
                         setDB.SetDataItem(item.DataItem, lEditProject.StageDatas)
-                        setEventStartItem.Events(item.Line).Parameter.InObjCommonDataItem(item.ParamNumber)
+                        setEventStartItem.Events.Item(item.Line).Parameter.InObjCommonDataItem(item.ParamNumber)
                         'パラメータの再計算を行う
-                        setEventStartItem.Events(item.Line).Parameter.AcceptEdit(item.ParamNumber)
+                        setEventStartItem.Events.Item(item.Line).Parameter.AcceptEdit(item.ParamNumber)
 
                     End With
                 End If

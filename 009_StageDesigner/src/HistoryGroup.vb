@@ -31,7 +31,8 @@ Public Class HistoryGroup : Inherits CounterList(Of UndoRedoItem) : Implements I
     End Sub
 
     Public Sub InvokeRedoGroup()
-        For j As Integer = Me.Count - 1 To 0 Step -1
+        ' Redo replays the step in the order it was made.
+        For j As Integer = 0 To Me.Count - 1
             Me.Item(j).InvokeRedoEvent()
         Next j
     End Sub

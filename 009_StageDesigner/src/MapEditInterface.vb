@@ -338,7 +338,7 @@ Public Class MapEditInterface
                 ' Cells past the layer canvas are not copied, so their CopyData cells keep
                 ' whatever the Maps constructor gave them.
                 If setPosCX < EditLayer.EditCanvasWidth And setPosCY < EditLayer.EditCanvasHeight Then
-                    CopyData.Layer(0).MapData(setPosX, setPosY) = EditLayer.MapData(setPosCX, setPosCY).Clone
+                    CopyData.Layer.Item(0).MapData(setPosX, setPosY) = EditLayer.MapData(setPosCX, setPosCY).Clone
                     CopyData.ThroughInformation(setPosX, setPosY) = EditMap.ThroughInformation(setPosCX, setPosCY)
                 End If
             Next
@@ -366,9 +366,9 @@ Public Class MapEditInterface
                     ' ReRender is True, but RenderRequest does nothing while DrawEnable is False,
                     ' so the only redraw is the one after the loop.
                     PutMapChips(CopyMapX, CopyMapY, _
-                                CopyData.Layer(0).MapData(setPosX, setPosY).PicturePointX,
-                                CopyData.Layer(0).MapData(setPosX, setPosY).PicturePointY,
-                                CopyData.Layer(0).MapData(setPosX, setPosY).ChipPicture, _
+                                CopyData.Layer.Item(0).MapData(setPosX, setPosY).PicturePointX,
+                                CopyData.Layer.Item(0).MapData(setPosX, setPosY).PicturePointY,
+                                CopyData.Layer.Item(0).MapData(setPosX, setPosY).ChipPicture, _
                                 True, True)
 
                     SetThroughInfo(CopyMapX, CopyMapY, CopyData.ThroughInformation(setPosX, setPosY), True, True)
@@ -465,12 +465,12 @@ Public Class MapEditInterface
         SelectPosY = GetMapPixelPositionY(EditMap, CursorY)
 
         For i As Integer = 0 To EditMap.PutObjects.Count - 1
-            If EditMap.PutObjects(i).X < SelectPosX And
-               EditMap.PutObjects(i).Y < SelectPosY And
-               EditMap.PutObjects(i).X + EditMap.PutObjects(i).Width > SelectPosX And
-               EditMap.PutObjects(i).Y + EditMap.PutObjects(i).Height > SelectPosY Then
+            If EditMap.PutObjects.Item(i).X < SelectPosX And
+               EditMap.PutObjects.Item(i).Y < SelectPosY And
+               EditMap.PutObjects.Item(i).X + EditMap.PutObjects.Item(i).Width > SelectPosX And
+               EditMap.PutObjects.Item(i).Y + EditMap.PutObjects.Item(i).Height > SelectPosY Then
 
-                returnObjs.Add(EditMap.PutObjects(i))
+                returnObjs.Add(EditMap.PutObjects.Item(i))
             End If
         Next
         Return returnObjs
@@ -698,7 +698,7 @@ Public Class MapEditInterface
             DebugTools.SetLogData("レイヤー新規作成(11_LayerSelect)")
 
             If lEditMap.Layer.Count = 0 Then
-                lEditMap.Layer(lEditMap.Layer.Count - 1).Rank = 0
+                lEditMap.Layer.Item(lEditMap.Layer.Count - 1).Rank = 0
             Else
                 ' The new rank is the highest rank among all layers, the new one included, plus
                 ' one. Example: ranks 0 and 2 give 3.
@@ -706,16 +706,16 @@ Public Class MapEditInterface
                 For Each item As MapLayer In lEditMap.Layer
                     If item.Rank > setRank Then setRank = item.Rank
                 Next
-                lEditMap.Layer(lEditMap.Layer.Count - 1).Rank = setRank + 1
+                lEditMap.Layer.Item(lEditMap.Layer.Count - 1).Rank = setRank + 1
                 ' Pass HistoryGroupAdd False when the caller wraps several additions in its own
                 ' group.
                 If HistoryGroupAdd Then MapEditHistory.GroupStart("レイヤーの追加")
                 Dim undoList As New ArrayList
                 Dim redoList As New ArrayList
                 undoList.Add(lEditMap)
-                undoList.Add(lEditMap.Layer(lEditMap.Layer.Count - 1))
+                undoList.Add(lEditMap.Layer.Item(lEditMap.Layer.Count - 1))
                 redoList.Add(lEditMap)
-                redoList.Add(lEditMap.Layer(lEditMap.Layer.Count - 1))
+                redoList.Add(lEditMap.Layer.Item(lEditMap.Layer.Count - 1))
 
                 MapEditHistory.Add(undoList, redoList, AddressOf undo_RemoveLayer, AddressOf undo_AddLayer)
                 If HistoryGroupAdd Then MapEditHistory.GroupEnd()
@@ -794,8 +794,9 @@ Public Class MapEditInterface
             Next
 
             Dim flgDrawObjectNoset As Boolean = False
+            ' A press on empty space returns True, which lets ObjectEdit put an object there.
             If FindObj Is Nothing Then
-                flgEditObj = False
+                flgEditObj = True
                 flgDrawObjectNoset = True
             End If
 
@@ -1042,10 +1043,11 @@ Public Class MapEditInterface
             End If
 
 
-            IsPutObjectLock = False
             If Not flgPuttingNow And _
                (PutMode = ObjectPutMode.Both Or _
                 PutMode = ObjectPutMode.MoveOnly) Then
+                ' Only a press on the selection starts a move; a drag under way keeps its lock.
+                IsPutObjectLock = False
                 '動かせるオブジェクトがある時、そのオブジェクト上でクリックした時動かせるようにする
                 For lSelPutCount As Integer = 0 To lSelPutObjs.Count - 1
                     With lSelPutObjs(lSelPutCount)
@@ -1064,6 +1066,8 @@ Public Class MapEditInterface
 
                 If IsPutObjectLock Then
                     '選択オブジェクトの選択幅を動かしている際の視点の置いている場所をキャラクターの座標値に代入している
+                    ' Until release the drag keeps going through flgPuttingNow.
+                    IsSelectPutObjLock = True
 
                     For Each putItem As SelectedPutObject In lSelPutObjs
                         ' The offset keeps the grab point under the cursor while dragging.
@@ -1211,8 +1215,8 @@ Public Class MapEditInterface
             End If
         End If
 
-        ' Objects are placed only when nothing is selected and no move is in progress, so a click
-        ' on empty space first clears a selection and a later click places.
+        ' Objects are placed only when nothing is selected and no move is in progress; a press on
+        ' empty space has dropped the selection above, so it places here.
         If IsPutObjectLock = False And lSelPutObjs.Count = 0 Then
 
             '選択しているオブジェクトは一つもない
@@ -1223,7 +1227,7 @@ Public Class MapEditInterface
 
                 If PutObjectIntoMap(SelectPosX, SelectPosY, ObjectID) Then
 
-                    Dim houtObj As MapPutObject = EditMap.PutObjects(EditMap.PutObjects.Count - 1)
+                    Dim houtObj As MapPutObject = EditMap.PutObjects.Item(EditMap.PutObjects.Count - 1)
                     If houtObj IsNot Nothing Then
                         lSelPutObjs.Clear()
 
@@ -1239,9 +1243,9 @@ Public Class MapEditInterface
                 End If
             End If
 
-            If PushedButton = EditPushedButton.None Then flgPutActionLock = False
-
         End If
+        ' A release ends the put latch and the drag.
+        If PushedButton = EditPushedButton.None Then flgPutActionLock = False : IsSelectPutObjLock = False
 
         If flgActionRequest = True Then
             RaiseEvent UpdatePutObject(Me, New PutObjectEventArgs(EditPutObject, PutObjectEventArgs.ActType.Other))
@@ -1275,10 +1279,10 @@ Public Class MapEditInterface
                 Dim undoListPos As New ArrayList
                 ' After a successful Add the new object is the last entry of PutObjects. This line
                 ' and the lines below rely on that.
-                Dim PutObj As MapPutObject = EditMap.PutObjects(EditMap.PutObjects.Count - 1)
+                Dim PutObj As MapPutObject = EditMap.PutObjects.Item(EditMap.PutObjects.Count - 1)
 
-                EditMap.PutObjects(EditMap.PutObjects.Count - 1).StringTag = Now.ToString & Now.Millisecond
-                EditMap.PutObjects(EditMap.PutObjects.Count - 1).PutMap = lEditMap
+                EditMap.PutObjects.Item(EditMap.PutObjects.Count - 1).StringTag = Now.ToString & Now.Millisecond
+                EditMap.PutObjects.Item(EditMap.PutObjects.Count - 1).PutMap = lEditMap
 
                 undoList.Add(PutObj)
                 undoListPos.Add(PutObj.X)
@@ -1289,7 +1293,7 @@ Public Class MapEditInterface
                 ' (list: X, Y, object), matching undo_SetPutObject's indices.
                 MapEditHistory.Add(undoList, undoListPos, AddressOf undo_DeleteObject, AddressOf undo_SetPutObject)
 
-                Dim eventValues As New PutObjectEventArgs(EditMap.PutObjects(EditMap.PutObjects.Count - 1), PutObjectEventArgs.ActType.Other)
+                Dim eventValues As New PutObjectEventArgs(EditMap.PutObjects.Item(EditMap.PutObjects.Count - 1), PutObjectEventArgs.ActType.Other)
 
                 RaiseEvent PutObject(Me, eventValues)
                 DebugTools.SetLogData("マップ上に配置オブジェクトを追加（EditMap）")

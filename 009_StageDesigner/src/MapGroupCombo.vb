@@ -27,7 +27,7 @@ Public Class MapGroupCombo
             ' Returns Nothing when nothing is selected. This assumes the items still match
             ' lRefMapGroup.
             If MyBase.SelectedIndex >= 0 Then
-                Return CType(lRefMapGroup(MyBase.SelectedIndex), RunEng.MapGroupDataItem)
+                Return CType(lRefMapGroup.Item(MyBase.SelectedIndex), RunEng.MapGroupDataItem)
             End If
 
             Return Nothing
@@ -46,7 +46,7 @@ Public Class MapGroupCombo
 
         ' This needs RefMapGroup to be set.
         For inti As Integer = 0 To lRefMapGroup.Count - 1
-            Me.Items.Add(lRefMapGroup(inti).Name)
+            Me.Items.Add(lRefMapGroup.Item(inti).Name)
         Next
     End Sub
 End Class

@@ -78,7 +78,7 @@ Public Class ObjectIO
         'イベントブロック出力
         Dim i As Integer
         For i = 0 To setObj.EventStartInformation.Count - 1
-            expEventItem.ExportDataItemFromEvents(setObj.EventStartInformation(i), wBin, lEnum)
+            expEventItem.ExportDataItemFromEvents(setObj.EventStartInformation.Item(i), wBin, lEnum)
         Next
 
         '使用イベントブロック情報の出力
@@ -255,8 +255,8 @@ Public Class ObjectIO
         Dim i As Integer
         For i = 0 To setObj.Animations.Count - 1
             Dim CheckAnimInfo As ObjectAnimationInfo
-            CheckAnimInfo = setObj.Animations(i)
-            Dim setBmp As New System.Drawing.Bitmap(CheckAnimInfo.FullPictureFileName)
+            CheckAnimInfo = setObj.Animations.Item(i)
+            Dim setBmp As New System.Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(CheckAnimInfo.FullPictureFileName)))
 
             'System.Drawing.Bitmapをシリアライズするオブジェクト
             Dim sBin As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
@@ -330,14 +330,14 @@ Public Class ObjectIO
 
                 Dim AddItemFlag As Boolean = True
                 For Each resLst As PictureResource In PictureResourceList.ResourceItems
-                    Dim chkBmp As New Bitmap(resLst.FullFileName)
+                    Dim chkBmp As New Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(resLst.FullFileName)))
                     Dim c1 As Byte() = GetBmpHash(chkBmp)
                     Dim c2 As Byte() = GetBmpHash(setBmp)
                     If HashCompare(c1, c2) Then
                         Dim p As New MadePictInformation
-                        p.oldId = setObj.Animations(i).PictureID
+                        p.oldId = setObj.Animations.Item(i).PictureID
                         p.newId = resLst.ID
-                        setObj.Animations(i).PictureID = resLst.ID
+                        setObj.Animations.Item(i).PictureID = resLst.ID
                         AddItemFlag = False
                         setPicts.Add(p)
 
@@ -358,13 +358,15 @@ Public Class ObjectIO
                         setEx = "bmp"
                     End If
                     Dim ofName As String = lEditProject.PictureRootPath & setObj.Name & "(Num_" & i & ")." & setEx
-                    setBmp.Save(ofName, setBmp.RawFormat)
+                    Using fs As New System.IO.FileStream(ofName, IO.FileMode.Create)
+                        setBmp.Save(fs, setBmp.RawFormat)
+                    End Using
 
                     Dim p As New MadePictInformation
-                    p.oldId = setObj.Animations(i).PictureID
+                    p.oldId = setObj.Animations.Item(i).PictureID
                     PictureResourceList.Add(IO.Path.GetFileName(ofName))
-                    p.newId = PictureResourceList.ResourceItems(PictureResourceList.ResourceItems.Count - 1).ID
-                    setObj.Animations(i).PictureID = PictureResourceList.ResourceItems(PictureResourceList.ResourceItems.Count - 1).ID
+                    p.newId = PictureResourceList.ResourceItems.Item(PictureResourceList.ResourceItems.Count - 1).ID
+                    setObj.Animations.Item(i).PictureID = PictureResourceList.ResourceItems.Item(PictureResourceList.ResourceItems.Count - 1).ID
                     setPicts.Add(p)
                     ItemIs = True
                 End If
@@ -375,8 +377,8 @@ Public Class ObjectIO
 
                 Dim setinfo As MadePictInformation
                 For Each setinfo In setPicts
-                    If setObj.Animations(i).PictureID = setinfo.oldId Then
-                        setObj.Animations(i).PictureID = setinfo.newId
+                    If setObj.Animations.Item(i).PictureID = setinfo.oldId Then
+                        setObj.Animations.Item(i).PictureID = setinfo.newId
                         ItemIs = True
                         Exit For
                     End If
@@ -467,10 +469,10 @@ Public Class ObjectIO
 
                 Do 'イベントブロックが見つかれば操作、見つからないなら取り込みなら変換ダイアログの表示
                     If p IsNot Nothing Then
-                        Dim objParam As EventStartList.EventStartListItem = setObj.EventStartInformation(ObjNum)
+                        Dim objParam As EventStartList.EventStartListItem = setObj.EventStartInformation.Item(ObjNum)
                         If objParam Is Nothing Then Exit Do
-                        objParam.Events(ParamNum).InsideEventBlockID = p.ID
-                        objParam.Events(ParamNum).InsideEventBlockStrTag = p.StringTag
+                        objParam.Events.Item(ParamNum).InsideEventBlockID = p.ID
+                        objParam.Events.Item(ParamNum).InsideEventBlockStrTag = p.StringTag
                         Exit Do
                     Else
                         Dim dlg As New frmRefEventBlockItem(rName)
@@ -496,13 +498,13 @@ Public Class ObjectIO
         'イベント内のルーチンをcheck
         Dim i As Integer
         For i = 0 To setObj.EventStartInformation.Count - 1
-            Dim ev As EventStartList.EventStartListItem = setObj.EventStartInformation(i)
+            Dim ev As EventStartList.EventStartListItem = setObj.EventStartInformation.Item(i)
             If ev.Events IsNot Nothing Then
                 Dim j As Integer
                 For j = 0 To ev.Events.Count - 1
                     Dim evi As EventList = ev.Events
-                    If evi(j).EventID = -1 Then
-                        Dim kEv As EventStartList.EventStartListItem = lEditProject.EventBlocks.SearchIDItem(evi(j).InsideEventBlockID)
+                    If evi.Item(j).EventID = -1 Then
+                        Dim kEv As EventStartList.EventStartListItem = lEditProject.EventBlocks.SearchIDItem(evi.Item(j).InsideEventBlockID)
                         If kEv IsNot Nothing Then
                             findEventBlocks.Add(kEv)
                             rString &= kEv.Name & vbCrLf
@@ -555,7 +557,7 @@ Public Class ObjectIO
 
                 Do 'イベントブロックが見つかれば操作、見つからないなら取り込みなら変換ダイアログの表示
                     If p IsNot Nothing Then
-                        Dim objParam As EventParameter = setObj.EventStartInformation(ObjNum).Events(ParamNum).Parameter
+                        Dim objParam As EventParameter = setObj.EventStartInformation.Item(ObjNum).Events.Item(ParamNum).Parameter
                         Dim eventEditItem As EventParameter.EditEventItem
                         eventEditItem = objParam.lEditListItem(EditNum)
                         Dim newVal As New Param_ObjectInfo
@@ -572,7 +574,7 @@ Public Class ObjectIO
                                 lReplaceLists.Add(New ReplaceInfo(rName, p.Name))
                             End If
                         Else
-                            Dim objParam As EventParameter = setObj.EventStartInformation(ObjNum).Events(ParamNum).Parameter
+                            Dim objParam As EventParameter = setObj.EventStartInformation.Item(ObjNum).Events.Item(ParamNum).Parameter
                             Dim eventEditItem As EventParameter.EditEventItem
                             eventEditItem = objParam.lEditListItem(EditNum)
                             Dim newVal As New Param_ObjectInfo
@@ -596,15 +598,15 @@ Public Class ObjectIO
         '1列を1つとして保存していく
         Dim i As Integer
         For i = 0 To setObj.EventStartInformation.Count - 1
-            Dim eventItem As EventStartList.EventStartListItem = setObj.EventStartInformation(i)
+            Dim eventItem As EventStartList.EventStartListItem = setObj.EventStartInformation.Item(i)
 
             If eventItem.Events IsNot Nothing Then
                 Dim j As Integer
                 For j = 0 To eventItem.Events.Count - 1
-                    If eventItem.Events(j).EventID <> 1 Then '事前定義イベントでなければ、
+                    If eventItem.Events.Item(j).EventID <> 1 Then '事前定義イベントでなければ、
                         Dim editList As CounterList(Of EventParameter.EditEventItem)
 
-                        editList = eventItem.Events(j).Parameter.lEditListItem
+                        editList = eventItem.Events.Item(j).Parameter.lEditListItem
                         If editList IsNot Nothing Then
                             Dim k As Integer
                             For k = 0 To editList.Count - 1
@@ -1211,10 +1213,10 @@ Public Class ObjectIO
         Dim di As Integer
         For di = 0 To setObjInfo.Obj.EventStartInformation.Count - 1
             Dim setDataItemLink As New CounterList(Of EventBlockIO_ReserveDataItem)
-            If DataItemIO.ImportDataItemFromEvents(setObjInfo.Obj.EventStartInformation(di), rBin, setDataItemLink) Then '参照されていたら追加
+            If DataItemIO.ImportDataItemFromEvents(setObjInfo.Obj.EventStartInformation.Item(di), rBin, setDataItemLink) Then '参照されていたら追加
                 Dim newDtRs As New DataItemLinkerInfo
                 newDtRs.info = setDataItemLink
-                newDtRs.StartItem = setObjInfo.Obj.EventStartInformation(di)
+                newDtRs.StartItem = setObjInfo.Obj.EventStartInformation.Item(di)
                 LinkerInfo.Add(newDtRs)
             End If
         Next

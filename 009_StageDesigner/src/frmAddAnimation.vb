@@ -226,6 +226,7 @@ Public Class frmAddAnimation
             MessageBox.Show("名称を設定してください。", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
+        Me.EditAnimation.Name = Me.txtName.Text
         'ダイアログを非表示にする()
         Me.Close()
     End Sub

@@ -97,7 +97,7 @@ Public Class frmCreateBackPict
             lEditControl.MapEditHistory.GroupStart("背景エディタ自動生成：レイヤー追加")
             lEditControl.AddLayer(lyrName, False)
             ' AddLayer is expected to append, so the new layer is the last one in the list.
-            vLastLayer = lEditControl.EditMap.Layer(lEditControl.EditMap.Layer.Count - 1)
+            vLastLayer = lEditControl.EditMap.Layer.Item(lEditControl.EditMap.Layer.Count - 1)
             vIsAdded = True
             '追加直後のレイヤーを操作
 

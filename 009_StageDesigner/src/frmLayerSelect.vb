@@ -309,7 +309,7 @@ Public Class frmLayerSelect
         For i = 0 To lEditMap.Layer.Count - 1
             SortList.Add(i)
             For j = 0 To SortList.Count - 1
-                If lEditMap.Layer(i).Rank < lEditMap.Layer(SortList(j)).Rank Then
+                If lEditMap.Layer.Item(i).Rank < lEditMap.Layer.Item(SortList(j)).Rank Then
                     'ランクの高い分をカウントとして加える（SortListは降順で並ぶ）
                     temp = SortList(j)
                     SortList(j) = SortList(i)
@@ -321,16 +321,16 @@ Public Class frmLayerSelect
         'SortList順にレイヤーのUIを構成する
         For i = 0 To lEditMap.Layer.Count - 1
             'レイヤー情報を加える
-            Me.lstMapLayer.Items.Add(lEditMap.Layer(SortList(i)).Name)
+            Me.lstMapLayer.Items.Add(lEditMap.Layer.Item(SortList(i)).Name)
             ' Sub-items must follow the designer column order: rank, edit width, edit height,
             ' internal ID.
-            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer(SortList(i)).Rank)
-            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer(SortList(i)).EditWidth)
-            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer(SortList(i)).EditHeight)
-            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer(SortList(i)).ID)
+            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer.Item(SortList(i)).Rank)
+            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer.Item(SortList(i)).EditWidth)
+            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer.Item(SortList(i)).EditHeight)
+            Me.lstMapLayer.items(i).SubItems.Add(lEditMap.Layer.Item(SortList(i)).ID)
 
             Me.lstMapLayer.Items(i).ImageIndex = 1
-            Me.lstMapLayer.Items(i).Checked = lEditMap.Layer(SortList(i)).flgDrawEnable
+            Me.lstMapLayer.Items(i).Checked = lEditMap.Layer.Item(SortList(i)).flgDrawEnable
             ' Every handler that reads a row's Tag expects this MapLayer object.
             Me.lstMapLayer.Items(i).Tag = lEditMap.Layer.item(SortList(i))
         Next i

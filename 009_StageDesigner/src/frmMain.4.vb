@@ -7,6 +7,11 @@ Partial Public Class frmMain
         EditCameraValue.EditCameraWork = Nothing
         SelectedMapTool.SetCameraRoute = Nothing
     End Sub
+    Private Sub SelectedMapTool_ChangeCameraPosition(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectedMapTool.ChangeCameraPosition
+        ' The start position dragged on the map is shown in the value editor and the list.
+        EditCameraValue.SetupForm()
+        lstCameraWork.UpdateWorkList()
+    End Sub
     Private Sub EditMap_ChangeConnectPoint(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectedMapTool.ChangeConnectPoint
         Me.lstConnectPoints.UpdateList()
     End Sub

@@ -506,7 +506,7 @@ Partial Public Class frmMain
         SendStatusMessage(e.StringInfo, Not e.WaitShow)
     End Sub
 
-    Private Sub frmLayer_SendEditMessage(ByVal sender As Object, ByVal e As EditInfoEventArgs) Handles frmLayer.SendEditMessage
+    Private Sub frmLayer_SendEditMessage(ByVal sender As Object, ByVal e As EditInfoEventArgs) Handles frmLayer.SendEditMessage, frmLayerInForm.SendEditMessage
         SendStatusMessage(e.StringInfo, Not e.WaitShow)
     End Sub
 

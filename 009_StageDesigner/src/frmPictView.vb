@@ -30,7 +30,7 @@ Public Class frmPictView
         ' Items are added in ResourceItems order, so SelectedIndex indexes straight into
         ' ResourceItems.
         For i = 0 To RunEng.PictureResourceList.ResourceItems.Count - 1
-            lstPictureResource.Items.Add(RunEng.PictureResourceList.ResourceItems(i).FileName)
+            lstPictureResource.Items.Add(RunEng.PictureResourceList.ResourceItems.Item(i).FileName)
         Next
     End Sub
 
@@ -40,10 +40,10 @@ Public Class frmPictView
         If lstPictureResource.SelectedIndex >= 0 Then
             Try
                 ' Entries with ErrorFlag set are skipped, so the previous picture stays shown.
-                If RunEng.PictureResourceList.ResourceItems(lstPictureResource.SelectedIndex).ErrorFlag = False Then
+                If RunEng.PictureResourceList.ResourceItems.Item(lstPictureResource.SelectedIndex).ErrorFlag = False Then
                     Dim bufImage As Bitmap
 
-                    bufStream = New FileStream(RunEng.PictureResourceList.ResourceItems(lstPictureResource.SelectedIndex).FullFileName, FileMode.Open, FileAccess.Read)
+                    bufStream = New FileStream(RunEng.PictureResourceList.ResourceItems.Item(lstPictureResource.SelectedIndex).FullFileName, FileMode.Open, FileAccess.Read)
                     bufImage = New Bitmap(bufStream)
                     ' The old image is disposed before being replaced; Dispose on the form frees
                     ' the last one.
@@ -68,7 +68,7 @@ Public Class frmPictView
         If lstPictureResource.SelectedIndex < 0 Then Exit Sub
 
         ' 色の取得
-        bufStream = New FileStream(RunEng.PictureResourceList.ResourceItems(lstPictureResource.SelectedIndex).FullFileName, FileMode.Open, FileAccess.Read)
+        bufStream = New FileStream(RunEng.PictureResourceList.ResourceItems.Item(lstPictureResource.SelectedIndex).FullFileName, FileMode.Open, FileAccess.Read)
         bufImg = New Bitmap(bufStream)
         ' AutoSize keeps the PictureBox the same size as the image, so click coordinates map
         ' one-to-one to pixels.

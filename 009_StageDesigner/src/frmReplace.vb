@@ -107,7 +107,7 @@ Public Class frmReplace
             selectChipPress.ReferenceChipList = RunEng.Projects.ChipPictures
             selectChipPress.SetInitialize(lEditMap, lEditLayer)
             ' This needs at least one entry in ChipPictures; the first one is drawn initially.
-            selectChipPress.ChipSelect.DrawChip = RunEng.Projects.ChipPictures(0)
+            selectChipPress.ChipSelect.DrawChip = RunEng.Projects.ChipPictures.Item(0)
 
             dlg.Information = "検索するマップチップを入力してください。"
 
@@ -133,7 +133,7 @@ Public Class frmReplace
         Using dlg As New frmStandardDiag(selectChipPress)
             selectChipPress.ReferenceChipList = RunEng.Projects.ChipPictures
             selectChipPress.SetInitialize(lEditMap, lEditLayer)
-            selectChipPress.ChipSelect.DrawChip = RunEng.Projects.ChipPictures(0)
+            selectChipPress.ChipSelect.DrawChip = RunEng.Projects.ChipPictures.Item(0)
 
             dlg.Information = "置換するマップチップを入力してください。"
 

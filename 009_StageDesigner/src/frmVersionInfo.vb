@@ -7,6 +7,6 @@ Public Class frmVersionInfo
         InitializeComponent()
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
-        lblVersion.Text = "バージョン " & RunEng.Define.AppVersion
+        lblVersion.Text = RunEng.Define.AppVersion_addBugFixStr
     End Sub
 End Class

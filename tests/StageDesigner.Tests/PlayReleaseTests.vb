@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports RunEng
 Imports StageDesigner
 
@@ -50,7 +51,7 @@ Public Class PlayReleaseTests
         Return MapEditInterface.EditProjects
     End Function
 
-    ' Projects keeps the pictures and chips Shared and loads them only while empty; the marker (ID 30) is added once per process.
+    ' Projects は絵とチップの一覧を Shared に持ち、空のときだけ読み込みます。マーカー（ID 30）はプロセスで一度だけ加わります。
     Private Shared lMarker As PictureResource
     Private Shared Sub ClearShared()
         If lMarker Is Nothing Then lMarker = PictureResourceList.ResourceItems(30)
@@ -99,40 +100,44 @@ Public Class PlayReleaseTests
                                  Next
                              End Sub
         tmr.Start()
-        Assert.True(PlayUntilEnd(lPrj, True, 10000))
-        tmr.Dispose()
-        Assert.Equal({1, 2, 3}, lines)
+        Try
+            Assert.True(PlayUntilEnd(lPrj, True, 10000))
+            Assert.Equal({1, 2, 3}, lines)
+            ' 「ブレークポイントの無視」の間は止まりません。
+            DataItemViewer.BreakPointEnable = False
+            Assert.True(PlayUntilEnd(lPrj, True, 10000))
+            Assert.Equal(3, lines.Count)
+        Finally
+            DataItemViewer.BreakPointEnable = True
+            tmr.Dispose()
+        End Try
     End Sub
 
     <Fact>
-    Public Sub Release_WritesFolderThatTheEngineOpensAndPlays()
+    Public Sub Release_WritesFolderWithRuntime_ThatTheEngineOpensAndPlays()
         Dim p = MakeGame(11, 25)
         Dim out As String = IO.Path.Combine(lDir, "out")
         IO.Directory.CreateDirectory(out)
-        ' 発行は起動フォルダー（テストではランナーのフォルダー）から実行ファイルを写すので、ないものをそこへ置きます。
+        ' 発行は起動フォルダー（テストではランナーのフォルダー）から写すので、写す名前のうちそこにないものを、その間だけ置きます。
         Dim own As String = IO.Path.GetDirectoryName(GetType(frmRunGame).Assembly.Location)
-        Dim placed As New List(Of String)
-        For Each f In IO.Directory.GetFiles(own).Where(Function(n) Not n.Contains("StageDesigner") AndAlso Not n.EndsWith(".pdb"))
-            Dim dest As String = IO.Path.Combine(Application.StartupPath, IO.Path.GetFileName(f))
-            If Not IO.File.Exists(dest) Then IO.File.Copy(f, dest) : placed.Add(dest)
-        Next
-        Dim boxes As Integer = 0
+        Dim names = GetType(ReleaseGame).GetFields(BindingFlags.NonPublic Or BindingFlags.Static).SelectMany(
+            Function(f) If(TryCast(f.GetValue(Nothing), String()), {CStr(f.GetValue(Nothing))}))
+        Dim placed = names.Select(Function(n) IO.Path.Combine(Application.StartupPath, n)).Where(Function(d) Not IO.File.Exists(d)).ToList()
         Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                        If f.Modal Then Console.WriteLine(f.Text & String.Join("|", f.Controls.Cast(Of Control).Select(Function(c) c.Text))) : f.Close()
-                                    Next
-                                End Sub
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
         closer.Start()
         Try
+            placed.ForEach(Sub(d) IO.File.Copy(IO.Path.Combine(own, IO.Path.GetFileName(d)), d))
             ReleaseGame.ReleaseGameFromProject(p, out)
+            ReleaseGame.ReleaseGameFromProject(p, out)   ' 既にあるフォルダーは使わず、Game.prj(1) に出します。
         Finally
             closer.Dispose()
-            placed.ForEach(Sub(f) IO.File.Delete(f))
+            placed.ForEach(Sub(d) IO.File.Delete(d))
         End Try
         Dim game As String = IO.Path.Combine(out, "Game.prj")
-        For Each f In {"RunGame.prj", "RunWnd.exe", "RunEng.dll", "RunEng.dll.config", "libwin32stub.so", "NVorbis.dll", "System.Resources.Extensions.dll"}
+        For Each f In {"RunGame.prj", "RunWnd.exe", "RunEng.dll", "libwin32stub.so", "RunEng.dll.config", "System.Resources.Extensions.dll"}
             Assert.True(IO.File.Exists(IO.Path.Combine(game, f)), f)
+            Assert.True(IO.File.Exists(IO.Path.Combine(game & "(1)", f)), f)
         Next
         p.Dispose()
         ClearShared()

@@ -20,7 +20,7 @@ Public Class StartTests
 
         ' Friend WithEvents のデザイナーフィールドはすべて作られ、コントロールはメイン画面からたどれること。
         Dim lost As New List(Of String)
-        For Each p As PropertyInfo In GetType(frmMain).GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each p As PropertyInfo In GetType(frmMain).GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
             If p.GetMethod Is Nothing OrElse Not p.GetMethod.IsAssembly Then Continue For
             Dim v As Object = p.GetValue(main)
             Dim item As ToolStripItem = TryCast(v, ToolStripItem)

@@ -9,7 +9,8 @@ Namespace My
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Public Sub New()
             MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
-            Me.IsSingleInstance = true
+            ' Mono's VB runtime fails in its single-instance pipe listener on the first start of a build, so only .NET keeps it.
+            Me.IsSingleInstance = Global.System.Type.GetType("Mono.Runtime") Is Nothing
             Me.EnableVisualStyles = true
             Me.SaveMySettingsOnExit = true
             Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses

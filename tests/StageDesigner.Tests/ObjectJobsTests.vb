@@ -1,0 +1,318 @@
+Imports System.Reflection
+Imports RunEng
+Imports StageDesigner
+
+''' <summary>
+''' オブジェクトの種類・アニメーション・モーション・当たり判定矩形・画像・書き出しと取り込みを、
+''' frmMain が配線するとおりに編集画面の部品を通して確かめます。
+''' </summary>
+Public Class ObjectJobsTests
+    Implements IDisposable
+
+    Private ReadOnly lDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+    Private ReadOnly lForms As New List(Of Form)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In lForms : f.Dispose() : Next
+        Try
+            IO.Directory.Delete(lDir, True)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>共有の一覧を空にしてプロジェクトを開き（無ければ作り）ます。</summary>
+    Private Function OpenProject(name As String) As Projects
+        PictureResourceList.ResourceItems.Clear()
+        Projects.ChipPictures?.Clear()
+        Projects.StageKey.Clear()
+        Projects.SoundDatas?.Clear()
+        Dim p As New Projects(IO.Path.Combine(lDir, name, name & ".prj"), True, True)
+        MapEditInterface.EditProjects = p
+        Return p
+    End Function
+
+    ''' <summary>64×32 の絵（左が赤、右が青の 32×32 のフレーム二つ）をプロジェクトの画像に加えます。</summary>
+    Private Shared Function AddWalkPicture(p As Projects) As PictureResource
+        Using bmp As New Bitmap(64, 32), g = Graphics.FromImage(bmp), ms As New IO.MemoryStream
+            g.Clear(Color.Red)
+            g.FillRectangle(Brushes.Blue, 32, 0, 32, 32)
+            bmp.Save(ms, Imaging.ImageFormat.Png)
+            IO.File.WriteAllBytes(p.PictureRootPath & "walk.png", ms.ToArray)
+        End Using
+        PictureResourceList.Add("walk.png")
+        Return PictureResourceList.ResourceItems.Item(PictureResourceList.ResourceItems.Count - 1)
+    End Function
+
+    Private Function Host(Of T As Control)(c As T) As T
+        Dim frm As New Form With {.Size = New Size(900, 650)}
+        lForms.Add(frm)
+        c.Dock = DockStyle.Fill
+        frm.Controls.Add(c)
+        frm.Show()
+        Return c
+    End Function
+
+    Private Shared Function Ctl(Of T)(c As Object, name As String) As T
+        Return CType(c.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(c), T)
+    End Function
+
+    Private Shared Sub Click(c As Object, name As String)
+        Dim b = Ctl(Of Object)(c, name)
+        If TypeOf b Is ToolStripItem Then CType(b, ToolStripItem).PerformClick() Else CType(b, Button).PerformClick()
+    End Sub
+
+    ''' <summary>次に開くフォーム T（pick があればそれに合うもの）に act をさせるよう予約します（モーダルの間にタイマーで動く）。</summary>
+    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T), Optional pick As Func(Of Form, Boolean) = Nothing)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms
+                                     If TypeOf f Is T AndAlso f.Visible AndAlso (pick Is Nothing OrElse pick(f)) Then
+                                         tmr.Stop()
+                                         act(CType(f, T))
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Mono のファイル・フォルダ選択ダイアログのフォームから、その CommonDialog を返します。</summary>
+    Private Shared Function DialogOf(f As Form) As Object
+        Dim fld = f.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(fld Is Nothing, Nothing, fld.GetValue(f))
+    End Function
+
+    ''' <summary>次に開くファイル選択またはフォルダ選択のダイアログで path を選んで OK を押します。</summary>
+    Private Shared Sub ChoosePath(path As String)
+        WhenShown(Of Form)(Sub(f)
+                               Dim dlg = DialogOf(f)
+                               Dim fd As Type = GetType(FileDialog)
+                               Dim box As String = "fileNameComboBox", ok As String = "openSaveButton"
+                               If TypeOf dlg Is FolderBrowserDialog Then
+                                   CType(dlg, FolderBrowserDialog).SelectedPath = path
+                                   fd = GetType(FolderBrowserDialog) : ok = "okButton"
+                               Else
+                                   CType(fd.GetField(box, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Control).Text = path
+                               End If
+                               CType(fd.GetField(ok, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
+                           End Sub, Function(f) TypeOf DialogOf(f) Is CommonDialog)
+    End Sub
+
+    ''' <summary>次に開くメッセージボックスを OK で閉じます。</summary>
+    Private Shared Sub AnswerMessage()
+        WhenShown(Of Form)(Sub(f) f.DialogResult = DialogResult.OK, Function(f) f.GetType.Name = "MessageBoxForm")
+    End Sub
+
+    ''' <summary>次の名称入力ダイアログに name を入れて OK を押します。</summary>
+    Private Shared Sub AnswerName(name As String)
+        WhenShown(Of frmInputDiag)(Sub(f)
+                                       f.Controls.Find("txtInput", True)(0).Text = name
+                                       CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                   End Sub)
+    End Sub
+
+    Private Shared Sub MouseUp(c As Control, x As Integer, y As Integer)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    Private Shared Sub Pump(ms As Integer)
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>オブジェクト一覧の「新規作成」で名前を付けてオブジェクトを作ります。</summary>
+    Private Function NewObject(p As Projects, name As String) As MapObjects
+        Dim lst = Host(New EditObjectList)
+        lst.EditProject = p
+        lst.ObjectFileList = p.ObjectFileList
+        lst.EditEnable = True
+        AnswerName(name)
+        Click(lst, "btnNewObject")
+        Return lst.SelectedObject
+    End Function
+
+    <Fact>
+    Public Sub ObjectMade_Saved_Reopened_KeepsAnimationMotionAndHitRect()
+        Dim p = OpenProject("Game")
+        AddWalkPicture(p)
+        Dim obj = NewObject(p, "hero")
+        Assert.Equal("hero", obj.Name)
+
+        ' アニメーション: frmAddAnimation で絵の二つのフレームをクリックし、名前を付ける
+        Dim anim = Host(New EditAnimation)
+        anim.EditProject = p
+        anim.EditObject = obj
+        WhenShown(Of frmAddAnimation)(Sub(f)
+                                          Ctl(Of TextBox)(f, "txtName").Text = "walk"
+                                          MouseUp(Ctl(Of Control)(f, "picPicture"), 5, 5)
+                                          MouseUp(Ctl(Of Control)(f, "picPicture"), 40, 5)
+                                          Click(f, "btnOK")
+                                      End Sub)
+        Click(Ctl(Of AnimationList)(anim, "mainAnimationList"), "btnAddAnimation")
+        Assert.Equal(1, obj.Animations.Count)
+        Click(anim, "btnPlayAnimation")
+        Pump(100)
+        Assert.True(Ctl(Of Timer)(anim, "tmrPreview").Enabled)
+        Click(anim, "btnStopAnimation")
+        Assert.False(Ctl(Of Timer)(anim, "tmrPreview").Enabled)
+
+        ' モーションと当たり判定矩形
+        Dim motion = Host(New EditMotion)
+        motion.EditObject = obj
+        AnswerName("jump")
+        Click(Ctl(Of ObjectMotionList)(motion, "ObjectMotionList"), "btnNewMotion")
+        Dim rect = Host(New EditHitRect)
+        rect.EditObject = obj
+        AnswerName("body")
+        rect.AddHitRect()
+
+        p.SaveProject()
+        Dim again = OpenProject("Game").ObjectFileList.SearchObjFromName("hero")
+        Dim walk = again.Animations.Item(0)
+        Assert.Equal({"walk", "2", "32"}, {walk.Name, CStr(walk.AnimationRects.Count), CStr(walk.AnimationRects.Item(1).X)})
+        Assert.Equal("jump", again.Routes.Item(0).Name)
+        Assert.Equal("body", again.HitRects.Item(0).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ExportedObject_ImportedIntoAnotherProject_KeepsItsPictureAndEventBlockCall()
+        Dim p = OpenProject("Src")
+        Dim pict = AddWalkPicture(p)
+        Dim obj = NewObject(p, "hero")
+        obj.Animations.Add(pict.ID)
+        obj.Animations.Item(0).AnimationRects.Add(32, 0, 32, 32, 300)
+        Dim block As New EventStartList.EventStartListItem(True, -1) With {.Events = New EventList, .Name = "Boss"}
+        p.EventBlocks.Add(block)
+        Dim callBlock As New EventList.EventListItem(0, True) With {.EventID = -1}
+        callBlock.InsideEventBlockID = block.ID
+        obj.EventStartInformation.Item(0).Events = New EventList
+        obj.EventStartInformation.Item(0).Events.Add(callBlock, True)
+
+        ' 書き出すオブジェクトを選び、出力先のフォルダを選ぶ
+        Dim outDir = IO.Path.Combine(lDir, "out")
+        IO.Directory.CreateDirectory(outDir)
+        Dim exp As New frmExportObjs(p)
+        lForms.Add(exp)
+        exp.Show()
+        Ctl(Of EditObjectList)(exp, "EditObjectList1").SelectedObject = obj
+        Click(exp, "btnAdd")
+        AnswerMessage()
+        ChoosePath(outDir)
+        Click(exp, "btnOK")
+        Assert.True(IO.File.Exists(IO.Path.Combine(outDir, "Boss.blk")))
+
+        ' 別のプロジェクトのオブジェクト一覧の「取り込み」で一覧ファイルを選ぶ
+        Dim q = OpenProject("Dst")
+        q.EventBlocks.Add(New EventStartList.EventStartListItem(True, -1) With {.Events = New EventList, .Name = "Other"})
+        Dim lst = Host(New EditObjectList)
+        lst.EditProject = q
+        lst.ObjectFileList = q.ObjectFileList
+        lst.EditEnable = True
+        ChoosePath(IO.Path.Combine(outDir, OutObjectPackageList.PACKAGE_LIST_FILENAME))
+        WhenShown(Of frmSetConflictMode_ObjIO)(Sub(f) Click(f, "btnOK"))
+        Click(lst, "btnImportObjects")
+        Dim hero = q.ObjectFileList.SearchObjFromName("hero")
+        Dim ev = hero.EventStartInformation.Item(0).Events.Item(0)
+        Assert.Equal(q.EventBlocks.SearchItemFromName("Boss").ID, ev.InsideEventBlockID)
+        Assert.True(IO.File.Exists(PictureResourceList.ResourceItems.SearchIDItem(hero.Animations.Item(0).PictureID).FullFileName))
+    End Sub
+
+    <Fact>
+    Public Sub PictureAdded_IntoProject_AndItsUsersFound()
+        Dim p = OpenProject("Pict")
+        Dim src = IO.Path.Combine(lDir, "tile.png")
+        Using bmp As New Bitmap(64, 32), ms As New IO.MemoryStream
+            bmp.Save(ms, Imaging.ImageFormat.Png)
+            IO.File.WriteAllBytes(src, ms.ToArray)
+        End Using
+        Dim ed = Host(New EditPicture)
+        ed.EditProject = p
+        ChoosePath(src)
+        Click(ed, "btnAddPictureResource")
+        Dim pict = PictureResourceList.ResourceItems.Item(0)
+        Assert.True(IO.File.Exists(p.PictureRootPath & "tile.png"))
+
+        Dim obj = NewObject(p, "hero")
+        obj.Animations.Add(pict.ID)
+        obj.Animations.Item(0).Name = "walk"
+        Ctl(Of PictureList)(ed, "PictureListUI").SelectedPictureItem = pict
+        Click(ed, "btnFind")
+        Assert.Contains("    オブジェクト名：hero, アニメーション名：walk", Ctl(Of ListBox)(ed, "lstFindResult").Items.Cast(Of Object).Select(Function(o) CStr(o)))
+    End Sub
+
+    <Fact>
+    Public Sub SoundAdded_PlayedStopped_SavedAndReopened()
+        Dim p = OpenProject("Snd")
+        Dim src = IO.Path.Combine(lDir, "tone.wav")
+        Dim pcm(22049) As Byte   ' 8 bit, 22050 Hz, 1 秒
+        Using w As New IO.BinaryWriter(IO.File.Create(src))
+            w.Write("RIFF".ToCharArray) : w.Write(36 + pcm.Length) : w.Write("WAVEfmt ".ToCharArray)
+            w.Write(16) : w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(22050) : w.Write(22050) : w.Write(CShort(1)) : w.Write(CShort(8))
+            w.Write("data".ToCharArray) : w.Write(pcm.Length) : w.Write(pcm)
+        End Using
+        Dim ed = Host(New EditSounds)
+        ed.EditSoundData = Projects.SoundDatas
+        ChoosePath(src)
+        Click(ed, "btnAddSound")
+        Dim snd = Projects.SoundDatas.Item(0)
+        Dim lst = Ctl(Of SoundListUI)(ed, "lstSounds")
+        lst.SelectedNode = lst.Nodes(0).Nodes(0)
+        Dim play = Ctl(Of PlaySound)(ed, "ctlPlaySound")
+        Click(play, "btnPlay")
+        Pump(100)
+        Assert.True(snd.Playing)
+        Click(play, "btnStop")
+        Assert.False(snd.Playing)
+
+        p.SaveProject()
+        OpenProject("Snd")
+        Assert.Equal({"tone", "tone.wav"}, {Projects.SoundDatas.Item(0).Name, Projects.SoundDatas.Item(0).FileName})
+    End Sub
+
+    <Fact>
+    Public Sub GameKeyRegistered_ByPressingIt_SavedAndReopened()
+        Dim p = OpenProject("Key")
+        Dim ed = Host(New EditKey)
+        ed.EditKeyDataBase = Projects.StageKey
+        WhenShown(Of frmEditKeyInfo)(Sub(f)
+                                         Ctl(Of TextBox)(f, "txtKeyName").Text = "Jump"
+                                         Click(f, "btnSetKey")
+                                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {New KeyEventArgs(Keys.Space)})
+                                         Click(f, "btnFinish")
+                                     End Sub)
+        Click(ed, "btnNewKey")
+        p.SaveProject()
+        OpenProject("Key")
+        Assert.Equal({"Jump", CStr(CInt(Keys.Space))}, {Projects.StageKey.Item(0).Name, CStr(Projects.StageKey.Item(0).KeyCode)})
+    End Sub
+
+    <Fact>
+    Public Sub MapChipMade_FromPicture_WithPassability_SavedAndReopened()
+        Dim p = OpenProject("Chip")
+        AddWalkPicture(p)
+        Dim ed = Host(New EditCommonChip)
+        ed.EditChipList = Projects.ChipPictures
+        ed.EditProject = p
+        ed.BeginEdit()
+        WhenShown(Of frmCreateChip)(Sub(f)
+                                        Ctl(Of TextBox)(f, "txtName").Text = "ground"
+                                        Ctl(Of TextBox)(f, "txtEditWidth").Text = "32"
+                                        Ctl(Of TextBox)(f, "txtEditHeight").Text = "32"
+                                        Ctl(Of PictureList)(f, "ChipPictures").SelectedIndex = 0
+                                        Click(f, "btnOK")
+                                    End Sub)
+        Click(ed, "btnNewChip")
+        Dim view = Ctl(Of ChipView)(ed, "viewChip")
+        Click(view, "chkTrafficSet")
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Ctl(Of Control)(view, "DrawRect"), {New MouseEventArgs(MouseButtons.Left, 1, 40, 5, 0)})
+
+        p.SaveProject()
+        OpenProject("Chip")
+        Dim chip = Projects.ChipPictures.Item(0)
+        Assert.Equal({"ground", "0", "1"}, {chip.Name, CStr(chip.SetThroughInfo(0, 0)), CStr(chip.SetThroughInfo(1, 0))})
+    End Sub
+
+End Class
