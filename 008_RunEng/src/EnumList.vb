@@ -31,6 +31,15 @@ Public Class EnumList
     End Function
 
     ''' <summary>
+    ''' 名前だけの列挙を新しいIDで加えます。項目の一覧は空で、呼び出し側（frmEditEnumList）が設定します
+    ''' </summary>
+    Public Overloads Sub Add(ByVal setName As String)
+        Dim enumItem As New EnumListItem(setName, New ItemManageList(Of StageDataEnumItem))
+        enumItem.ID = SetID()
+        MyBase.Add(enumItem, True)
+    End Sub
+
+    ''' <summary>
     ''' 書式: 見出し、列挙ごとに ID、名前、項目数、項目ごとに ID・値・名前の各行、最後に [eof]
     ''' </summary>
     Public Sub Save(ByVal FileName As String)

@@ -106,7 +106,10 @@ Partial Public Class EditEvent
             EventFlow.EditProject = value
             lstEventParameter.EditProject = value
             EditLocalDB.EditProject = value
-            If value IsNot Nothing Then lstEventBlocks.ReferenceBlocks = value.EventBlocks
+            If value Is Nothing Then Exit Property
+            lstEventBlocks.ReferenceBlocks = value.EventBlocks
+            ' コマンドはプロジェクトを開いたときに登録されるので、ここでツリーを作り直す
+            treEventParts.UpdateList()
         End Set
     End Property
 

@@ -225,6 +225,9 @@ Public Class EditIfParamDiagV2
         End With
 
 
+        ' 比較対象２の選択肢は比較対象１の種類で絞り、列挙値は比較対象１のデータアイテムから読む
+        EditIfParameterInformation1.UnderPairEditParamInfo = EditIfParameterInformation2
+        EditIfParameterInformation2.UpperPairEditParamInfo = EditIfParameterInformation1
         ' The field initializer runs before InitializeComponent, when EditIfParameterInformation1
         ' is still Nothing, so key routing starts from the first item only here.
         Me.FocusEditItem = EditIfParameterInformation1

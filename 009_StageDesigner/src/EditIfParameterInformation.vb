@@ -804,7 +804,7 @@ Public Class EditIfParameterInformation
                     ElseIf ((Not (enumData.EnumItem Is Nothing)) AndAlso (enumData.EnumItem.Count > 0)) Then
                         ' With no preselected item, the first enum item's ID is used. An empty or
                         ' missing enum list leaves IntValue at the new object's default.
-                        .IntValue = enumData.EnumItem(0).ID
+                        .IntValue = enumData.EnumItem.Item(0).ID
                     End If
                     ' The enum value shares the upper pair's data reference, so both sides of the
                     ' comparison refer to the same item.

@@ -55,13 +55,19 @@ Public Class EditObjectList
     ''' <summary>選択されているオブジェクト。設定すると一覧で選択し、ChangeSelectedObject が起きる</summary>
     Public Property SelectedObject As MapObjects
         Get
-            If treObjects.SelectedNode Is Nothing Then Return Nothing
+            If treObjects.SelectedNode Is Nothing Then Return If(treObjects.IsHandleCreated, Nothing, lClosedObject)
             Return TryCast(treObjects.SelectedNode.Tag, MapObjects)
         End Get
         Set(ByVal value As MapObjects)
             treObjects.SelectedNode = FindNode(treObjects.Nodes, value)
         End Set
     End Property
+
+    ''' <summary>Mono はダイアログを閉じるとツリーの選択を外すので、閉じた後のために選択を残す</summary>
+    Private lClosedObject As MapObjects
+    Private Sub treObjects_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles treObjects.HandleDestroyed
+        lClosedObject = SelectedObject
+    End Sub
 
     Private Function FindNode(ByVal nodes As TreeNodeCollection, ByVal obj As MapObjects) As TreeNode
         If obj Is Nothing Then Return Nothing

@@ -107,6 +107,7 @@ Public Class EditSounds
             End If
             item.Name = baseName
             item.FileName = fName
+            item.InitialVolume = 100   ' 音量は百分率（PlaySound のスクロールバーの左端）
             item.ID = lEditSoundData.SetID()
             lEditSoundData.Add(item)
             lstSounds.UpdateList()

@@ -44,7 +44,7 @@ Public Class SetEnumVal
         For i As Integer = 0 To lEditItem.EnumItem.Count - 1
             ' With ValueModeIs set nothing is selected and the raw value is shown instead;
             ' otherwise the first item with a matching ID wins.
-            If selID = lEditItem.EnumItem(i).ID AndAlso Not lEditItem.ValueModeIs Then
+            If selID = lEditItem.EnumItem.Item(i).ID AndAlso Not lEditItem.ValueModeIs Then
                 cmbEnumItems.SelectedIndex = i
                 isSeled = True
                 Exit For
@@ -69,7 +69,7 @@ Public Class SetEnumVal
             If cmbEnumItems.SelectedIndex >= 0 Then
                 ' Combo indexes equal EnumItem indexes because UpdateList adds the names in list
                 ' order.
-                Return lEditItem.EnumItem(cmbEnumItems.SelectedIndex)
+                Return lEditItem.EnumItem.Item(cmbEnumItems.SelectedIndex)
             Else
                 Return Nothing
             End If
@@ -89,7 +89,7 @@ Public Class SetEnumVal
     Private Sub UpdateList()
         cmbEnumItems.Items.Clear()
         For i As Integer = 0 To lEditItem.EnumItem.Count - 1
-            cmbEnumItems.Items.Add(lEditItem.EnumItem(i).Name)
+            cmbEnumItems.Items.Add(lEditItem.EnumItem.Item(i).Name)
         Next
     End Sub
 

@@ -45,9 +45,10 @@ Public Class SoundListUI
     Public ReadOnly Property SelectedItem As RunEng.SoundDataItem
         Get
             ' The root node has no SoundDataItem Tag, so only child nodes return an item.
-            If SelectedNode Is Nothing = False Then
-                If TypeOf (SelectedNode.Tag) Is RunEng.SoundDataItem Then
-                    Return DirectCast(SelectedNode.Tag, RunEng.SoundDataItem)
+            Dim node As TreeNode = If(SelectedNode Is Nothing AndAlso Not IsHandleCreated, lClosedNode, SelectedNode)
+            If node Is Nothing = False Then
+                If TypeOf (node.Tag) Is RunEng.SoundDataItem Then
+                    Return DirectCast(node.Tag, RunEng.SoundDataItem)
                 Else
                     Return Nothing
                 End If
@@ -56,6 +57,13 @@ Public Class SoundListUI
             End If
         End Get
     End Property
+    ''' <summary>Mono はダイアログを閉じるとツリーの選択を外すので、閉じた後のために選択を残す</summary>
+    Private lClosedNode As TreeNode
+    Protected Overrides Sub OnHandleDestroyed(ByVal e As System.EventArgs)
+        lClosedNode = SelectedNode
+        MyBase.OnHandleDestroyed(e)
+    End Sub
+
     Sub New()
         ' ルートノード追加
         Call AddParentNode()

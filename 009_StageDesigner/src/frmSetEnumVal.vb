@@ -17,7 +17,7 @@ Public Class frmSetEnumVal
         For i As Integer = 0 To setItem.EnumItem.Count - 1
             ' Edits go to a new list, so the item's own list is replaced only when btnOK is
             ' pressed; closing otherwise leaves it as it was.
-            lEditEnumList.Add(setItem.EnumItem(i).Clone)
+            lEditEnumList.Add(setItem.EnumItem.Item(i).Clone)
         Next
 
         SetupForm()
@@ -60,14 +60,14 @@ Public Class frmSetEnumVal
             lstValues.Items.Clear()
             For i As Integer = 0 To lEditEnumList.Count - 1
                 Dim newItem As New ListViewItem()
-                newItem.Text = lEditEnumList(i).Name
-                newItem.SubItems.Add(CStr(lEditEnumList(i).Value))
+                newItem.Text = lEditEnumList.Item(i).Name
+                newItem.SubItems.Add(CStr(lEditEnumList.Item(i).Value))
                 lstValues.Items.Add(newItem)
             Next
         Else
             lstEnumList.Items.Clear()
             For i As Integer = 0 To RunEng.Projects.StageEnumList.Count - 1
-                lstEnumList.Items.Add(RunEng.Projects.StageEnumList(i).Name)
+                lstEnumList.Items.Add(RunEng.Projects.StageEnumList.Item(i).Name)
             Next
         End If
     End Sub
@@ -116,9 +116,9 @@ Public Class frmSetEnumVal
         If lstValues.SelectedItems.Count = 0 Then Return
         Dim selIndex As Integer = lstValues.SelectedItems(0).Index
 
-        Using diag As New frmMakeEnumItemDiag(lEditEnumList(selIndex).Name, lEditEnumList(selIndex).Value)
+        Using diag As New frmMakeEnumItemDiag(lEditEnumList.Item(selIndex).Name, lEditEnumList.Item(selIndex).Value)
             If diag.ShowDialog = DialogResult.OK Then
-                With lEditEnumList(selIndex)
+                With lEditEnumList.Item(selIndex)
                     .Value = diag.SetValue
                     .Name = diag.SetName
                 End With
@@ -156,6 +156,6 @@ Public Class frmSetEnumVal
         If lstEnumList.SelectedIndex < 0 Then Return
         ' Written at once, not at btnOK; reachable only with lEditItem set, since SetupForm
         ' disables the mode choice otherwise.
-        lEditItem.EnumListID = RunEng.Projects.StageEnumList(lstEnumList.SelectedIndex).ID
+        lEditItem.EnumListID = RunEng.Projects.StageEnumList.Item(lstEnumList.SelectedIndex).ID
     End Sub
 End Class

@@ -24,6 +24,7 @@ Public Class EventBlockDbTests
         Projects.ChipPictures?.Clear()
         Projects.StageKey.Clear()
         Projects.SoundDatas?.Clear()
+        Projects.StageEnumList.Clear()
         Dim p As New Projects(IO.Path.Combine(lDir, name, name & ".prj"), True, True)
         MapEditInterface.EditProjects = p
         Return p
@@ -48,11 +49,11 @@ Public Class EventBlockDbTests
     End Sub
 
     ''' <summary>次に開くフォーム T に act をさせるよう予約します（モーダルの間にタイマーで動く）。</summary>
-    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
+    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T), Optional typeName As String = Nothing)
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible Then
+                                     If TypeOf f Is T AndAlso f.Visible AndAlso (typeName Is Nothing OrElse f.GetType.Name = typeName) Then
                                          tmr.Stop()
                                          act(CType(f, T))
                                          Exit For
@@ -67,6 +68,11 @@ Public Class EventBlockDbTests
                                        f.Controls.Find("txtInput", True)(0).Text = name
                                        CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
                                    End Sub)
+    End Sub
+
+    ''' <summary>次のメッセージボックス（Mono の MessageBoxForm）に result で答えます。</summary>
+    Private Shared Sub AnswerMessage(result As DialogResult)
+        WhenShown(Of Form)(Sub(f) f.DialogResult = result, "MessageBoxForm")
     End Sub
 
     ''' <summary>共有データベースの編集（EditFlag）でデータアイテムを作ります。</summary>
@@ -165,6 +171,24 @@ Public Class EventBlockDbTests
         Ctl(Of EventBlocksListUI)(frm, "lstEventBlocks").FindEventBlock(block)
         Click(frm, "btnFindReference")
         Assert.Equal({"hero", "enemy"}, refs)
+        ' data item references
+        Dim dbed = Host(New EditFlag)
+        dbed.EditProject = p
+        Ctl(Of StageDataBaseViewEx)(dbed, "treDataBaseView").FindDataItem(hp)
+        Click(dbed, "btnFindReference")
+        Dim res = Application.OpenForms.OfType(Of frmResultFindReferenceDataItem).First
+        For Each it As ListViewItem In Ctl(Of ListView)(res, "lstResult").Items
+            Console.WriteLine(String.Join("|", it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text)))
+        Next
+        res.Close()
+        Dim fd As New frmFindDataItem(p)
+        lForms.Add(fd)
+        fd.Show()
+        Ctl(Of TextBox)(fd, "txtFindItemName").Text = "HP"
+        Click(fd, "btnFind")
+        For Each it As ListViewItem In Ctl(Of ListView)(fd, "lstResult").Items
+            Console.WriteLine(String.Join("|", it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text)))
+        Next
         p.SaveProject()
         Dim p2 = OpenProject("A")
         Assert.Equal("Boss", p2.EventBlocks.Item(0).Name)
@@ -215,12 +239,121 @@ Public Class EventBlockDbTests
         Click(ed, "btnAccept")
         tre.SelectedNode = tre.Nodes(0).Nodes(0)
         Assert.Equal("HP", tre.SelectedDataItem.Name)
-        WhenShown(Of Form)(Sub(f) f.DialogResult = DialogResult.Yes)
+        AnswerMessage(DialogResult.Yes)
         Click(ed, "btnDelete")
         p.SaveProject()
         Dim p2 = OpenProject("D")
         Assert.Null(p2.StageDatas.SearchItemFromNames({"HP"}))
         Dim atk = p2.StageDatas.SearchItemFromNames({"Enemy", "Attack"})
         Assert.Equal(2.5, CDbl(atk.Value.GetData))
+    End Sub
+    <Fact>
+    Public Sub ExploreEnum()
+        Dim p = OpenProject("E")
+        Dim frm As New frmEditEnumList
+        lForms.Add(frm)
+        frm.Show()
+        AnswerName("Dir")
+        Click(frm, "btnAddEnumItem")
+        Dim lst = Ctl(Of ListView)(frm, "lstEnums")
+        lst.Items(0).Selected = True
+        WhenShown(Of frmSetEnumVal)(Sub(f)
+                                        For Each kv In {("Left", "1"), ("Right", "2")}
+                                            Dim k = kv
+                                            WhenShown(Of frmMakeEnumItemDiag)(Sub(m)
+                                                                                  Ctl(Of TextBox)(m, "txtName").Text = k.Item1
+                                                                                  Ctl(Of TextBox)(m, "txtValue").Text = k.Item2
+                                                                                  Click(m, "btnOK")
+                                                                              End Sub)
+                                            Click(f, "btnAddValue")
+                                        Next
+                                        Click(f, "btnOK")
+                                    End Sub)
+        Click(frm, "btnEditItem")
+        Assert.Equal("2", lst.Items(0).SubItems(1).Text)
+        p.SaveProject()
+        OpenProject("E")
+        Dim dir = Projects.StageEnumList.Item(0)
+        Assert.Equal({"Dir", "Left", "2"}, {dir.Name, dir.Item.Item(0).Name, CStr(dir.Item.Item(1).Value)})
+    End Sub
+    <Fact>
+    Public Sub ExploreIf()
+        Dim p = OpenProject("F")
+        Dim hp = AddSharedItem(p, "HP")
+        Dim ed = NewObjectEditor(p, "hero")
+        AddCommand(ed, GetType(StageEvent_If))
+        Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
+        Ctl(Of ListView)(prm, "lstParameter").Items(0).Selected = True
+        WhenShown(Of EditIfParamDiagV2)(Sub(f)
+                                            Dim c1 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation1")
+                                            Dim c2 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation2")
+                                            Ctl(Of ComboEx.NonLeakComboV2)(c1, "cmbCompare").SelectedIndex = 0
+                                            WhenShown(Of frmSelectDataItem)(Sub(d)
+                                                                                Ctl(Of StageDataBaseView)(d, "treSelectDataItem").FindDataItem(hp)
+                                                                                Click(d, "btnOK")
+                                                                                Dim cmb2 = Ctl(Of ComboEx.NonLeakComboV2)(c2, "cmbCompare")
+                                                                                Console.WriteLine("c2 items " & cmb2.Items.Count)
+                                                                                cmb2.SelectedIndex = 0
+                                                                                Ctl(Of TextBox)(c2, "txtSetText").Text = "3"
+                                                                                Ctl(Of ComboBox)(f, "cmbOperator").SelectedIndex = 4
+                                                                                Click(f, "btnOK")
+                                                                            End Sub)
+                                            Click(c1, "btnSetDataBaseButton")
+                                        End Sub)
+        Click(prm, "btnEditIfParam")
+        Dim ifp = CType(p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0).Parameter, Param_If)
+        Console.WriteLine(ifp.Compare1.GetType.Name & " " & ifp.Compare2.GetType.Name & " " & ifp.CompareOperator.ToString)
+    End Sub
+    <Fact>
+    Public Sub ExploreRaise()
+        Dim p = OpenProject("G")
+        Dim ed = NewObjectEditor(p, "hero")
+        AnswerName("Attack")
+        Ctl(Of Button)(ed, "btnAddStartItem").PerformClick()
+        Ctl(Of EventStartUI)(ed, "cmbEventStart").SelectedIndex = 0
+        AddCommand(ed, GetType(StageEvent_RaiseEvent))
+        Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
+        Dim lst = Ctl(Of ListView)(prm, "lstParameter")
+        For Each it As ListViewItem In lst.Items
+            Console.WriteLine(it.Text & " | " & If(it.SubItems.Count > 1, it.SubItems(1).Text, ""))
+        Next
+        lst.Items(0).Selected = True
+        WhenShown(Of frmSelectEventStartItem)(Sub(f)
+                                                  Click(f, "btnSetMe")
+                                                  Ctl(Of EventStartUI)(f, "cmbEventStart").SelectedIndex = 0
+                                                  Click(f, "btnOK")
+                                              End Sub)
+        Click(prm, "btnSetEventStartItem")
+        For Each it As ListViewItem In lst.Items
+            Console.WriteLine(it.Text & " | " & If(it.SubItems.Count > 1, it.SubItems(1).Text, ""))
+        Next
+        Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
+        Console.WriteLine(ev.Parameter.OutputSaveStr)
+    End Sub
+    <Fact>
+    Public Sub ExploreExpr()
+        Dim p = OpenProject("H")
+        Dim hp = AddSharedItem(p, "HP")
+        Dim ed = NewObjectEditor(p, "hero")
+        WhenShown(Of frmEditExpression)(Sub(f)
+                                            WhenShown(Of frmSelectDataItem)(Sub(d)
+                                                                                Ctl(Of StageDataBaseView)(d, "treSelectDataItem").FindDataItem(hp)
+                                                                                Click(d, "btnOK")
+                                                                                WhenShown(Of frmSelectDataItem)(Sub(d2)
+                                                                                                                    Ctl(Of StageDataBaseView)(d2, "treSelectDataItem").FindDataItem(hp)
+                                                                                                                    Click(d2, "btnOK")
+                                                                                                                    Dim t = Ctl(Of TextBox)(f, "txtInput")
+                                                                                                                    Console.WriteLine("txt " & t.Text)
+                                                                                                                    t.Text &= "*2+1"
+                                                                                                                    Click(f, "btnAccept")
+                                                                                                                End Sub)
+                                                                                Click(f, "btnAddDataItem")
+                                                                            End Sub)
+                                            Click(f, "btnSetInDataItem")
+                                        End Sub)
+        Click(ed, "btnAddCalc")
+        Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
+        Console.WriteLine(ev.EventID & " " & ev.Parameter.OutputSaveStr)
+        CType(hp.Value, StageData_Int).Value = 5
     End Sub
 End Class

@@ -331,4 +331,23 @@ Public Class MapJobsTests
         Dim cam As CameraRoute = eIF.EditMap.Camera.CameraRoutes.Item(0)
         Assert.Equal({"opening", "64", "32"}, {cam.Name, CStr(cam.X), CStr(cam.Y)})
     End Sub
+
+    <Fact>
+    Public Sub DebugGroup()
+        Dim eIF = OpenNewMap()
+        lCtl.PutObject = MapEditInterface.EditProjects.ObjectFileList.Item(0)
+        Use(EditMapControl.EditMode.ObjectPutandMove)
+        Click(150, 60)
+        Click(300, 230, MouseButtons.Right)
+        Click(250, 200)
+        Click(300, 230, MouseButtons.Right)
+        Click(150, 60)
+        eIF.EditPutObject(1) = eIF.EditMap.PutObjects.Item(1)
+        Console.WriteLine("sel before group " & (eIF.EditPutObject(1) IsNot Nothing))
+        eIF.SetGroupFromSelObjs()
+        Click(300, 230, MouseButtons.Right)
+        Console.WriteLine("after deselect " & (eIF.EditPutObject(0) IsNot Nothing))
+        Click(150, 60)
+        Console.WriteLine("after click " & (eIF.EditPutObject(0) IsNot Nothing) & " " & (eIF.EditPutObject(1) IsNot Nothing))
+    End Sub
 End Class

@@ -315,4 +315,27 @@ Public Class ObjectJobsTests
         Assert.Equal({"ground", "0", "1"}, {chip.Name, CStr(chip.SetThroughInfo(0, 0)), CStr(chip.SetThroughInfo(1, 0))})
     End Sub
 
+    <Fact>
+    Public Sub SoundRuleMade_WithAnItemNamingAnotherSound()
+        OpenProject("Rule")
+        Dim sounds = Projects.SoundDatas
+        sounds.Add(New SoundDataItem_Wave(sounds.RootSoundDir, sounds) With {.Name = "bgm", .ID = sounds.SetID})
+        Dim ed As New frmEditSoundRule(sounds)
+        lForms.Add(ed)
+        ed.Show()
+        AnswerName("boss")
+        Click(ed, "btnNewSoundRule")
+        Dim rules = Ctl(Of SoundRuleList)(ed, "lstSoundRule")
+        rules.Items(0).Selected = True
+        WhenShown(Of frmEditSoundRuleVal)(Sub(f)
+                                              Ctl(Of ComboBox)(f, "cmbSoundRule").SelectedIndex = 0
+                                              Dim tree = Ctl(Of SoundListUI)(f, "lstSound")
+                                              tree.SelectedNode = tree.Nodes(0).Nodes(0)
+                                              Click(f, "btnOK")
+                                          End Sub)
+        Click(ed, "btnNewSoundRuleItem")
+        Assert.Equal("boss", sounds.PlaySoundRuleList.Item(0).Name)
+        Assert.Equal(sounds.Item(0).ID, sounds.PlaySoundRuleList.Item(0).Item(0).SoundId)
+    End Sub
+
 End Class

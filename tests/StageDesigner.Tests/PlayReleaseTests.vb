@@ -2,6 +2,9 @@ Imports System.Reflection
 Imports RunEng
 Imports StageDesigner
 
+' エンジンの一覧（絵・チップ・実行中イベント）は Shared で、フォームは UI スレッドを使うので、このアセンブリのテストは順に走らせます。
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' テストプレイ（frmRunGame）・デバッグウインドウのブレークポイント・ゲームの発行（ReleaseGame）を、
 ''' エディタが呼ぶとおりに、保存したプロジェクトで確かめます。
