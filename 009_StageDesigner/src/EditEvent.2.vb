@@ -586,7 +586,8 @@ Partial Public Class EditEvent
         If Not flgProcessChange Then ShowParam()
     End Sub
 
-    Private Sub EventFlow_Load(sender As Object, e As EventArgs) Handles EventFlow.Load
+    ''' <summary>Mono では EventFlow の Load が起きないことがあるので、この画面の Load でも付ける。</summary>
+    Private Sub EventFlow_Load(sender As Object, e As EventArgs) Handles EventFlow.Load, MyBase.Load
         EventFlow.ContextMenuStrip = mnuEventEditTools
     End Sub
 

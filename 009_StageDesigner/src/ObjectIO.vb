@@ -83,6 +83,7 @@ Public Class ObjectIO
 
         '使用イベントブロック情報の出力
         wBin.Write(OutUseEventBlock(setObj, ReferenceEventBlocks))
+        wBin.Write(OutUseObjectList(setObj))
 
         '画像の出力
         OutPicture(setObj, wBin)
@@ -778,6 +779,7 @@ Public Class ObjectIO
 
             Dim lNewObjects As New CounterList(Of MapObjects)
             Dim lObjCodeLines As New CounterList(Of String)
+            Dim lObjListLines As New CounterList(Of String)
             Dim lObjInsideEvLines As New CounterList(Of String)
             Dim lObjDataLinkerInfo As New CounterList(Of DataItemLinkerInfo)
             Dim lObjectLinkMadeItems As New CounterList(Of StageDatabaseItem)
@@ -804,6 +806,7 @@ Public Class ObjectIO
                     lNewObjects.Add(makedObjInfo.Obj)
                     lConvertobjInfos.Add(makedObjInfo)
                     lObjCodeLines.Add(CMD_ENDEB)
+                    lObjListLines.Add(CMD_ENDOBJ)
                 End If
                 If cancelImportFlag Then
                     Dim di As Integer, ri As Integer, ChkDataItem As Boolean
@@ -826,6 +829,7 @@ Public Class ObjectIO
                     lNewObjects.Add(makedObjInfo.Obj)
                     lConvertobjInfos.Add(makedObjInfo)
                     lObjCodeLines.Add(rReadBinary.ReadString)
+                    lObjListLines.Add(rReadBinary.ReadString)
 
                     If Not InPicture(makedObjInfo.Obj, rReadBinary) Then
                         makedObjInfo.PictureSettingFailed = True 'このオブジェクトで画像設定が失敗した
@@ -863,6 +867,11 @@ Public Class ObjectIO
             ReplaceObjIdInMadeObj(lConvertobjInfos)
 
             ReplaceObjIdInEventBlocks(lConvertobjInfos, readEventBlocks)
+
+            'イベントが名前で参照しているオブジェクトを、取り込み先のオブジェクトにつなぐ
+            For i = 0 To lNewObjects.Count - 1
+                InUseObjectList(lNewObjects(i), lObjListLines(i), reobj)
+            Next
 
             '外部参照データベース内オブジェクト参照箇所の変換を行う
             Dim LinkMadeDatabaseItem As New CounterList(Of StageDatabaseItem)

@@ -239,11 +239,12 @@ Public Class frmFindDataItem
             Case SearchDataItemResultInfoItem.PlaceInfo.EventBlock 'スタート地点ブロック
                 'スタート地点イベントブロックエディタ開き、対象のデータ項目にジャンプ
                 Dim editSttBlock As frmEditEventBlock = New frmEditEventBlock(StageDesigner.MapEditInterface.EditProjects)
+                ' The editors are shown modelessly, so several can be open next to this form. It is shown
+                ' first: the block list loads the chosen block into the editor only once it has a window.
+                editSttBlock.Show()
                 editSttBlock.lstEventBlocks.FindEventBlock(mySelectItem.ReferenceEvent)
                 editSttBlock.EditEventUI.FindEventDataBaseItem(mySelectItem.DataItem)
                 editSttBlock.EditEventUI.TabChange_DataBase()
-                ' The editors are shown modelessly, so several can be open next to this form.
-                editSttBlock.Show()
             Case SearchDataItemResultInfoItem.PlaceInfo.ObjectBase 'オブジェクトデータベース
                 'オブジェクトデータベースエディタを開き、対象のデータ項目にジャンプ
                 Dim ebView As New frmEditDataBase()

@@ -32,6 +32,9 @@ Public Class frmSelectDataItem
     ''<summary>参照オブジェクトのDB</summary>
     Dim lReferenceObjBase As StageDatabase
 
+    ''<summary>OK を押した時に選ばれていたデータアイテム</summary>
+    Dim lSelectedDataItem As StageDatabaseItem
+
     Public Property IndexSelectEnable() As Boolean
         Get
             Return Me.flgIndexSelEnable
@@ -66,9 +69,10 @@ Public Class frmSelectDataItem
             End If
         End Set
     End Property
+    ''' <summary>OK を押した時に選ばれていたデータアイテム（閉じた後のツリーは、Mono では表示前の選択に戻るため）</summary>
     Public ReadOnly Property SelectedDataItem() As StageDatabaseItem
         Get
-            Return treSelectDataItem.SelectedDataItem
+            Return lSelectedDataItem
         End Get
     End Property
 
@@ -289,6 +293,7 @@ Public Class frmSelectDataItem
 
     ''<summary>OKボタンを押した場合の動作</summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        lSelectedDataItem = treSelectDataItem.SelectedDataItem
         DialogResult = System.Windows.Forms.DialogResult.OK
         If Me.SetDataAccept Then Me.Close()
 

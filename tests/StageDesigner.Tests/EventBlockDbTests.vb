@@ -100,6 +100,17 @@ Public Class EventBlockDbTests
         Return Nothing
     End Function
 
+    ''' <summary>次のデータアイテム選択（frmSelectDataItem）で item を選んで OK を押します。</summary>
+    Private Shared Sub PickDataItem(item As StageDatabaseItem)
+        WhenShown(Of frmSelectDataItem)(Sub(f)
+                                            Dim tre = Ctl(Of StageDataBaseView)(f, "treSelectDataItem")
+                                            tre.ExpandAll()
+                                            tre.FindDataItem(item)
+                                            Console.WriteLine("pick " & (tre.SelectedDataItem Is Nothing) & " nodes " & tre.Nodes.Count & " " & tre.Enabled)
+                                            Click(f, "btnOK")
+                                        End Sub)
+    End Sub
+
     ''' <summary>最後のコマンドのパラメータ row に、データアイテム選択（frmSelectDataItem）で item を設定します。</summary>
     Private Shared Sub SetDataParam(ed As EditEvent, row As Integer, item As StageDatabaseItem)
         Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
@@ -336,24 +347,143 @@ Public Class EventBlockDbTests
         Dim hp = AddSharedItem(p, "HP")
         Dim ed = NewObjectEditor(p, "hero")
         WhenShown(Of frmEditExpression)(Sub(f)
-                                            WhenShown(Of frmSelectDataItem)(Sub(d)
-                                                                                Ctl(Of StageDataBaseView)(d, "treSelectDataItem").FindDataItem(hp)
-                                                                                Click(d, "btnOK")
-                                                                                WhenShown(Of frmSelectDataItem)(Sub(d2)
-                                                                                                                    Ctl(Of StageDataBaseView)(d2, "treSelectDataItem").FindDataItem(hp)
-                                                                                                                    Click(d2, "btnOK")
-                                                                                                                    Dim t = Ctl(Of TextBox)(f, "txtInput")
-                                                                                                                    Console.WriteLine("txt " & t.Text)
-                                                                                                                    t.Text &= "*2+1"
-                                                                                                                    Click(f, "btnAccept")
-                                                                                                                End Sub)
-                                                                                Click(f, "btnAddDataItem")
-                                                                            End Sub)
+                                            PickDataItem(hp)
                                             Click(f, "btnSetInDataItem")
+                                            PickDataItem(hp)
+                                            Click(f, "btnAddDataItem")
+                                            Dim t = Ctl(Of TextBox)(f, "txtInput")
+                                            Console.WriteLine("txt " & t.Text)
+                                            t.Text &= "*2+1"
+                                            Click(f, "btnAccept")
                                         End Sub)
         Click(ed, "btnAddCalc")
         Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
         Console.WriteLine(ev.EventID & " " & ev.Parameter.OutputSaveStr)
         CType(hp.Value, StageData_Int).Value = 5
+    End Sub
+    <Fact>
+    Public Sub ExploreSel()
+        Dim p = OpenProject("I")
+        Dim hp = AddSharedItem(p, "HP")
+        Using d As New frmSelectDataItem(p, Nothing, Nothing, Nothing, False)
+            d.SetFilter(EventParameter.EditEventItem.FILTER_VALUE_NONREFERENCE)
+            PickDataItem(hp)
+            Dim n0 As TreeNode = Nothing
+            AddHandler Ctl(Of StageDataBaseView)(d, "treSelectDataItem").AfterSelect, Sub(o, e) n0 = Ctl(Of StageDataBaseView)(d, "treSelectDataItem").Nodes(0)
+            d.ShowDialog()
+            Console.WriteLine("same " & (n0 Is Ctl(Of StageDataBaseView)(d, "treSelectDataItem").Nodes(0)))
+            Dim tre = Ctl(Of StageDataBaseView)(d, "treSelectDataItem")
+            Console.WriteLine("after " & tre.IsHandleCreated & " " & (tre.SelectedNode Is Nothing) & " " & tre.Nodes.Count)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub ExploreRich()
+        Dim p = OpenProject("J")
+        Dim hp = AddSharedItem(p, "HP")
+        Dim ed = NewObjectEditor(p, "hero")
+        AddCommand(ed, GetType(StageEvent_ObjectText))
+        Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
+        Dim lst = Ctl(Of ListView)(prm, "lstParameter")
+        Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
+        Dim row = ev.Parameter.lEditListItem.FindIndex(Function(x) x.EditMode = EventParameter.EditEventItem.ParamEditMode.RichText)
+        Console.WriteLine("row " & row)
+        lst.Items(row).Selected = True
+        WhenShown(Of frmEditRichText)(Sub(f)
+                                          Dim rtb = Ctl(Of RichTextBox)(f, "rtbEditText")
+                                          rtb.Text = "HP="
+                                          rtb.SelectionStart = 3
+                                          PickDataItem(hp)
+                                          Click(f, "btnAddDataItem")
+                                          Console.WriteLine("rtb " & rtb.Text)
+                                          Click(f, "btnAccept")
+                                      End Sub)
+        Click(prm, "btnSetRichText")
+        Console.WriteLine("val " & CStr(ev.Parameter.lEditListItem(row).setValue))
+        For Each it As ListViewItem In lst.Items
+            Console.WriteLine(it.Text & " | " & If(it.SubItems.Count > 1, it.SubItems(1).Text, ""))
+        Next
+    End Sub
+    <Fact>
+    Public Sub ExploreFind()
+        Dim p = OpenProject("K")
+        Dim frm As New frmEditEventBlock(p)
+        lForms.Add(frm)
+        frm.Show()
+        AnswerName("Boss")
+        Click(frm, "btnNew")
+        AnswerName("Other")
+        Click(frm, "btnNew")
+        Dim boss = p.EventBlocks.Item(0)
+        Dim ed = Ctl(Of EditEvent)(frm, "EditEventUI")
+        ed.TabChange_DataBase()
+        Dim local = Ctl(Of EditFlag)(ed, "EditLocalDB")
+        Console.WriteLine("local root " & (local.EditRootBase Is p.EventBlocks.Item(1).Events.Datas))
+        Ctl(Of EventBlocksListUI)(frm, "lstEventBlocks").FindEventBlock(boss)
+        Console.WriteLine("local root boss " & (local.EditRootBase Is boss.Events.Datas))
+        AnswerName("Cnt")
+        Click(local, "btnAddDataItem")
+        Dim fd As New frmFindDataItem(p)
+        lForms.Add(fd)
+        fd.Show()
+        Ctl(Of TextBox)(fd, "txtFindItemName").Text = "Cnt"
+        Click(fd, "btnFind")
+        Dim res = Ctl(Of ListView)(fd, "lstResult")
+        Console.WriteLine(res.Items(0).SubItems(1).Text)
+        res.Items(0).Selected = True
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(res, {EventArgs.Empty})
+        Dim opened = Application.OpenForms.OfType(Of frmEditEventBlock).Last
+        Console.WriteLine("opened new " & (opened IsNot frm))
+        Dim sel = Ctl(Of EventBlocksListUI)(opened, "lstEventBlocks").SelectedEventBlock
+        Console.WriteLine("sel " & If(sel Is Nothing, "-", sel.Name))
+        Dim l2 = Ctl(Of EditFlag)(Ctl(Of EditEvent)(opened, "EditEventUI"), "EditLocalDB")
+        Dim si = Ctl(Of StageDataBaseViewEx)(l2, "treDataBaseView").SelectedDataItem
+        Console.WriteLine("item " & If(si Is Nothing, "-", si.Name))
+    End Sub
+    <Fact>
+    Public Sub ExploreCopy()
+        Dim p = OpenProject("L")
+        Dim hero = NewObjectEditor(p, "hero")
+        Dim heroObj = p.ObjectFileList.SearchObjFromName("hero")
+        Dim info = Host(New EditObjectInfo)
+        info.EditProject = p
+        info.EditObject = heroObj
+        Ctl(Of CheckBox)(info, "chkObjectDataBase").Checked = True
+        Click(info, "btnEditObjectDatabase")
+        Dim dbf = Application.OpenForms.OfType(Of frmEditDataBase).Last
+        Dim odb = Ctl(Of EditFlag)(dbf, "EditDatas")
+        AnswerName("Power")
+        Click(odb, "btnAddDataItem")
+        dbf.Close()
+        Dim power = heroObj.ObjectDataBase.SearchItemFromNames({"Power"})
+        Console.WriteLine("power " & (power IsNot Nothing) & " enable " & heroObj.ObjectDatabaseEnable)
+        AddCommand(hero, GetType(StageEvent_IntDataBaseValueAdd))
+        Dim prm = Ctl(Of EditEventParameter)(hero, "lstEventParameter")
+        Ctl(Of ListView)(prm, "lstParameter").Items(0).Selected = True
+        WhenShown(Of frmSelectDataItem)(Sub(f)
+                                            Ctl(Of ComboBox)(f, "cmbUseDataBase").SelectedIndex = 2
+                                            Dim tre = Ctl(Of StageDataBaseView)(f, "treSelectDataItem")
+                                            tre.FindDataItem(power)
+                                            Console.WriteLine("found " & (tre.SelectedDataItem IsNot Nothing))
+                                            Click(f, "btnOK")
+                                        End Sub)
+        Click(prm, "btnSetDataBaseItem")
+        Dim flow = Ctl(Of EventListUIVer2)(hero, "EventFlow")
+        For Each row In flow.Item
+            row.Selected = True
+        Next
+        Click(hero, "btnCopy")
+        NewObjectEditor(p, "enemy")
+        Dim enemyObj = p.ObjectFileList.SearchObjFromName("enemy")
+        hero.EditEventStarts = enemyObj.EventStartInformation
+        hero.EditObject = enemyObj
+        Click(hero, "btnPaste")
+        Dim ev = p.ObjectFileList.SearchObjFromName("enemy").EventStartInformation.Item(0).Events
+        Console.WriteLine("pasted " & ev.Count & " children " & ev.Datas.ChildItem.Count)
+        For Each c As StageDatabase In ev.Datas.ChildItem
+            Console.WriteLine(" child " & c.Name & " items " & c.Count)
+        Next
+        Dim pp = ev.Item(0).Parameter
+        Dim dbp = CType(pp.lEditListItem(0).setValue, StageEventParam_DataBase)
+        Console.WriteLine("use " & dbp.UseDataBase.ToString & " " & If(dbp.ReferenceDataItem Is Nothing, "-", dbp.ReferenceDataItem.Name & " in " & dbp.ReferenceDataItem.ParentBase.Name))
     End Sub
 End Class

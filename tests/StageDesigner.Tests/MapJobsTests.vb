@@ -333,21 +333,28 @@ Public Class MapJobsTests
     End Sub
 
     <Fact>
-    Public Sub DebugGroup()
+    Public Sub SetPutObject_PicksAPlacedObjectFromTheMapTree()
         Dim eIF = OpenNewMap()
-        lCtl.PutObject = MapEditInterface.EditProjects.ObjectFileList.Item(0)
-        Use(EditMapControl.EditMode.ObjectPutandMove)
-        Click(150, 60)
-        Click(300, 230, MouseButtons.Right)
-        Click(250, 200)
-        Click(300, 230, MouseButtons.Right)
-        Click(150, 60)
-        eIF.EditPutObject(1) = eIF.EditMap.PutObjects.Item(1)
-        Console.WriteLine("sel before group " & (eIF.EditPutObject(1) IsNot Nothing))
-        eIF.SetGroupFromSelObjs()
-        Click(300, 230, MouseButtons.Right)
-        Console.WriteLine("after deselect " & (eIF.EditPutObject(0) IsNot Nothing))
-        Click(150, 60)
-        Console.WriteLine("after click " & (eIF.EditPutObject(0) IsNot Nothing) & " " & (eIF.EditPutObject(1) IsNot Nothing))
+        eIF.PutObjectIntoMap(100, 100, MapEditInterface.EditProjects.ObjectFileList.Item(0).ID)
+        eIF.SaveMap()
+        Using f As New frmSetPutObject With {.ReferenceProject = MapEditInterface.EditProjects}
+            f.Show()
+            Dim tree As MapListUI = Find(Of MapListUI)(f, "lstMap")
+            tree.SelectedNode = tree.Nodes(0).Nodes(0)        ' グループ「ステージ」の stage1
+            Assert.Equal({84, 84}, {f.SelectedPutObj.X, f.SelectedPutObj.Y})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub View_ZoomKeepsCentre_FindAndMiddleDragScroll()
+        Dim eIF = OpenNewMap()
+        eIF.EditMap.Camera.Zoom = 2                          ' frmMain.cmbZoom_SelectedIndexChanged
+        Dim cam = Function() eIF.EditMap.Camera.X & "," & eIF.EditMap.Camera.Y
+        Dim zoomed As String = cam()
+        Assert.NotEqual("0,0", zoomed)
+        lCtl.SeePoint(300, 200)                              ' 一覧の「探す」
+        Dim found As String = cam()
+        Drag(200, 150, 180, 150, MouseButtons.Middle)
+        Assert.NotEqual(found, cam())
     End Sub
 End Class

@@ -98,9 +98,9 @@ Public Class ObjectJobsTests
                            End Sub, Function(f) TypeOf DialogOf(f) Is CommonDialog)
     End Sub
 
-    ''' <summary>次に開くメッセージボックスを OK で閉じます。</summary>
-    Private Shared Sub AnswerMessage()
-        WhenShown(Of Form)(Sub(f) f.DialogResult = DialogResult.OK, Function(f) f.GetType.Name = "MessageBoxForm")
+    ''' <summary>次に開くメッセージボックスを answer で閉じます。</summary>
+    Private Shared Sub AnswerMessage(Optional answer As DialogResult = DialogResult.OK)
+        WhenShown(Of Form)(Sub(f) f.DialogResult = answer, Function(f) f.GetType.Name = "MessageBoxForm")
     End Sub
 
     ''' <summary>次の名称入力ダイアログに name を入れて OK を押します。</summary>
@@ -221,7 +221,7 @@ Public Class ObjectJobsTests
     End Sub
 
     <Fact>
-    Public Sub PictureAdded_IntoProject_AndItsUsersFound()
+    Public Sub PictureAdded_IntoProject_UsersFound_ThenReplaced()
         Dim p = OpenProject("Pict")
         Dim src = IO.Path.Combine(lDir, "tile.png")
         Using bmp As New Bitmap(64, 32), ms As New IO.MemoryStream
@@ -241,6 +241,12 @@ Public Class ObjectJobsTests
         Ctl(Of PictureList)(ed, "PictureListUI").SelectedPictureItem = pict
         Click(ed, "btnFind")
         Assert.Contains("    オブジェクト名：hero, アニメーション名：walk", Ctl(Of ListBox)(ed, "lstFindResult").Items.Cast(Of Object).Select(Function(o) CStr(o)))
+
+        ' 置き換え: 同じ ID のまま別の画像を指す（古い画像は残す）
+        ChoosePath(src)
+        AnswerMessage(DialogResult.No)
+        Click(ed, "btnChange")
+        Assert.Equal({"tile(1).png", "True"}, {PictureResourceList.ResourceItems.SearchIDItem(pict.ID).FileName, CStr(IO.File.Exists(p.PictureRootPath & "tile.png"))})
     End Sub
 
     <Fact>
@@ -336,6 +342,124 @@ Public Class ObjectJobsTests
         Click(ed, "btnNewSoundRuleItem")
         Assert.Equal("boss", sounds.PlaySoundRuleList.Item(0).Name)
         Assert.Equal(sounds.Item(0).ID, sounds.PlaySoundRuleList.Item(0).Item(0).SoundId)
+    End Sub
+
+    Private Shared Sub AddObject(p As Projects, name As String)
+        p.ObjectFileList.Add(name, 32, 32)
+        p.ObjectFileList.Item(p.ObjectFileList.Count - 1).Name = name
+    End Sub
+
+    ''' <summary>出力した一覧ファイルを、プロジェクト p へ取り込みます（ObjectIO を EditObjectList と同じく使う）。</summary>
+    Private Shared Function Import(p As Projects, listFile As String) As Boolean
+        MapEditInterface.EditProjects = p
+        Return New ObjectIO(p, ConflictMode.AllInput, SameNameMode.All, False).ImportObjects(listFile)
+    End Function
+
+    <Fact>
+    Public Sub ImportedObject_LinksTheObjectItsEventNames_ByName_OrAsChosenWhenMissing()
+        Dim p = OpenProject("Names")
+        Dim goal = NewObject(p, "goal")
+        Dim hero = NewObject(p, "hero")
+        ' hero のイベントに、オブジェクトを選ぶパラメータを持つコマンドを一つ置き、goal を選ぶ
+        Dim cmd As New EventList.EventListItem(0, True)
+        For Each db As EventDBItem In EventEngine.EventDB
+            Dim prm = db.RunEventObject.CreateParamObject(True)
+            Dim k = If(prm?.lEditListItem, New CounterList(Of EventParameter.EditEventItem)).FindIndex(Function(it) it.EditMode = EventParameter.EditEventItem.ParamEditMode.SelectObj)
+            If k < 0 Then Continue For
+            prm.lEditListItem(k).setValue = New Param_ObjectInfo With {.ObjectID = goal.ID, .StringTag = goal.StringTag}
+            prm.AcceptEdit(k)
+            cmd.EventID = db.RunEventObject.EventID
+            cmd.Parameter = prm
+            Exit For
+        Next
+        hero.EventStartInformation.Item(0).Events = New EventList
+        hero.EventStartInformation.Item(0).Events.Add(cmd, True)
+        Dim outDir = IO.Path.Combine(lDir, "names")
+        IO.Directory.CreateDirectory(outDir)
+        Dim lIO As New ObjectIO(p, ConflictMode.Check, SameNameMode.Check, False)
+        lIO.ExportObject(hero, outDir & "\hero.opk", New CounterList(Of EventStartList.EventStartListItem))
+        OutObjectPackageList.OutPackageList(outDir, Nothing)
+        Dim listFile = IO.Path.Combine(outDir, OutObjectPackageList.PACKAGE_LIST_FILENAME)
+        Dim linkedId = Function(q As Projects) CType(q.ObjectFileList.SearchObjFromName("hero").EventStartInformation.Item(0).Events.Item(0).Parameter.lEditListItem.Find(Function(it) it.EditMode = EventParameter.EditEventItem.ParamEditMode.SelectObj).setValue, Param_ObjectInfo).ObjectID
+
+        ' 同じ名前のオブジェクトがあればそれに（ID は元と違う）
+        Dim withGoal = OpenProject("WithGoal")
+        AddObject(withGoal, "other")
+        AddObject(withGoal, "goal")
+        Assert.True(Import(withGoal, listFile))
+        Assert.Equal(withGoal.ObjectFileList.SearchObjFromName("goal").ID, linkedId(withGoal))
+
+        ' 無ければ frmRefObjItem で選んだものに
+        Dim noGoal = OpenProject("NoGoal")
+        AddObject(noGoal, "x")
+        AddObject(noGoal, "other")
+        WhenShown(Of frmRefObjItem)(Sub(f)
+                                        Ctl(Of ListBox)(f, "lstItems").SelectedIndex = 1
+                                        Click(f, "btnOK")
+                                    End Sub)
+        Assert.True(Import(noGoal, listFile))
+        Assert.Equal(noGoal.ObjectFileList.SearchObjFromName("other").ID, linkedId(noGoal))
+    End Sub
+
+    <Fact>
+    Public Sub ObjectRenamed_ThenDeletedWithItsFile()
+        Dim p = OpenProject("Del")
+        Dim obj = NewObject(p, "hero")
+        obj.Save()
+        Dim lst = CType(lForms.Last.Controls(0), EditObjectList)
+        AnswerName("player")
+        Click(lst, "btnRenameObject")
+        Assert.Equal("player", lst.SelectedObject.Name)
+        AnswerMessage(DialogResult.Yes)
+        Click(lst, "btnDeleteObject")
+        Assert.Equal(0, p.ObjectFileList.Count)
+        Assert.False(IO.File.Exists(obj.FullFileName))
+    End Sub
+
+    <Fact>
+    Public Sub AnimationCopied_FromAnotherObjectChosenInADialog()
+        Dim p = OpenProject("Copy")
+        Dim pict = AddWalkPicture(p)
+        Dim src = NewObject(p, "src")
+        src.Animations.Add(pict.ID)
+        src.Animations.Item(0).Name = "run"
+        Dim dst = NewObject(p, "dst")
+        Dim anims = Host(New AnimationList)
+        anims.MapObject = dst
+        anims.EditEnable = True
+        WhenShown(Of frmStandardDiag)(Sub(f)
+                                          CType(f.SetControlItem, EditObjectList).SelectedObject = src
+                                          Click(f, "OK_Button")
+                                      End Sub)
+        WhenShown(Of frmObjectAnimations)(Sub(f)
+                                              Ctl(Of AnimationList)(f, "SelAnimationList").Controls.OfType(Of ListView).First.Items(0).Selected = True
+                                              Click(f, "btnOK")
+                                          End Sub)
+        Click(anims, "btnCopyAnimation")
+        Assert.Equal("run", dst.Animations.Item(0).Name)
+    End Sub
+
+    <Fact>
+    Public Sub PictureDeleted_OnlyWhenNothingUsesIt()
+        Dim p = OpenProject("PDel")
+        Dim pict = AddWalkPicture(p)
+        Dim obj = NewObject(p, "hero")
+        obj.Animations.Add(pict.ID)
+        Dim ed = Host(New EditPicture)
+        ed.EditProject = p
+        Dim lst = Ctl(Of PictureList)(ed, "PictureListUI")
+        lst.UpdateList()
+        lst.SelectedPictureItem = pict
+        WhenShown(Of frmStandardDiag)(Sub(f) f.Close())   ' 使っているものの一覧（取り消せない）
+        Click(ed, "btnDeletePictureList")
+        Assert.Equal(1, PictureResourceList.ResourceItems.Count)
+
+        obj.Animations.Clear()
+        lst.SelectedPictureItem = pict
+        AnswerMessage(DialogResult.Yes)
+        Click(ed, "btnDeletePictureList")
+        Assert.Equal(0, PictureResourceList.ResourceItems.Count)
+        Assert.False(IO.File.Exists(p.PictureRootPath & "walk.png"))
     End Sub
 
 End Class

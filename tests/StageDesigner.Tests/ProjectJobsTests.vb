@@ -15,6 +15,8 @@ Public Class ProjectJobsTests
     ''' <summary>答えたダイアログの見出し（開いた順）</summary>
     Private ReadOnly lCaptions As New List(Of String)
     Private WithEvents lTimer As Timer
+    ''' <summary>答えの中で起きた例外（メッセージループへ投げるとエディタの例外ハンドラがプロセスを終えるため、ここに残す）</summary>
+    Private lError As Exception
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If lTimer IsNot Nothing Then lTimer.Dispose()
@@ -22,6 +24,7 @@ Public Class ProjectJobsTests
             IO.Directory.Delete(lDir, True)
         Catch
         End Try
+        If lError IsNot Nothing Then Throw New Exception("ダイアログへの答えが失敗しました", lError)
     End Sub
 
     Private Sub Answer(typeName As String, act As Action(Of Form))
@@ -34,7 +37,12 @@ Public Class ProjectJobsTests
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.Visible AndAlso Not f.InvokeRequired AndAlso f.GetType().Name = lSteps.Peek().Item1 Then
                 lCaptions.Add(f.Text)
-                lSteps.Dequeue().Item2.Invoke(f)
+                Try
+                    lSteps.Dequeue().Item2.Invoke(f)
+                Catch ex As Exception
+                    lError = ex
+                    f.Close()
+                End Try
                 Exit For
             End If
         Next
@@ -220,6 +228,9 @@ Public Class ProjectJobsTests
             fi.SetValue(Nothing, IO.Path.Combine(lDir, v.Substring(v.LastIndexOf("\"c) + 1)))
         Next
         Try
+            ' 起動時（frmMain.New）と同じく、一覧を作ります。
+            EditInformation.ShortcutKeyList = New CounterList(Of ShortcutKeyInfo)
+            EditInformation.Load()
             Answer("frmEditSettings", Sub(f)
                                           Item(f, "txtEditPictureAppPath").Text = "/usr/bin/mtpaint"
                                           DirectCast(Item(f, "chkAutoSave"), CheckBox).Checked = False

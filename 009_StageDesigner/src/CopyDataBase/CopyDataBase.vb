@@ -81,11 +81,12 @@ Public Class CopyDataBase
 
     ''' <summary>
     ''' The last id is dropped to leave the path of the item's group. For example, {2, 5, 9} becomes
-    ''' {2, 5}. With one id the item sits directly in the root, so destBase is returned.
+    ''' {2, 5}. With one id the item sits directly in the root, so destBase is returned; so it is for an
+    ''' item outside srcRootBase (an object database item, already copied by CopyToEventDBFromObjDB).
     ''' </summary>
     Public Function CopyChildBase(ByVal srcChildItem As StageDatabaseItem, ByVal srcRootBase As StageDatabase, ByVal destBase As StageDatabase, ByVal setChildBaseCopyInfo As CopyChildBaseInfos, Optional ByVal addStr As String = "") As StageDatabase
         Dim addrs() As Integer = srcRootBase.GetIDFromItem(srcChildItem)
-        If addrs.Length >= 2 Then
+        If addrs IsNot Nothing AndAlso addrs.Length >= 2 Then
             Dim addrs2(addrs.Length - 2) As Integer
             Array.Copy(addrs, addrs2, addrs.Length - 1)
             Return lCopyChildBase(addrs2, srcRootBase, destBase, setChildBaseCopyInfo, addStr)
