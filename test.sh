@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 # One X display for the whole run.
 if [ -z "$TEST_SH_DISPLAY" ]; then
-  TEST_SH_DISPLAY=1 exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"
+  TEST_SH_DISPLAY=1 exec xvfb-run -a -n $((100 + RANDOM % 800)) -s "-screen 0 1280x1024x24" "$0" "$@"
 fi
 if ! dotnet build GameMaker.slnx -c Debug -nologo -v q; then
   echo "0 passed, 1 failed"; exit 1
@@ -15,7 +15,7 @@ passed=0; failed=0
 for proj in $(grep -o 'tests/[^"]*\.vbproj' GameMaker.slnx); do
   name=$(basename "$proj" .vbproj)
   dll="$(dirname "$proj")/bin/Debug/$name.dll"
-  out=$( cd "$(dirname "$dll")" && mono "$runner" "$name.dll" -noappdomain 2>&1 )
+  out=$( cd "$(dirname "$dll")" && timeout 1200 mono "$runner" "$name.dll" -noappdomain 2>&1 )
   echo "$out" | grep -v "^\s*$" | grep -E -v "Could not set X locale" | tail -40
   line=$(echo "$out" | grep -E "Total: [0-9]+" | tail -1)
   if [ -z "$line" ]; then failed=$((failed+1)); echo "no result from $dll"; continue; fi

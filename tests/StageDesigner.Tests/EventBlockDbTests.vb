@@ -3,7 +3,8 @@ Imports RunEng
 Imports StageDesigner
 
 ''' <summary>
-''' イベントブロック・データベース・定数リスト・検索を、編集画面の部品を通して確かめます。
+''' イベントブロック・パラメータ設定ダイアログ・データベース・定数リスト・検索を、
+''' frmMain が配線するとおりに編集画面の部品を通して確かめます。
 ''' </summary>
 Public Class EventBlockDbTests
     Implements IDisposable
@@ -19,6 +20,8 @@ Public Class EventBlockDbTests
         End Try
     End Sub
 
+#Region "操作の手助け"
+    ''' <summary>共有の一覧を空にしてプロジェクトを開き（無ければ作り）ます。</summary>
     Private Function OpenProject(name As String) As Projects
         PictureResourceList.ResourceItems.Clear()
         Projects.ChipPictures?.Clear()
@@ -30,12 +33,15 @@ Public Class EventBlockDbTests
         Return p
     End Function
 
+    Private Function Show(Of T As Form)(f As T) As T
+        lForms.Add(f)
+        f.Show()
+        Return f
+    End Function
+
     Private Function Host(Of T As Control)(c As T) As T
-        Dim frm As New Form With {.Size = New Size(900, 650)}
-        lForms.Add(frm)
         c.Dock = DockStyle.Fill
-        frm.Controls.Add(c)
-        frm.Show()
+        Show(New Form With {.Size = New Size(900, 650)}).Controls.Add(c)
         Return c
     End Function
 
@@ -48,7 +54,15 @@ Public Class EventBlockDbTests
         If TypeOf b Is ToolStripItem Then CType(b, ToolStripItem).PerformClick() Else CType(b, Button).PerformClick()
     End Sub
 
-    ''' <summary>次に開くフォーム T に act をさせるよう予約します（モーダルの間にタイマーで動く）。</summary>
+    Private Shared Sub DoubleClick(c As Control)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Rows(lst As ListView) As String()
+        Return lst.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
+    End Function
+
+    ''' <summary>次に開くフォーム T（typeName があればその型名のもの）に act をさせます（モーダルの間にタイマーで動く）。</summary>
     Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T), Optional typeName As String = Nothing)
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
@@ -70,9 +84,22 @@ Public Class EventBlockDbTests
                                    End Sub)
     End Sub
 
-    ''' <summary>次のメッセージボックス（Mono の MessageBoxForm）に result で答えます。</summary>
-    Private Shared Sub AnswerMessage(result As DialogResult)
-        WhenShown(Of Form)(Sub(f) f.DialogResult = result, "MessageBoxForm")
+    ''' <summary>次のメッセージボックス（Mono の MessageBoxForm）に result で答え、その文を text に残します。</summary>
+    Private Shared Sub AnswerMessage(result As DialogResult, Optional text As List(Of String) = Nothing)
+        WhenShown(Of Form)(Sub(f)
+                               text?.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                               f.DialogResult = result
+                           End Sub, "MessageBoxForm")
+    End Sub
+
+    ''' <summary>次のデータアイテム選択（frmSelectDataItem）で item を選んで OK を押します。</summary>
+    Private Shared Sub PickDataItem(item As StageDatabaseItem)
+        WhenShown(Of frmSelectDataItem)(Sub(f)
+                                            Dim tre = Ctl(Of StageDataBaseView)(f, "treSelectDataItem")
+                                            tre.ExpandAll()
+                                            tre.FindDataItem(item)
+                                            Click(f, "btnOK")
+                                        End Sub)
     End Sub
 
     ''' <summary>共有データベースの編集（EditFlag）でデータアイテムを作ります。</summary>
@@ -84,11 +111,29 @@ Public Class EventBlockDbTests
         Return Ctl(Of StageDataBaseViewEx)(ed, "treDataBaseView").SelectedDataItem
     End Function
 
+    ''' <summary>オブジェクト一覧の「新規作成」でオブジェクトを作り、frmMain と同じ順にイベント編集へ渡します。</summary>
+    Private Function NewObjectEditor(p As Projects, name As String, Optional ed As EditEvent = Nothing) As EditEvent
+        Dim lst = Host(New EditObjectList)
+        lst.EditProject = p
+        lst.ObjectFileList = p.ObjectFileList
+        lst.EditEnable = True
+        AnswerName(name)
+        Click(lst, "btnNewObject")
+        If ed Is Nothing Then
+            ed = Host(New EditEvent)
+            ed.EditProject = p
+            ed.ShowStartInformation = True
+        End If
+        ed.EditEventStarts = lst.SelectedObject.EventStartInformation
+        ed.EditObject = lst.SelectedObject
+        Return ed
+    End Function
+
     ''' <summary>コマンドツリーで type のコマンドを選んでダブルクリックします。</summary>
     Private Shared Sub AddCommand(ed As EditEvent, type As Type)
         Dim tree = Ctl(Of EventPartsTreeUI)(ed, "treEventParts")
         tree.SelectedNode = FindNode(tree.Nodes, type)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, {EventArgs.Empty})
+        DoubleClick(tree)
     End Sub
 
     Private Shared Function FindNode(nodes As TreeNodeCollection, type As Type) As TreeNode
@@ -100,46 +145,12 @@ Public Class EventBlockDbTests
         Return Nothing
     End Function
 
-    ''' <summary>次のデータアイテム選択（frmSelectDataItem）で item を選んで OK を押します。</summary>
-    Private Shared Sub PickDataItem(item As StageDatabaseItem)
-        WhenShown(Of frmSelectDataItem)(Sub(f)
-                                            Dim tre = Ctl(Of StageDataBaseView)(f, "treSelectDataItem")
-                                            tre.ExpandAll()
-                                            tre.FindDataItem(item)
-                                            Console.WriteLine("pick " & (tre.SelectedDataItem Is Nothing) & " nodes " & tre.Nodes.Count & " " & tre.Enabled)
-                                            Click(f, "btnOK")
-                                        End Sub)
-    End Sub
-
-    ''' <summary>最後のコマンドのパラメータ row に、データアイテム選択（frmSelectDataItem）で item を設定します。</summary>
-    Private Shared Sub SetDataParam(ed As EditEvent, row As Integer, item As StageDatabaseItem)
+    ''' <summary>パラメータ一覧の row を選び、その設定ボタン button を押します。</summary>
+    Private Shared Sub EditParam(ed As EditEvent, row As Integer, button As String)
         Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
-        Dim lst = Ctl(Of ListView)(prm, "lstParameter")
-        lst.Items(row).Selected = True
-        WhenShown(Of frmSelectDataItem)(Sub(f)
-                                            Dim tre = Ctl(Of StageDataBaseView)(f, "treSelectDataItem")
-                                            tre.ExpandAll()
-                                            tre.FindDataItem(item)
-                                            Click(f, "btnOK")
-                                        End Sub)
-        Click(prm, "btnSetDataBaseItem")
+        Ctl(Of ListView)(prm, "lstParameter").Items(row).Selected = True
+        Click(prm, button)
     End Sub
-
-    ''' <summary>オブジェクト一覧の「新規作成」でオブジェクトを作り、frmMain と同じ順にイベント編集へ渡します。</summary>
-    Private Function NewObjectEditor(p As Projects, name As String) As EditEvent
-        Dim lst = Host(New EditObjectList)
-        lst.EditProject = p
-        lst.ObjectFileList = p.ObjectFileList
-        lst.EditEnable = True
-        AnswerName(name)
-        Click(lst, "btnNewObject")
-        Dim ed = Host(New EditEvent)
-        ed.EditProject = p
-        ed.ShowStartInformation = True
-        ed.EditEventStarts = lst.SelectedObject.EventStartInformation
-        ed.EditObject = lst.SelectedObject
-        Return ed
-    End Function
 
     ''' <summary>イベントブロックの一覧で block をダブルクリックしてイベントに加えます。</summary>
     Private Shared Sub AddBlockCall(ed As EditEvent, block As EventStartList.EventStartListItem)
@@ -147,89 +158,140 @@ Public Class EventBlockDbTests
         Dim lst = Ctl(Of EventBlocksListUI)(ed, "lstEventBlocks")
         lst.UpdateList()
         lst.FindEventBlock(block)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lst, {EventArgs.Empty})
+        DoubleClick(lst)
+    End Sub
+
+    Private Shared Function Events(p As Projects, obj As String) As EventList
+        Return p.ObjectFileList.SearchObjFromName(obj).EventStartInformation.Item(0).Events
+    End Function
+
+    Private Shared Function RefItem(p As Projects, cmd As EventList.EventListItem, row As Integer) As StageDatabaseItem
+        cmd.Parameter.RunProject = p
+        Return CType(cmd.Parameter.lEditListItem(row).setValue, StageEventParam_DataBase).ReferenceDataItem
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub EventBlock_UsedByTwoObjects_Saved_Exported_ImportedIntoAnotherProject()
+        Dim p = OpenProject("A")
+        Dim score = AddSharedItem(p, "Score")
+        Dim frm = Show(New frmEditEventBlock(p))
+        AnswerName("Boss")
+        Click(frm, "btnNew")
+        Dim boss = p.EventBlocks.Item(0)
+        Dim blockEd = Ctl(Of EditEvent)(frm, "EditEventUI")
+        AddCommand(blockEd, GetType(StageEvent_IntDataBaseValueAdd))
+        PickDataItem(score)
+        EditParam(blockEd, 0, "btnSetDataBaseItem")
+        Dim ed = NewObjectEditor(p, "hero")
+        AddBlockCall(ed, boss)
+        AddBlockCall(NewObjectEditor(p, "enemy", ed), boss)
+        Assert.Equal(-1, Events(p, "hero").Item(0).EventID)
+
+        ' 参照の検索（frmFindReference）と、使われているブロックの削除の拒否
+        Dim refs As String() = Nothing
+        WhenShown(Of frmFindReference)(Sub(f)
+                                           refs = Rows(Ctl(Of ListView)(f, "lstResult")).Select(Function(r) r.Split("|"c)(0)).ToArray()
+                                           f.Close()
+                                       End Sub)
+        Ctl(Of EventBlocksListUI)(frm, "lstEventBlocks").FindEventBlock(boss)
+        Click(frm, "btnFindReference")
+        Assert.Equal({"hero", "enemy"}, refs)
+        AnswerMessage(DialogResult.OK)
+        Click(frm, "btnDelete")
+        Assert.Equal(1, p.EventBlocks.Count)
+
+        ' 改名・保存・開き直し
+        AnswerName("Bonus")
+        Click(frm, "btnEditEventBlockName")
+        Click(frm, "btnSave")
+        Dim again = OpenProject("A")
+        Assert.Equal("Bonus", again.EventBlocks.Item(0).Name)
+        Assert.Equal("Score", RefItem(again, again.EventBlocks.Item(0).Events.Item(0), 0).Name)
+        Assert.Equal(again.EventBlocks.Item(0).ID, Events(again, "enemy").Item(0).InsideEventBlockID)
+
+        ' 書き出し、同名のデータアイテムを持つ別のプロジェクトへの取り込み
+        Dim blk = IO.Path.Combine(lDir, "Bonus.blk")
+        Assert.True(New EventBlockIO(again, True, ConflictMode.Check, SameNameMode.Check).ExportBlock(again.EventBlocks.Item(0), blk))
+        Dim b = OpenProject("B")
+        Dim scoreB = AddSharedItem(b, "Score")
+        Dim imp As New EventBlockIO(b, True, ConflictMode.Check, SameNameMode.Check)
+        Dim made As EventStartList.EventStartListItem = Nothing
+        imp.StartImport()
+        Assert.True(imp.ImportBlock(made, blk, Nothing))
+        imp.EndImport()
+        Assert.Equal("Bonus", b.EventBlocks.Item(0).Name)
+        Assert.Same(scoreB, RefItem(b, made.Events.Item(0), 0))
     End Sub
 
     <Fact>
-    Public Sub Explore()
-        Dim p = OpenProject("A")
+    Public Sub ParameterDialogs_FromEventEditor_SetCondition_Expression_Text_StartItem()
+        Dim p = OpenProject("P")
         Dim hp = AddSharedItem(p, "HP")
-        Dim frm As New frmEditEventBlock(p)
-        lForms.Add(frm)
-        frm.Show()
-        AnswerName("Boss")
-        Click(frm, "btnNew")
-        Dim block = p.EventBlocks.Item(0)
-        Dim ed = Ctl(Of EditEvent)(frm, "EditEventUI")
-        AddCommand(ed, GetType(StageEvent_IntDataBaseValueAdd))
-        SetDataParam(ed, 0, hp)
-        Dim prm = CType(block.Events.Item(0).Parameter, Param_IntDBValAddEvent)
-        Assert.Same(hp, prm.lEditListItem(0).setValue.ReferenceDataItem)
-        For Each name In {"hero", "enemy"}
-            Dim oed = NewObjectEditor(p, name)
-            AddCommand(oed, GetType(StageEvent_IntDataBaseValueAdd))
-            SetDataParam(oed, 0, hp)
-            AddBlockCall(oed, block)
-        Next
-        Assert.Equal(-1, p.ObjectFileList.SearchObjFromName("enemy").EventStartInformation.Item(0).Events.Item(1).EventID)
-        Dim refs As New List(Of String)
-        WhenShown(Of frmFindReference)(Sub(f)
-                                           For Each it As ListViewItem In Ctl(Of ListView)(f, "lstResult").Items
-                                               refs.Add(it.Text)
-                                           Next
-                                           f.Close()
-                                       End Sub)
-        Ctl(Of EventBlocksListUI)(frm, "lstEventBlocks").FindEventBlock(block)
-        Click(frm, "btnFindReference")
-        Assert.Equal({"hero", "enemy"}, refs)
-        ' data item references
-        Dim dbed = Host(New EditFlag)
-        dbed.EditProject = p
-        Ctl(Of StageDataBaseViewEx)(dbed, "treDataBaseView").FindDataItem(hp)
-        Click(dbed, "btnFindReference")
-        Dim res = Application.OpenForms.OfType(Of frmResultFindReferenceDataItem).First
-        For Each it As ListViewItem In Ctl(Of ListView)(res, "lstResult").Items
-            Console.WriteLine(String.Join("|", it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text)))
-        Next
-        res.Close()
-        Dim fd As New frmFindDataItem(p)
-        lForms.Add(fd)
-        fd.Show()
-        Ctl(Of TextBox)(fd, "txtFindItemName").Text = "HP"
-        Click(fd, "btnFind")
-        For Each it As ListViewItem In Ctl(Of ListView)(fd, "lstResult").Items
-            Console.WriteLine(String.Join("|", it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text)))
-        Next
-        p.SaveProject()
-        Dim p2 = OpenProject("A")
-        Assert.Equal("Boss", p2.EventBlocks.Item(0).Name)
-        Dim prm2 = p2.EventBlocks.Item(0).Events.Item(0).Parameter
-        prm2.RunProject = p2
-        Assert.Equal("HP", prm2.lEditListItem(0).setValue.ReferenceDataItem.Name)
-        ' export
-        Dim frm2 As New frmEditEventBlock(p2)
-        lForms.Add(frm2)
-        frm2.Show()
-        Ctl(Of EventBlocksListUI)(frm2, "lstEventBlocks").FindEventBlock(p2.EventBlocks.Item(0))
-        Dim outDir = IO.Path.Combine(lDir, "out")
-        IO.Directory.CreateDirectory(outDir)
-        WhenShown(Of Form)(Sub(f) Console.WriteLine("shown " & f.GetType.Name & " " & f.Text))
-        Dim blk = New EventBlockIO(p2, True, ConflictMode.Check, SameNameMode.Check)
-        Assert.True(blk.ExportBlock(p2.EventBlocks.Item(0), IO.Path.Combine(outDir, "Boss.blk")))
-        Dim pb = OpenProject("B")
-        Dim hpB = AddSharedItem(pb, "HP")
-        Dim io2 = New EventBlockIO(pb, True, ConflictMode.Check, SameNameMode.Check)
-        Dim nb As EventStartList.EventStartListItem = Nothing
-        io2.StartImport()
-        Assert.True(io2.ImportBlock(nb, IO.Path.Combine(outDir, "Boss.blk"), Nothing))
-        io2.EndImport()
-        Assert.Equal("Boss", pb.EventBlocks.Item(0).Name)
-        Dim prmB = pb.EventBlocks.Item(0).Events.Item(0).Parameter
-        prmB.RunProject = pb
-        Assert.Same(hpB, prmB.lEditListItem(0).setValue.ReferenceDataItem)
+        Dim ed = NewObjectEditor(p, "hero")
+        Dim list = Events(p, "hero")
+
+        ' 条件分岐：比較対象１を HP にすると、比較対象２は数値の種類だけになる
+        AddCommand(ed, GetType(StageEvent_If))
+        Dim kinds2 As Integer
+        WhenShown(Of EditIfParamDiagV2)(Sub(f)
+                                            Dim c1 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation1")
+                                            Dim c2 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation2")
+                                            Ctl(Of ComboEx.NonLeakComboV2)(c1, "cmbCompare").SelectedIndex = 0
+                                            PickDataItem(hp)
+                                            Click(c1, "btnSetDataBaseButton")
+                                            kinds2 = Ctl(Of ComboEx.NonLeakComboV2)(c2, "cmbCompare").Items.Count
+                                            Ctl(Of TextBox)(c2, "txtSetText").Text = "3"
+                                            Ctl(Of ComboBox)(f, "cmbOperator").SelectedIndex = 4
+                                            Click(f, "btnOK")
+                                        End Sub)
+        EditParam(ed, 0, "btnEditIfParam")
+        Dim cond = CType(list.Item(0).Parameter, Param_If)
+        Assert.Equal(3, kinds2)
+        Assert.Equal({"HP", "3", "EqualOver"}, {CType(cond.Compare1, Param_If_IntFromDataBase).ReferenceDataParam.ReferenceDataItem.Name,
+                                                CStr(CType(cond.Compare2, Param_If_Int).IntValue), cond.CompareOperator.ToString})
+
+        ' 数式（frmEditExpression）
+        WhenShown(Of frmEditExpression)(Sub(f)
+                                            PickDataItem(hp)
+                                            Click(f, "btnSetInDataItem")
+                                            PickDataItem(hp)
+                                            Click(f, "btnAddDataItem")
+                                            Ctl(Of TextBox)(f, "txtInput").Text &= "*2+1"
+                                            Click(f, "btnAccept")
+                                        End Sub)
+        Click(ed, "btnAddCalc")
+        Dim calc = CType(list.Item(list.Count - 1).Parameter, StageEvent_IntDataBaseProgramCalc.Param_ProgramCalc)
+        Assert.Equal({"[0,HP]*2+1", "HP"}, {calc.CalcCommand, calc.SetDataItem.ReferenceDataItem.Name})
+
+        ' 文字列（frmEditRichText）にデータアイテムを埋め込む
+        AddCommand(ed, GetType(StageEvent_ObjectText))
+        WhenShown(Of frmEditRichText)(Sub(f)
+                                          Ctl(Of RichTextBox)(f, "rtbEditText").Text = "HP="
+                                          Ctl(Of RichTextBox)(f, "rtbEditText").SelectionStart = 3
+                                          PickDataItem(hp)
+                                          Click(f, "btnAddDataItem")
+                                          Click(f, "btnAccept")
+                                      End Sub)
+        EditParam(ed, 0, "btnSetRichText")
+        Assert.Contains("HP=[rs1]", CStr(list.Item(list.Count - 1).Parameter.lEditListItem(0).setValue))
+
+        ' 開始条件の呼び出し先（frmSelectEventStartItem）
+        AnswerName("Attack")
+        Ctl(Of Button)(ed, "btnAddStartItem").PerformClick()
+        AddCommand(ed, GetType(StageEvent_RaiseEvent))
+        WhenShown(Of frmSelectEventStartItem)(Sub(f)
+                                                  Click(f, "btnSetMe")
+                                                  Ctl(Of EventStartUI)(f, "cmbEventStart").SelectedIndex = 0
+                                                  Click(f, "btnOK")
+                                              End Sub)
+        EditParam(ed, 0, "btnSetEventStartItem")
+        Dim attack = p.ObjectFileList.SearchObjFromName("hero").EventStartInformation.SearchItemFromName("Attack")
+        Assert.Equal(attack.StringTag, CType(attack.Events.Item(0).Parameter.lEditListItem(0).setValue, StageEventParam_EventStartItem).EventStartItemStringTag)
     End Sub
+
     <Fact>
-    Public Sub ExploreDb()
+    Public Sub SharedDatabase_AddChildBaseAndItems_RenameRetypeDelete_SavedAndReopened()
         Dim p = OpenProject("D")
         Dim ed = Host(New EditFlag)
         ed.EditProject = p
@@ -242,248 +304,166 @@ Public Class EventBlockDbTests
         AnswerName("Power")
         Click(ed, "btnAddDataItem")
         Ctl(Of TextBox)(ed, "txtName").Text = "Attack"
-        Dim types = Ctl(Of StageDataTypeList)(ed, "lstDataType")
-        For Each it As ListViewItem In types.Items
-            it.Selected = (TypeOf it.Tag Is StageData_Double)
+        For Each it As ListViewItem In Ctl(Of StageDataTypeList)(ed, "lstDataType").Items
+            it.Selected = TypeOf it.Tag Is StageData_Double
         Next
         Ctl(Of TextBox)(ed, "txtValue").Text = "2.5"
         Click(ed, "btnAccept")
         tre.SelectedNode = tre.Nodes(0).Nodes(0)
-        Assert.Equal("HP", tre.SelectedDataItem.Name)
         AnswerMessage(DialogResult.Yes)
         Click(ed, "btnDelete")
         p.SaveProject()
-        Dim p2 = OpenProject("D")
-        Assert.Null(p2.StageDatas.SearchItemFromNames({"HP"}))
-        Dim atk = p2.StageDatas.SearchItemFromNames({"Enemy", "Attack"})
-        Assert.Equal(2.5, CDbl(atk.Value.GetData))
+        Dim again = OpenProject("D")
+        Assert.Null(again.StageDatas.SearchItemFromNames({"HP"}))
+        Assert.Equal(2.5, CDbl(again.StageDatas.SearchItemFromNames({"Enemy", "Attack"}).Value.GetData))
     End Sub
+
     <Fact>
-    Public Sub ExploreEnum()
+    Public Sub DataItem_ReferencesListed_SearchJumpsToTheBlockItem()
+        Dim p = OpenProject("F")
+        Dim hp = AddSharedItem(p, "HP")
+        Dim ed = NewObjectEditor(p, "hero")
+        AddCommand(ed, GetType(StageEvent_IntDataBaseValueAdd))
+        PickDataItem(hp)
+        EditParam(ed, 0, "btnSetDataBaseItem")
+
+        ' データアイテムを使っているイベント（frmResultFindReferenceDataItem）
+        Dim db = Host(New EditFlag)
+        db.EditProject = p
+        Ctl(Of StageDataBaseViewEx)(db, "treDataBaseView").FindDataItem(hp)
+        Click(db, "btnFindReference")
+        Dim res = Application.OpenForms.OfType(Of frmResultFindReferenceDataItem).Single
+        lForms.Add(res)
+        Assert.Equal({"いずれかのキーが押下されたとき|加減算する|1|hero"}, Rows(Ctl(Of ListView)(res, "lstResult")))
+
+        ' イベントブロックのデータアイテムを検索し、ダブルクリックでその場所を開く
+        Dim frm = Show(New frmEditEventBlock(p))
+        AnswerName("Boss")
+        Click(frm, "btnNew")
+        AnswerName("Count")
+        Click(Ctl(Of EditFlag)(Ctl(Of EditEvent)(frm, "EditEventUI"), "EditLocalDB"), "btnAddDataItem")
+        Dim find = Show(New frmFindDataItem(p))
+        Ctl(Of TextBox)(find, "txtFindItemName").Text = "Count"
+        Click(find, "btnFind")
+        Dim lst = Ctl(Of ListView)(find, "lstResult")
+        Assert.Equal({"Count|[イベントブロック：Boss]：イベントデータ"}, Rows(lst))
+        lst.Items(0).Selected = True
+        DoubleClick(lst)
+        Dim opened = Application.OpenForms.OfType(Of frmEditEventBlock).Last
+        lForms.Add(opened)
+        Assert.NotSame(frm, opened)
+        Dim local = Ctl(Of EditFlag)(Ctl(Of EditEvent)(opened, "EditEventUI"), "EditLocalDB")
+        Assert.Equal("Count", Ctl(Of StageDataBaseViewEx)(local, "treDataBaseView").SelectedDataItem?.Name)
+    End Sub
+
+    <Fact>
+    Public Sub ObjectDatabaseItem_CopiedIntoTheEventDatabase_WhenPastedToAnotherObject()
+        Dim p = OpenProject("C")
+        Dim ed = NewObjectEditor(p, "hero")
+        Dim hero = p.ObjectFileList.SearchObjFromName("hero")
+        Dim info = Host(New EditObjectInfo)
+        info.EditProject = p
+        info.EditObject = hero
+        Ctl(Of CheckBox)(info, "chkObjectDataBase").Checked = True
+        Click(info, "btnEditObjectDatabase")
+        Dim dbForm = Application.OpenForms.OfType(Of frmEditDataBase).Single
+        AnswerName("Power")
+        Click(Ctl(Of EditFlag)(dbForm, "EditDatas"), "btnAddDataItem")
+        dbForm.Close()
+        Dim power = hero.ObjectDataBase.SearchItemFromNames({"Power"})
+        AddCommand(ed, GetType(StageEvent_IntDataBaseValueAdd))
+        WhenShown(Of frmSelectDataItem)(Sub(f)
+                                            Ctl(Of ComboBox)(f, "cmbUseDataBase").SelectedIndex = 2
+                                            Ctl(Of StageDataBaseView)(f, "treSelectDataItem").FindDataItem(power)
+                                            Click(f, "btnOK")
+                                        End Sub)
+        EditParam(ed, 0, "btnSetDataBaseItem")
+        For Each row In Ctl(Of EventListUIVer2)(ed, "EventFlow").Item
+            row.Selected = True
+        Next
+        Click(ed, "btnCopy")
+        NewObjectEditor(p, "enemy", ed)
+        Click(ed, "btnPaste")
+        Dim pasted = CType(Events(p, "enemy").Item(0).Parameter.lEditListItem(0).setValue, StageEventParam_DataBase)
+        Assert.Equal(EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase, pasted.UseDataBase)
+        Assert.Equal("Power", pasted.ReferenceDataItem.Name)
+        Assert.Same(Events(p, "enemy").Datas.ChildItem.Item(0), pasted.ReferenceDataItem.ParentBase)
+        Assert.StartsWith("(heroの", pasted.ReferenceDataItem.ParentBase.Name)
+    End Sub
+
+    <Fact>
+    Public Sub ConstantList_MadeAndEdited_SavedInEnList_ReadBack()
         Dim p = OpenProject("E")
-        Dim frm As New frmEditEnumList
-        lForms.Add(frm)
-        frm.Show()
+        Dim frm = Show(New frmEditEnumList)
         AnswerName("Dir")
         Click(frm, "btnAddEnumItem")
         Dim lst = Ctl(Of ListView)(frm, "lstEnums")
         lst.Items(0).Selected = True
         WhenShown(Of frmSetEnumVal)(Sub(f)
-                                        For Each kv In {("Left", "1"), ("Right", "2")}
-                                            Dim k = kv
+                                        For Each nv In {({"Left", "1"}), ({"Right", "2"})}
+                                            Dim v = nv
                                             WhenShown(Of frmMakeEnumItemDiag)(Sub(m)
-                                                                                  Ctl(Of TextBox)(m, "txtName").Text = k.Item1
-                                                                                  Ctl(Of TextBox)(m, "txtValue").Text = k.Item2
+                                                                                  Ctl(Of TextBox)(m, "txtName").Text = v(0)
+                                                                                  Ctl(Of TextBox)(m, "txtValue").Text = v(1)
                                                                                   Click(m, "btnOK")
                                                                               End Sub)
                                             Click(f, "btnAddValue")
                                         Next
+                                        Ctl(Of ListView)(f, "lstValues").Items(1).Selected = True
+                                        WhenShown(Of frmMakeEnumItemDiag)(Sub(m)
+                                                                              Ctl(Of TextBox)(m, "txtValue").Text = "3"
+                                                                              Click(m, "btnOK")
+                                                                          End Sub)
+                                        Click(f, "btnEdit")
                                         Click(f, "btnOK")
                                     End Sub)
         Click(frm, "btnEditItem")
-        Assert.Equal("2", lst.Items(0).SubItems(1).Text)
+        Assert.Equal({"Dir|2"}, Rows(lst))
         p.SaveProject()
         OpenProject("E")
         Dim dir = Projects.StageEnumList.Item(0)
-        Assert.Equal({"Dir", "Left", "2"}, {dir.Name, dir.Item.Item(0).Name, CStr(dir.Item.Item(1).Value)})
+        Assert.Equal({"Dir", "Left=1", "Right=3"}, {dir.Name, dir.Item.Item(0).Name & "=" & dir.Item.Item(0).Value, dir.Item.Item(1).Name & "=" & dir.Item.Item(1).Value})
     End Sub
+
+    ''' <summary>
+    ''' 取り込みの規則：ルートのデータアイテムは取り込み先のルートで同名のものに結ばれ（無ければルートに作られ）、
+    ''' 子データベースのものは新しく作る同名のデータベースに入る。同名のブロックは日時付きの名前になる。
+    ''' </summary>
     <Fact>
-    Public Sub ExploreIf()
-        Dim p = OpenProject("F")
-        Dim hp = AddSharedItem(p, "HP")
-        Dim ed = NewObjectEditor(p, "hero")
-        AddCommand(ed, GetType(StageEvent_If))
-        Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
-        Ctl(Of ListView)(prm, "lstParameter").Items(0).Selected = True
-        WhenShown(Of EditIfParamDiagV2)(Sub(f)
-                                            Dim c1 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation1")
-                                            Dim c2 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation2")
-                                            Ctl(Of ComboEx.NonLeakComboV2)(c1, "cmbCompare").SelectedIndex = 0
-                                            WhenShown(Of frmSelectDataItem)(Sub(d)
-                                                                                Ctl(Of StageDataBaseView)(d, "treSelectDataItem").FindDataItem(hp)
-                                                                                Click(d, "btnOK")
-                                                                                Dim cmb2 = Ctl(Of ComboEx.NonLeakComboV2)(c2, "cmbCompare")
-                                                                                Console.WriteLine("c2 items " & cmb2.Items.Count)
-                                                                                cmb2.SelectedIndex = 0
-                                                                                Ctl(Of TextBox)(c2, "txtSetText").Text = "3"
-                                                                                Ctl(Of ComboBox)(f, "cmbOperator").SelectedIndex = 4
-                                                                                Click(f, "btnOK")
-                                                                            End Sub)
-                                            Click(c1, "btnSetDataBaseButton")
-                                        End Sub)
-        Click(prm, "btnEditIfParam")
-        Dim ifp = CType(p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0).Parameter, Param_If)
-        Console.WriteLine(ifp.Compare1.GetType.Name & " " & ifp.Compare2.GetType.Name & " " & ifp.CompareOperator.ToString)
-    End Sub
-    <Fact>
-    Public Sub ExploreRaise()
-        Dim p = OpenProject("G")
-        Dim ed = NewObjectEditor(p, "hero")
-        AnswerName("Attack")
-        Ctl(Of Button)(ed, "btnAddStartItem").PerformClick()
-        Ctl(Of EventStartUI)(ed, "cmbEventStart").SelectedIndex = 0
-        AddCommand(ed, GetType(StageEvent_RaiseEvent))
-        Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
-        Dim lst = Ctl(Of ListView)(prm, "lstParameter")
-        For Each it As ListViewItem In lst.Items
-            Console.WriteLine(it.Text & " | " & If(it.SubItems.Count > 1, it.SubItems(1).Text, ""))
-        Next
-        lst.Items(0).Selected = True
-        WhenShown(Of frmSelectEventStartItem)(Sub(f)
-                                                  Click(f, "btnSetMe")
-                                                  Ctl(Of EventStartUI)(f, "cmbEventStart").SelectedIndex = 0
-                                                  Click(f, "btnOK")
-                                              End Sub)
-        Click(prm, "btnSetEventStartItem")
-        For Each it As ListViewItem In lst.Items
-            Console.WriteLine(it.Text & " | " & If(it.SubItems.Count > 1, it.SubItems(1).Text, ""))
-        Next
-        Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
-        Console.WriteLine(ev.Parameter.OutputSaveStr)
-    End Sub
-    <Fact>
-    Public Sub ExploreExpr()
-        Dim p = OpenProject("H")
-        Dim hp = AddSharedItem(p, "HP")
-        Dim ed = NewObjectEditor(p, "hero")
-        WhenShown(Of frmEditExpression)(Sub(f)
-                                            PickDataItem(hp)
-                                            Click(f, "btnSetInDataItem")
-                                            PickDataItem(hp)
-                                            Click(f, "btnAddDataItem")
-                                            Dim t = Ctl(Of TextBox)(f, "txtInput")
-                                            Console.WriteLine("txt " & t.Text)
-                                            t.Text &= "*2+1"
-                                            Click(f, "btnAccept")
-                                        End Sub)
-        Click(ed, "btnAddCalc")
-        Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
-        Console.WriteLine(ev.EventID & " " & ev.Parameter.OutputSaveStr)
-        CType(hp.Value, StageData_Int).Value = 5
-    End Sub
-    <Fact>
-    Public Sub ExploreSel()
-        Dim p = OpenProject("I")
-        Dim hp = AddSharedItem(p, "HP")
-        Using d As New frmSelectDataItem(p, Nothing, Nothing, Nothing, False)
-            d.SetFilter(EventParameter.EditEventItem.FILTER_VALUE_NONREFERENCE)
-            PickDataItem(hp)
-            Dim n0 As TreeNode = Nothing
-            AddHandler Ctl(Of StageDataBaseView)(d, "treSelectDataItem").AfterSelect, Sub(o, e) n0 = Ctl(Of StageDataBaseView)(d, "treSelectDataItem").Nodes(0)
-            d.ShowDialog()
-            Console.WriteLine("same " & (n0 Is Ctl(Of StageDataBaseView)(d, "treSelectDataItem").Nodes(0)))
-            Dim tre = Ctl(Of StageDataBaseView)(d, "treSelectDataItem")
-            Console.WriteLine("after " & tre.IsHandleCreated & " " & (tre.SelectedNode Is Nothing) & " " & tre.Nodes.Count)
-        End Using
-    End Sub
-    <Fact>
-    Public Sub ExploreRich()
-        Dim p = OpenProject("J")
-        Dim hp = AddSharedItem(p, "HP")
-        Dim ed = NewObjectEditor(p, "hero")
-        AddCommand(ed, GetType(StageEvent_ObjectText))
-        Dim prm = Ctl(Of EditEventParameter)(ed, "lstEventParameter")
-        Dim lst = Ctl(Of ListView)(prm, "lstParameter")
-        Dim ev = p.ObjectFileList.Item(0).EventStartInformation.Item(0).Events.Item(0)
-        Dim row = ev.Parameter.lEditListItem.FindIndex(Function(x) x.EditMode = EventParameter.EditEventItem.ParamEditMode.RichText)
-        Console.WriteLine("row " & row)
-        lst.Items(row).Selected = True
-        WhenShown(Of frmEditRichText)(Sub(f)
-                                          Dim rtb = Ctl(Of RichTextBox)(f, "rtbEditText")
-                                          rtb.Text = "HP="
-                                          rtb.SelectionStart = 3
-                                          PickDataItem(hp)
-                                          Click(f, "btnAddDataItem")
-                                          Console.WriteLine("rtb " & rtb.Text)
-                                          Click(f, "btnAccept")
-                                      End Sub)
-        Click(prm, "btnSetRichText")
-        Console.WriteLine("val " & CStr(ev.Parameter.lEditListItem(row).setValue))
-        For Each it As ListViewItem In lst.Items
-            Console.WriteLine(it.Text & " | " & If(it.SubItems.Count > 1, it.SubItems(1).Text, ""))
-        Next
-    End Sub
-    <Fact>
-    Public Sub ExploreFind()
-        Dim p = OpenProject("K")
-        Dim frm As New frmEditEventBlock(p)
-        lForms.Add(frm)
-        frm.Show()
+    Public Sub BlockImport_RootItemsJoinByName_ChildItemsGetANewBase_SameNameBlockRenamed()
+        Dim a = OpenProject("IA")
+        Dim hp = AddSharedItem(a, "HP")
+        Dim ed = Host(New EditFlag)
+        ed.EditProject = a
+        AnswerName("Enemy")
+        Click(ed, "btnAddDataBase")
+        AnswerName("Power")
+        Click(ed, "btnAddDataItem")
+        Dim power = a.StageDatas.SearchItemFromNames({"Enemy", "Power"})
+        Dim frm = Show(New frmEditEventBlock(a))
         AnswerName("Boss")
         Click(frm, "btnNew")
-        AnswerName("Other")
-        Click(frm, "btnNew")
-        Dim boss = p.EventBlocks.Item(0)
-        Dim ed = Ctl(Of EditEvent)(frm, "EditEventUI")
-        ed.TabChange_DataBase()
-        Dim local = Ctl(Of EditFlag)(ed, "EditLocalDB")
-        Console.WriteLine("local root " & (local.EditRootBase Is p.EventBlocks.Item(1).Events.Datas))
-        Ctl(Of EventBlocksListUI)(frm, "lstEventBlocks").FindEventBlock(boss)
-        Console.WriteLine("local root boss " & (local.EditRootBase Is boss.Events.Datas))
-        AnswerName("Cnt")
-        Click(local, "btnAddDataItem")
-        Dim fd As New frmFindDataItem(p)
-        lForms.Add(fd)
-        fd.Show()
-        Ctl(Of TextBox)(fd, "txtFindItemName").Text = "Cnt"
-        Click(fd, "btnFind")
-        Dim res = Ctl(Of ListView)(fd, "lstResult")
-        Console.WriteLine(res.Items(0).SubItems(1).Text)
-        res.Items(0).Selected = True
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(res, {EventArgs.Empty})
-        Dim opened = Application.OpenForms.OfType(Of frmEditEventBlock).Last
-        Console.WriteLine("opened new " & (opened IsNot frm))
-        Dim sel = Ctl(Of EventBlocksListUI)(opened, "lstEventBlocks").SelectedEventBlock
-        Console.WriteLine("sel " & If(sel Is Nothing, "-", sel.Name))
-        Dim l2 = Ctl(Of EditFlag)(Ctl(Of EditEvent)(opened, "EditEventUI"), "EditLocalDB")
-        Dim si = Ctl(Of StageDataBaseViewEx)(l2, "treDataBaseView").SelectedDataItem
-        Console.WriteLine("item " & If(si Is Nothing, "-", si.Name))
-    End Sub
-    <Fact>
-    Public Sub ExploreCopy()
-        Dim p = OpenProject("L")
-        Dim hero = NewObjectEditor(p, "hero")
-        Dim heroObj = p.ObjectFileList.SearchObjFromName("hero")
-        Dim info = Host(New EditObjectInfo)
-        info.EditProject = p
-        info.EditObject = heroObj
-        Ctl(Of CheckBox)(info, "chkObjectDataBase").Checked = True
-        Click(info, "btnEditObjectDatabase")
-        Dim dbf = Application.OpenForms.OfType(Of frmEditDataBase).Last
-        Dim odb = Ctl(Of EditFlag)(dbf, "EditDatas")
-        AnswerName("Power")
-        Click(odb, "btnAddDataItem")
-        dbf.Close()
-        Dim power = heroObj.ObjectDataBase.SearchItemFromNames({"Power"})
-        Console.WriteLine("power " & (power IsNot Nothing) & " enable " & heroObj.ObjectDatabaseEnable)
-        AddCommand(hero, GetType(StageEvent_IntDataBaseValueAdd))
-        Dim prm = Ctl(Of EditEventParameter)(hero, "lstEventParameter")
-        Ctl(Of ListView)(prm, "lstParameter").Items(0).Selected = True
-        WhenShown(Of frmSelectDataItem)(Sub(f)
-                                            Ctl(Of ComboBox)(f, "cmbUseDataBase").SelectedIndex = 2
-                                            Dim tre = Ctl(Of StageDataBaseView)(f, "treSelectDataItem")
-                                            tre.FindDataItem(power)
-                                            Console.WriteLine("found " & (tre.SelectedDataItem IsNot Nothing))
-                                            Click(f, "btnOK")
-                                        End Sub)
-        Click(prm, "btnSetDataBaseItem")
-        Dim flow = Ctl(Of EventListUIVer2)(hero, "EventFlow")
-        For Each row In flow.Item
-            row.Selected = True
+        Dim blockEd = Ctl(Of EditEvent)(frm, "EditEventUI")
+        For Each item In {hp, power}
+            AddCommand(blockEd, GetType(StageEvent_IntDataBaseValueAdd))
+            PickDataItem(item)
+            EditParam(blockEd, 0, "btnSetDataBaseItem")
         Next
-        Click(hero, "btnCopy")
-        NewObjectEditor(p, "enemy")
-        Dim enemyObj = p.ObjectFileList.SearchObjFromName("enemy")
-        hero.EditEventStarts = enemyObj.EventStartInformation
-        hero.EditObject = enemyObj
-        Click(hero, "btnPaste")
-        Dim ev = p.ObjectFileList.SearchObjFromName("enemy").EventStartInformation.Item(0).Events
-        Console.WriteLine("pasted " & ev.Count & " children " & ev.Datas.ChildItem.Count)
-        For Each c As StageDatabase In ev.Datas.ChildItem
-            Console.WriteLine(" child " & c.Name & " items " & c.Count)
+        Dim blk = IO.Path.Combine(lDir, "Boss.blk")
+        Call New EventBlockIO(a, True, ConflictMode.Check, SameNameMode.Check).ExportBlock(a.EventBlocks.Item(0), blk)
+
+        Dim b = OpenProject("IB")
+        Dim hpB = AddSharedItem(b, "HP")
+        For n = 1 To 2
+            Dim made As EventStartList.EventStartListItem = Nothing
+            Dim imp As New EventBlockIO(b, True, ConflictMode.AllInput, SameNameMode.All)
+            imp.StartImport()
+            imp.ImportBlock(made, blk, Nothing)
+            Assert.Same(hpB, RefItem(b, made.Events.Item(0), 0))
+            Assert.Equal(If(n = 1, "Enemy", "Enemy_1") & "/Power", RefItem(b, made.Events.Item(1), 0).ParentBase.Name & "/" & RefItem(b, made.Events.Item(1), 0).Name)
         Next
-        Dim pp = ev.Item(0).Parameter
-        Dim dbp = CType(pp.lEditListItem(0).setValue, StageEventParam_DataBase)
-        Console.WriteLine("use " & dbp.UseDataBase.ToString & " " & If(dbp.ReferenceDataItem Is Nothing, "-", dbp.ReferenceDataItem.Name & " in " & dbp.ReferenceDataItem.ParentBase.Name))
+        Assert.Equal(1, b.StageDatas.Count)
+        Assert.Equal("Boss", b.EventBlocks.Item(0).Name)
+        Assert.Matches("^Boss\(\d{4}-\d\d-\d\d \d\d-\d\d-\d\d\)$", b.EventBlocks.Item(1).Name)
     End Sub
 End Class

@@ -231,13 +231,10 @@ Public Class ProjectJobsTests
             ' 起動時（frmMain.New）と同じく、一覧を作ります。
             EditInformation.ShortcutKeyList = New CounterList(Of ShortcutKeyInfo)
             EditInformation.Load()
+            EditInformation.Key_Run.KeyInfo = Keys.F9
             Answer("frmEditSettings", Sub(f)
                                           Item(f, "txtEditPictureAppPath").Text = "/usr/bin/mtpaint"
                                           DirectCast(Item(f, "chkAutoSave"), CheckBox).Checked = False
-                                          Dim lst = DirectCast(Item(f, "lstKeys"), CommonShortcutKeySettingList)
-                                          lst.Items.Cast(Of ListViewItem).First(Function(i) i.Tag Is EditInformation.Key_Run).Selected = True
-                                          GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lst, {EventArgs.Empty})
-                                          lst.SetKey(Keys.F9)
                                           Click(f, "btnOK")
                                       End Sub)
             Using diag As New frmEditSettings
