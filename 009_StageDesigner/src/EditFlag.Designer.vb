@@ -26,6 +26,8 @@ Partial Class EditFlag
         Me.btnAddDataBase = New System.Windows.Forms.ToolStripButton()
         Me.btnAddDataItem = New System.Windows.Forms.ToolStripButton()
         Me.btnDelete = New System.Windows.Forms.ToolStripButton()
+        Me.btnItemUp = New System.Windows.Forms.ToolStripButton()
+        Me.btnItemDown = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.btnFindReference = New System.Windows.Forms.ToolStripButton()
         Me.btnEditEnumList = New System.Windows.Forms.ToolStripButton()
@@ -77,7 +79,7 @@ Partial Class EditFlag
         '
         'tolEditTools
         '
-        Me.tolEditTools.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnAddDataBase, Me.btnAddDataItem, Me.btnDelete, Me.ToolStripSeparator1, Me.btnFindReference, Me.btnEditEnumList})
+        Me.tolEditTools.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnAddDataBase, Me.btnAddDataItem, Me.btnDelete, Me.btnItemUp, Me.btnItemDown, Me.ToolStripSeparator1, Me.btnFindReference, Me.btnEditEnumList})
         Me.tolEditTools.Name = "tolEditTools"
         Me.tolEditTools.TabIndex = 0
         '
@@ -104,6 +106,22 @@ Partial Class EditFlag
         Me.btnDelete.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btnDelete.Name = "btnDelete"
         Me.btnDelete.Text = "選択されているデータアイテム・データベースを削除します。"
+        '
+        'btnItemUp
+        '
+        Me.btnItemUp.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnItemUp.Image = My.Resources.Resources.yaziue
+        Me.btnItemUp.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnItemUp.Name = "btnItemUp"
+        Me.btnItemUp.Text = "選択されているデータアイテム・データベースを一つ上へ移動します。"
+        '
+        'btnItemDown
+        '
+        Me.btnItemDown.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnItemDown.Image = My.Resources.Resources.yazishita
+        Me.btnItemDown.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnItemDown.Name = "btnItemDown"
+        Me.btnItemDown.Text = "選択されているデータアイテム・データベースを一つ下へ移動します。"
         '
         'ToolStripSeparator1
         '
@@ -262,6 +280,8 @@ Partial Class EditFlag
     Friend WithEvents btnAddDataBase As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnAddDataItem As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnItemUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnItemDown As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents btnFindReference As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnEditEnumList As System.Windows.Forms.ToolStripButton

@@ -208,7 +208,7 @@ Public Class EditFlag
             txtValue.Text = ""
         End If
         txtValue.ReadOnly = Not IsTextValue(lEditValue)
-        btnSetValue.Visible = TypeOf lEditValue Is StageData_PutObj
+        btnSetValue.Visible = TypeOf lEditValue Is StageData_PutObj OrElse TypeOf lEditValue Is StageData_EnumInt
     End Sub
 
     ''' <summary>選択中のデータアイテム（データベース）を編集欄に写す</summary>
@@ -322,6 +322,15 @@ Public Class EditFlag
     ''' 配置オブジェクトの値は、マップ上の配置オブジェクト（frmSetPutObject）かオブジェクトの種類（EditObjectList）を選んで設定する
     ''' </summary>
     Private Sub btnSetValue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSetValue.Click
+        ' 列挙値は、このデータアイテムの定数リストを作るか共通定数リストから選ぶ（frmSetEnumVal）
+        If TypeOf lEditValue Is StageData_EnumInt Then
+            Using diag As New frmSetEnumVal(CType(lEditValue, StageData_EnumInt))
+                If diag.ShowDialog <> DialogResult.OK Then Exit Sub
+            End Using
+            ShowValue()
+            flgModified = True
+            Exit Sub
+        End If
         Dim putVal As StageData_PutObj = TryCast(lEditValue, StageData_PutObj)
         If putVal Is Nothing OrElse lEditProject Is Nothing Then Exit Sub
         Dim newVal As ValBase_PutObj = putVal.PutObjInfo.DeepClone
@@ -430,6 +439,35 @@ Public Class EditFlag
         ShowSelectedNode()
         RaiseEvent SendEditMessage(Me, New EditInfoEventArgs("削除しました。", True))
     End Sub
+
+    ''' <summary>選択中のデータアイテム（データベース）を、同じデータベースの中で一つ上（下）の項目と入れ替える</summary>
+    Private Sub MoveSelected(ByVal up As Boolean)
+        Dim item As StageDatabaseItem = treDataBaseView.SelectedDataItem
+        Dim base As StageDatabase = treDataBaseView.SelectedDataBase
+        Dim parent As StageDatabase
+        If item IsNot Nothing Then
+            parent = item.ParentBase
+            If Not SwapItem(parent, parent.IndexOf(item), up) Then Exit Sub
+        ElseIf base IsNot Nothing AndAlso base.ParentDataBase IsNot Nothing Then
+            parent = base.ParentDataBase
+            If Not SwapItem(parent.ChildItem, parent.ChildItem.IndexOf(base), up) Then Exit Sub
+        Else
+            Exit Sub
+        End If
+        MarkEdited(parent)
+        If up Then treDataBaseView.SelectedItemUp() Else treDataBaseView.SelectedItemDn()
+    End Sub
+
+    ''' <summary>IDは変えずに並びだけを入れ替えるので、IDパスで指す参照はそのまま使える</summary>
+    Private Shared Function SwapItem(Of T)(ByVal list As ItemManageList(Of T), ByVal index As Integer, ByVal up As Boolean) As Boolean
+        Dim other As Integer = If(up, index - 1, index + 1)
+        If index < 0 OrElse other < 0 OrElse other >= list.Count Then Return False
+        Dim buf As T = list.Item(other)
+        list.Item(other) = list.Item(index)
+        list.Item(index) = buf
+        list.InitializeIdManages()
+        Return True
+    End Function
 #End Region
 
 #Region "参照の検索"
@@ -487,6 +525,14 @@ Public Class EditFlag
         DeleteSelected()
     End Sub
 
+    Private Sub btnItemUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnItemUp.Click
+        MoveSelected(True)
+    End Sub
+
+    Private Sub btnItemDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnItemDown.Click
+        MoveSelected(False)
+    End Sub
+
     Private Sub btnFindReference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFindReference.Click
         FindReference()
     End Sub
@@ -497,11 +543,11 @@ Public Class EditFlag
         End Using
     End Sub
 
-    Private Sub ToolButtons_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAddDataBase.MouseMove, btnAddDataItem.MouseMove, btnDelete.MouseMove, btnFindReference.MouseMove, btnEditEnumList.MouseMove
+    Private Sub ToolButtons_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAddDataBase.MouseMove, btnAddDataItem.MouseMove, btnDelete.MouseMove, btnItemUp.MouseMove, btnItemDown.MouseMove, btnFindReference.MouseMove, btnEditEnumList.MouseMove
         RaiseEvent SendEditMessage(Me, New EditInfoEventArgs(CType(sender, ToolStripItem).Text))
     End Sub
 
-    Private Sub ToolButtons_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddDataBase.MouseLeave, btnAddDataItem.MouseLeave, btnDelete.MouseLeave, btnFindReference.MouseLeave, btnEditEnumList.MouseLeave
+    Private Sub ToolButtons_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddDataBase.MouseLeave, btnAddDataItem.MouseLeave, btnDelete.MouseLeave, btnItemUp.MouseLeave, btnItemDown.MouseLeave, btnFindReference.MouseLeave, btnEditEnumList.MouseLeave
         RaiseEvent SendEditMessage(Me, New EditInfoEventArgs("操作待ち"))
     End Sub
 End Class

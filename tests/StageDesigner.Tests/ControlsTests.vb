@@ -6,7 +6,15 @@ Imports StageDesigner
 ''' 編集画面のユーザーコントロールを、frmMain・エディタが配線するとおりに使って確かめます。
 ''' </summary>
 Public Class ControlsTests
+    Implements IDisposable
+
     Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ControlsTests")
+    Private ReadOnly lForms As New List(Of Form)
+
+    ''' <summary>開いたフォームを閉じます（開いたままだと、後のテストで作るフォームが Mono で使えなくなります）。</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In lForms : f.Dispose() : Next
+    End Sub
 
     Private Shared Function Ctl(Of T)(c As Control, name As String) As T
         Return CType(c.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c), T)
@@ -17,8 +25,9 @@ Public Class ControlsTests
     End Sub
 
     ''' <summary>コントロールをフォームに載せて表示します。</summary>
-    Private Shared Function Host(Of T As Control)(c As T) As T
+    Private Function Host(Of T As Control)(c As T) As T
         Dim frm As New Form With {.Size = New Size(800, 600)}
+        lForms.Add(frm)
         c.Dock = DockStyle.Fill
         frm.Controls.Add(c)
         frm.Show()

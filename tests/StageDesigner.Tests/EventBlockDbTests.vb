@@ -291,13 +291,36 @@ Public Class EventBlockDbTests
     End Sub
 
     <Fact>
-    Public Sub SharedDatabase_AddChildBaseAndItems_RenameRetypeDelete_SavedAndReopened()
+    Public Sub SharedDatabase_ItemsAndChildBase_AddMoveRetypeDelete_SavedAndReopened()
         Dim p = OpenProject("D")
         Dim ed = Host(New EditFlag)
         ed.EditProject = p
         Dim tre = Ctl(Of StageDataBaseViewEx)(ed, "treDataBaseView")
-        AnswerName("HP")
-        Click(ed, "btnAddDataItem")
+        For Each name In {"HP", "Gone", "MP"}
+            tre.SelectedNode = tre.Nodes(0)
+            AnswerName(name)
+            Click(ed, "btnAddDataItem")
+        Next
+        Click(ed, "btnItemUp")
+        Click(ed, "btnItemUp")
+        ' MP を整数列挙値にして、このデータアイテムの定数リストを作る
+        For Each it As ListViewItem In Ctl(Of StageDataTypeList)(ed, "lstDataType").Items
+            it.Selected = TypeOf it.Tag Is StageData_EnumInt
+        Next
+        WhenShown(Of frmSetEnumVal)(Sub(f)
+                                        WhenShown(Of frmMakeEnumItemDiag)(Sub(m)
+                                                                              Ctl(Of TextBox)(m, "txtName").Text = "Low"
+                                                                              Ctl(Of TextBox)(m, "txtValue").Text = "5"
+                                                                              Click(m, "btnOK")
+                                                                          End Sub)
+                                        Click(f, "btnAddValue")
+                                        Click(f, "btnOK")
+                                    End Sub)
+        Click(ed, "btnSetValue")
+        Click(ed, "btnAccept")
+        tre.SelectedNode = tre.Nodes(0).Nodes(2)
+        AnswerMessage(DialogResult.Yes)
+        Click(ed, "btnDelete")
         tre.SelectedNode = tre.Nodes(0)
         AnswerName("Enemy")
         Click(ed, "btnAddDataBase")
@@ -309,13 +332,11 @@ Public Class EventBlockDbTests
         Next
         Ctl(Of TextBox)(ed, "txtValue").Text = "2.5"
         Click(ed, "btnAccept")
-        tre.SelectedNode = tre.Nodes(0).Nodes(0)
-        AnswerMessage(DialogResult.Yes)
-        Click(ed, "btnDelete")
         p.SaveProject()
-        Dim again = OpenProject("D")
-        Assert.Null(again.StageDatas.SearchItemFromNames({"HP"}))
-        Assert.Equal(2.5, CDbl(again.StageDatas.SearchItemFromNames({"Enemy", "Attack"}).Value.GetData))
+        Dim again = OpenProject("D").StageDatas
+        Assert.Equal({"MP", "HP"}, {again.Item(0).Name, again.Item(1).Name})
+        Assert.Equal("Low=5", CType(again.Item(0).Value, StageData_EnumInt).EnumItem.Item(1).Name & "=" & CType(again.Item(0).Value, StageData_EnumInt).EnumItem.Item(1).Value)
+        Assert.Equal(2.5, CDbl(again.SearchItemFromNames({"Enemy", "Attack"}).Value.GetData))
     End Sub
 
     <Fact>

@@ -37,12 +37,16 @@ Public Class ProjectJobsTests
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.Visible AndAlso Not f.InvokeRequired AndAlso f.GetType().Name = lSteps.Peek().Item1 Then
                 lCaptions.Add(f.Text)
-                Try
-                    lSteps.Dequeue().Item2.Invoke(f)
-                Catch ex As Exception
-                    lError = ex
-                    f.Close()
-                End Try
+                ' タイマーの外で答えるので、答えの中で開くダイアログにもこのタイマーが答えられます。
+                Dim act As Action(Of Form) = lSteps.Dequeue().Item2
+                f.BeginInvoke(New Action(Sub()
+                                             Try
+                                                 act(f)
+                                             Catch ex As Exception
+                                                 lError = ex
+                                                 f.Close()
+                                             End Try
+                                         End Sub))
                 Exit For
             End If
         Next
@@ -101,6 +105,10 @@ Public Class ProjectJobsTests
         Dim main As frmMain = StartNew("My Game")
         Dim prj As String = IO.Path.Combine(lDir, "My Game.prj", "My Game.prj")
         Projects.GravityAcceleration = 0.75
+        MapEditInterface.EditProjects.AddMapDataBase("stage1.map")
+        Dim m As Maps = MapEditInterface.EditProjects.MapFileList.MapOfLastIndex().NewMap(320, 240, 32, 32, Nothing)
+        m.LayerAdd("layer1")
+        m.SaveMap()
         main.SaveAll()
         main.Dispose()
         For Each d In {"Maps", "Objects", "Commands", "Resources/Pictures", "Resources/Sounds", "Resources/BGMs"}
@@ -113,7 +121,10 @@ Public Class ProjectJobsTests
         Assert.Equal("My Game.prj", IO.Path.GetFileName(MapEditInterface.EditProjects.ProjectFullName))
         Assert.Equal(Projects.LOADERR_NONE, MapEditInterface.EditProjects.LoadError)
         Assert.Equal(0.75, Projects.GravityAcceleration)
-        main.Dispose()
+        Assert.Equal("stage1", MapEditInterface.EditProjects.MapFileList.Item(0).FileName)
+        Answer("MessageBoxForm", Sub(f) Click(f, "No"))
+        main.Close()
+        Assert.True(main.IsDisposed)
     End Sub
 
     ''' <summary>読めないファイルも上位バージョンのものも、メッセージを出して起動ダイアログへ戻ります。</summary>
