@@ -168,10 +168,9 @@ Public Class StageDataBaseView
 
         ' Clears the selection first so the node is not selected while it is detached.
         Me.SelectedNode = Nothing
-        ' Remove detaches each node from its own parent, even though it is called on the root
-        ' collection.
-        Me.Nodes.Remove(lNode)
-        Me.Nodes.Remove(lNode_a)
+        ' Each node is detached from its own parent (Mono's root collection would not find them).
+        lNode.Remove()
+        lNode_a.Remove()
         ' Example: the node at 3 and its neighbour at 2 are removed. The neighbour goes back in at
         ' 2, then the node is inserted at 2, which pushes the neighbour to 3.
         lBaseNode.Nodes.Insert(iNodeIdx - 1, lNode_a)
@@ -200,8 +199,8 @@ Public Class StageDataBaseView
         lNode_a = SelectedNode.Parent.Nodes(SelectedNode.Index + 1)
 
         Me.SelectedNode = Nothing
-        Me.Nodes.Remove(lNode)
-        Me.Nodes.Remove(lNode_a)
+        lNode.Remove()
+        lNode_a.Remove()
         ' Example: the node at 3 and its neighbour at 4 are removed. The node goes back in at 3,
         ' then the neighbour is inserted at 3, which moves the node to 4.
         lBaseNode.Nodes.Insert(iNodeIdx, lNode)

@@ -215,15 +215,20 @@ Public Class ControlsTests
         Dim chips As New MapChipList(True)
         Dim chip As New MapChips(True) With {.Name = "Grass"}
         chips.Add(chip)
+        Dim before As MapChipList = Projects.ChipPictures  ' 共有のチップ一覧は後で戻す（絵のないチップは保存できない）
         Projects.ChipPictures = chips
-        Dim ui = Host(New EditCommonChip)
-        ui.EditChipList = Projects.ChipPictures  ' frmMain.2
-        Dim updates As Integer = 0
-        AddHandler ui.UpdateChips, Sub(s, e) updates += 1
-        Ctl(Of ListView)(ui, "lstChips").Items(0).Selected = True
-        ClickAndAnswer(ui, "btnRenameChip", "Sand")
-        Assert.Equal("Sand", chip.Name)
-        Assert.Equal(1, updates)
+        Try
+            Dim ui = Host(New EditCommonChip)
+            ui.EditChipList = Projects.ChipPictures  ' frmMain.2
+            Dim updates As Integer = 0
+            AddHandler ui.UpdateChips, Sub(s, e) updates += 1
+            Ctl(Of ListView)(ui, "lstChips").Items(0).Selected = True
+            ClickAndAnswer(ui, "btnRenameChip", "Sand")
+            Assert.Equal("Sand", chip.Name)
+            Assert.Equal(1, updates)
+        Finally
+            Projects.ChipPictures = before
+        End Try
     End Sub
 
     <Fact>

@@ -60,7 +60,7 @@ Public Class EditEventTests
     End Sub
 
     ''' <summary>次に開くダイアログ T の入力欄 box に text を入れて OK を押すよう予約します。</summary>
-    Private Shared Sub AnswerDialog(Of T As Form)(box As String, text As String)
+    Private Shared Function AnswerDialog(Of T As Form)(box As String, text As String) As Timer
         Dim answer As New Timer With {.Interval = 100}
         AddHandler answer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms
@@ -73,7 +73,8 @@ Public Class EditEventTests
                                     Next
                                 End Sub
         answer.Start()
-    End Sub
+        Return answer
+    End Function
 
     Private Shared Function Commands(list As EventList) As Type()
         Return Enumerable.Range(0, list.Count).Select(Function(i) EventEngine.EventDB(list.Item(i).EventID).RunEventObject.GetType).ToArray()
@@ -186,8 +187,9 @@ Public Class EditEventTests
             Dim ed = Wire(frm, obj)
             Dim before = obj.EventStartInformation.Count
             AddFromTree(ed, GameEnd)
-            AnswerDialog(Of frmInputDiag)("txtInput", "ボス戦")
-            Ctl(Of Button)(ed, "btnAddStartItem").PerformClick()
+            Using AnswerDialog(Of frmInputDiag)("txtInput", "ボス戦")
+                Ctl(Of Button)(ed, "btnAddStartItem").PerformClick()
+            End Using
             Assert.Equal(before + 1, obj.EventStartInformation.Count)
             Dim added = obj.EventStartInformation.SearchItemFromName("ボス戦")
             Assert.True(added.IsNotConst)
@@ -205,8 +207,9 @@ Public Class EditEventTests
             Dim obj = NewObject()
             Dim ed = Wire(frm, obj)
             Dim list = obj.EventStartInformation.Item(0).Events
-            AnswerDialog(Of frmAddEventComment)("txtComment", "一行目" & vbCrLf & "二行目")
-            Click(ed, "btnComment")
+            Using AnswerDialog(Of frmAddEventComment)("txtComment", "一行目" & vbCrLf & "二行目")
+                Click(ed, "btnComment")
+            End Using
             Assert.Equal({"一行目", "二行目"}, {list.Item(0).Parameter.OutputSaveStr, list.Item(1).Parameter.OutputSaveStr})
             ' 追加したコメントのパラメータが表示されているので、書き換えて Enter で確定する
             Dim box = FindText(Ctl(Of EditEventParameter)(ed, "lstEventParameter"))

@@ -21,12 +21,9 @@ Public Class EventBlockDbTests
     End Sub
 
 #Region "操作の手助け"
-    ''' <summary>共有の一覧を空にしてプロジェクトを開き（無ければ作り）ます。</summary>
+    ''' <summary>前のテストのチップと共通定数リスト（空の時だけ読み込まれる）を空にしてプロジェクトを開き（無ければ作り）ます。</summary>
     Private Function OpenProject(name As String) As Projects
-        PictureResourceList.ResourceItems.Clear()
         Projects.ChipPictures?.Clear()
-        Projects.StageKey.Clear()
-        Projects.SoundDatas?.Clear()
         Projects.StageEnumList.Clear()
         Dim p As New Projects(IO.Path.Combine(lDir, name, name & ".prj"), True, True)
         MapEditInterface.EditProjects = p

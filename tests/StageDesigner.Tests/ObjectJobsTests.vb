@@ -11,9 +11,15 @@ Public Class ObjectJobsTests
 
     Private ReadOnly lDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
     Private ReadOnly lForms As New List(Of Form)
+    Private Shared ReadOnly lTimers As New List(Of Timer)
+    ''' <summary>通行マーカーの絵（ID 30）。MapEditTools がプロセスで一度だけ足すので、テストの後に戻します。</summary>
+    Private Shared lMarker As PictureResource
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In lForms : f.Dispose() : Next
+        For Each t In lTimers : t.Dispose() : Next   ' 開かなかったダイアログを待つタイマーを残さない
+        lTimers.Clear()
+        If lMarker IsNot Nothing AndAlso PictureResourceList.ResourceItems(30) Is Nothing Then PictureResourceList.ResourceItems.Add(lMarker)
         Try
             IO.Directory.Delete(lDir, True)
         Catch
@@ -22,6 +28,7 @@ Public Class ObjectJobsTests
 
     ''' <summary>共有の一覧を空にしてプロジェクトを開き（無ければ作り）ます。</summary>
     Private Function OpenProject(name As String) As Projects
+        If lMarker Is Nothing Then lMarker = PictureResourceList.ResourceItems(30)
         PictureResourceList.ResourceItems.Clear()
         Projects.ChipPictures?.Clear()
         Projects.StageKey.Clear()
@@ -64,6 +71,7 @@ Public Class ObjectJobsTests
     ''' <summary>次に開くフォーム T（pick があればそれに合うもの）に act をさせるよう予約します（モーダルの間にタイマーで動く）。</summary>
     Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T), Optional pick As Func(Of Form, Boolean) = Nothing)
         Dim tmr As New Timer With {.Interval = 50}
+        lTimers.Add(tmr)
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms
                                      If TypeOf f Is T AndAlso f.Visible AndAlso (pick Is Nothing OrElse pick(f)) Then

@@ -33,6 +33,9 @@ Public Class ProjectJobsTests
     End Sub
 
     Private Sub lTimer_Tick(sender As Object, e As EventArgs) Handles lTimer.Tick
+        ' frmMain の例外ハンドラが出すエラー画面は、内容を書き出して閉じます（このあとプロセスは終わります）。
+        Dim err As Form = Application.OpenForms.OfType(Of frmRunningErrorInformation).FirstOrDefault(Function(f) f.Visible)
+        If err IsNot Nothing Then Console.WriteLine(Item(err, "txtErrInfo").Text) : err.Close()
         If lSteps.Count = 0 Then Return
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.Visible AndAlso Not f.InvokeRequired AndAlso f.GetType().Name = lSteps.Peek().Item1 Then

@@ -15,27 +15,27 @@ Public Class StartTests
                                     Next
                                 End Sub
         closer.Start()
-        Dim main As New frmMain()
-        closer.Dispose()
+        Using main As New frmMain()
+            closer.Dispose()
 
-        ' Friend WithEvents のデザイナーフィールドはすべて作られ、コントロールはメイン画面からたどれること。
-        Dim lost As New List(Of String)
-        For Each p As PropertyInfo In GetType(frmMain).GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
-            If p.GetMethod Is Nothing OrElse Not p.GetMethod.IsAssembly Then Continue For
-            Dim v As Object = p.GetValue(main)
-            Dim item As ToolStripItem = TryCast(v, ToolStripItem)
-            While item IsNot Nothing AndAlso item.OwnerItem IsNot Nothing
-                item = item.OwnerItem
-            End While
-            Dim c As Control = If(item IsNot Nothing, item.Owner, TryCast(v, Control))
-            ' 右クリックメニュー（mnuLayer）は親を持たないので対象外です。
-            If TypeOf c Is ContextMenuStrip Then Continue For
-            While c IsNot Nothing AndAlso c IsNot main
-                c = c.Parent
-            End While
-            If v Is Nothing OrElse (c Is Nothing AndAlso (item IsNot Nothing OrElse TypeOf v Is Control)) Then lost.Add(p.Name)
-        Next
-        Assert.Empty(lost)
-        main.Dispose()
+            ' Friend WithEvents のデザイナーフィールドはすべて作られ、コントロールはメイン画面からたどれること。
+            Dim lost As New List(Of String)
+            For Each p As PropertyInfo In GetType(frmMain).GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                If p.GetMethod Is Nothing OrElse Not p.GetMethod.IsAssembly Then Continue For
+                Dim v As Object = p.GetValue(main)
+                Dim item As ToolStripItem = TryCast(v, ToolStripItem)
+                While item IsNot Nothing AndAlso item.OwnerItem IsNot Nothing
+                    item = item.OwnerItem
+                End While
+                Dim c As Control = If(item IsNot Nothing, item.Owner, TryCast(v, Control))
+                ' 右クリックメニュー（mnuLayer）は親を持たないので対象外です。
+                If TypeOf c Is ContextMenuStrip Then Continue For
+                While c IsNot Nothing AndAlso c IsNot main
+                    c = c.Parent
+                End While
+                If v Is Nothing OrElse (c Is Nothing AndAlso (item IsNot Nothing OrElse TypeOf v Is Control)) Then lost.Add(p.Name)
+            Next
+            Assert.Empty(lost)
+        End Using
     End Sub
 End Class
