@@ -269,10 +269,13 @@ Public Class ItemManageList(Of T)
         CreateMapId()
     End Sub
     ''' <summary>
-    ''' Only the list is emptied. SearchIDItem still returns Nothing for old IDs because Count is 0.
+    ''' The list and the ID map are emptied, so an old ID finds nothing even after new items are added.
     ''' </summary>
     Public Overloads Sub Clear()
         MyBase.Clear()
+        For cnt As Integer = 0 To IdMap.Length - 1
+            IdMap(cnt) = IDMAP_INIT
+        Next
     End Sub
     Public Overloads Sub Insert(ByVal index As Integer, ByVal setItem As T)
         ' Insert shifts the indices of later items, hence the full rebuild.

@@ -202,31 +202,13 @@ Public Class StageDatabase
 
 #Region "探索"
     ''' <summary>
-    ''' IDでデータアイテムを探します。IDマップが古い時はリストを順に探します
-    ''' </summary>
-    Private Function FindItem(ByVal findID As Integer) As StageDatabaseItem
-        Dim result As StageDatabaseItem = SearchIDItem(findID)
-        If result IsNot Nothing AndAlso result.ID = findID Then Return result
-        Dim idx As Integer = SearchID(findID)
-        If idx < 0 Then Return Nothing
-        Return Item(idx)
-    End Function
-
-    Private Function FindChild(ByVal findID As Integer) As StageDatabase
-        For Each child As StageDatabase In lChildItem
-            If child.ID = findID Then Return child
-        Next
-        Return Nothing
-    End Function
-
-    ''' <summary>
     ''' 子データベースのIDパスを辿ってデータベースを返します。空のパスはこのデータベース自身です
     ''' </summary>
     Public Function SearchChildDataBaseFromIDs(ByVal ids() As Integer) As StageDatabase
         If ids Is Nothing Then Return Nothing
         Dim nowBase As StageDatabase = Me
         For Each childID As Integer In ids
-            nowBase = nowBase.FindChild(childID)
+            nowBase = nowBase.lChildItem.SearchIDItem(childID)
             If nowBase Is Nothing Then Return Nothing
         Next
         Return nowBase
@@ -241,7 +223,7 @@ Public Class StageDatabase
         Array.Copy(ids, baseIDs, ids.Length - 1)
         Dim nowBase As StageDatabase = SearchChildDataBaseFromIDs(baseIDs)
         If nowBase Is Nothing Then Return Nothing
-        Return nowBase.FindItem(ids(ids.Length - 1))
+        Return nowBase.SearchIDItem(ids(ids.Length - 1))
     End Function
 
     ''' <summary>
@@ -476,7 +458,7 @@ Public Class StageDatabase
                 Dim newItem As New StageDatabaseItem
                 newItem.InputLoadStr(itemStr.ToString)
                 Dim nowItem As StageDatabaseItem = Nothing
-                If flgSaveMode Then nowItem = FindItem(newItem.ID)
+                If flgSaveMode Then nowItem = SearchIDItem(newItem.ID)
                 If nowItem IsNot Nothing AndAlso nowItem.Value IsNot Nothing AndAlso
                     nowItem.Value.ThisType Is newItem.Value.ThisType Then
                     nowItem.Value = newItem.Value
@@ -486,7 +468,7 @@ Public Class StageDatabase
             ElseIf line = CMD_DBSTART Then
                 Dim childID As Integer = CInt(sr.ReadLine)
                 Dim child As StageDatabase = Nothing
-                If flgSaveMode Then child = FindChild(childID)
+                If flgSaveMode Then child = lChildItem.SearchIDItem(childID)
                 If child Is Nothing Then
                     child = New StageDatabase
                     lChildItem.Add(child, childID)
