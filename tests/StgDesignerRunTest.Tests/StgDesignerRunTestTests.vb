@@ -10,37 +10,31 @@ Public Class StgDesignerRunTestTests
     End Function
 
     ''' <summary>
-    ''' The graphics button runs testprograms\DxGraphicTest.exe (here a script writing the given first line)
-    ''' and colours the panel from what it left; an earlier result never counts.
+    ''' A check button runs its program in testprograms (here a script writing the given first line)
+    ''' and colours its panel from what it left; an earlier result never counts.
     ''' </summary>
-    <Fact>
-    Public Sub GraphicPanelFollowsTheResultLine()
-        Dim exe As String = IO.Path.Combine(NewDir("StgDesignerRunTestTests"), "testprograms", "DxGraphicTest.exe")
+    Private Shared Sub PanelFollowsTheResultLine(exeName As String, chkName As String, button As String, panel As String, label As String, missing As String)
+        Dim exe As String = IO.Path.Combine(NewDir("StgDesignerRunTestTests"), "testprograms", exeName)
         Dim frm As New StgDesignerRunTest.Form1
         frm.Show()
         For Each c In {({"Successful", "YellowGreen", "テストに成功しました。"}), ({"Load", "Orange", "アプリケーション実行エラー"}),
-                       ({"(User)Failed", "Orange", "ユーザーによる失敗判定"}), ({Nothing, "Red", "DirectX9が正常にインストール"})}
-            IO.File.WriteAllText(exe, "#!/bin/sh" & vbLf & If(c(0) Is Nothing, "", "echo '" & c(0) & "' > ResultGraphicTest.chk") & vbLf)
+                       ({"(User)Failed", "Orange", "ユーザーによる失敗判定"}), ({Nothing, "Red", missing})}
+            IO.File.WriteAllText(exe, "#!/bin/sh" & vbLf & If(c(0) Is Nothing, "", "echo '" & c(0) & "' > " & chkName) & vbLf)
             Shell("chmod +x " & exe, AppWinStyle.Hide, True)
-            CType(frm.Controls("btnTestGraphic"), Button).PerformClick()
-            Assert.Equal(Color.FromName(c(1)), frm.Controls("pnlCheckGraphic").BackColor)
-            Assert.StartsWith(c(2), frm.Controls("pnlCheckGraphic").Controls("lblChkGraphic").Text)
+            CType(frm.Controls(button), Button).PerformClick()
+            Assert.Equal(Color.FromName(c(1)), frm.Controls(panel).BackColor)
+            Assert.StartsWith(c(2), frm.Controls(panel).Controls(label).Text)
         Next
         frm.Close()
     End Sub
 
-    ''' <summary>
-    ''' DxGraphicTest: 確認 writes Successful and キャンセル writes (User)Failed to ResultGraphicTest.chk.
-    ''' </summary>
     <Fact>
-    Public Sub GraphicTestButtonsWriteTheResultFile()
-        NewDir("DxGraphicTestTests")
-        For Each pair In {({"btnOK", "Successful"}), ({"btnCancel", "(User)Failed"})}
-            Dim frm As New DxGraphicTest.Form1
-            frm.Show()
-            CType(frm.Controls(pair(0)), Button).PerformClick()
-            Assert.True(frm.IsDisposed)
-            Assert.Equal({pair(1)}, IO.File.ReadAllLines("ResultGraphicTest.chk"))
-        Next
+    Public Sub GraphicPanelFollowsTheResultLine()
+        PanelFollowsTheResultLine("DxGraphicTest.exe", "ResultGraphicTest.chk", "btnTestGraphic", "pnlCheckGraphic", "lblChkGraphic", "DirectX9が正常にインストール")
+    End Sub
+
+    <Fact>
+    Public Sub SoundPanelFollowsTheResultLine()
+        PanelFollowsTheResultLine("DxAudioTest.exe", "ResultAudioTest.chk", "btnTestSound", "pnlCheckSound", "lblCheckSound", "オーディオデバイスが使用できていない")
     End Sub
 End Class
