@@ -630,6 +630,12 @@ Partial Public Class EditEvent
             Dim index As Integer = -1
             For Each item As RunEng.EventList.EventListItem In CopyEventBuffer
                 EventFlow.AddEventListItem(item, rdoInsert.Checked, True, index)
+                ' DeepClone では編集項目（lEditListItem）が元のコマンドと共有のままで、CopyEvent の付け替えが
+                ' 元のコマンドに掛かるので、保存文字列から貼り付けたコマンド自身のパラメータを作り直す。
+                If item.EventID <> -1 Then
+                    lEditEventList.Item(index).Parameter = RunEng.EventEngine.EventDB(item.EventID).RunEventObject.CreateParamObject(True)
+                    lEditEventList.Item(index).Parameter.InputLoadStr(item.Parameter.OutputSaveStr)
+                End If
                 pasted.Add(lEditEventList.Item(index))
             Next
             If CopySource IsNot lEditEventList Then

@@ -33,7 +33,11 @@ Public Class EditHitLine
     End Property
 
     Public Sub UpdateList()
+        Dim line As HitLine = lstHitLines.SelectedItem
         lstHitLines.UpdateList()
+        For Each item As ListViewItem In lstHitLines.Items
+            If item.Tag Is line Then item.Selected = True
+        Next
     End Sub
 
     ''' <summary>選択中の線分だけ IsSelected にして描画を頼む</summary>

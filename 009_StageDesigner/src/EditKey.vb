@@ -74,12 +74,16 @@ Public Class EditKey
         End Using
     End Sub
 
-    ''' <summary>frmEditKeyInfo は渡したキー情報をそのまま書き換える</summary>
+    ''' <summary>frmEditKeyInfo は渡したキー情報をキャンセルでも書き換えるので、写しを渡して OK のときだけ書き戻す</summary>
     Private Sub EditSelectedKey()
-        If SelectedKey Is Nothing Then Exit Sub
-        Using diag As New frmEditKeyInfo(SelectedKey)
+        Dim ki As KeyDataBaseItem = SelectedKey
+        If ki Is Nothing Then Exit Sub
+        Dim work As New KeyDataBaseItem(ki.ID) With {.Name = ki.Name, .KeyInformation = ki.KeyInformation, .KeyCode = ki.KeyCode}
+        Using diag As New frmEditKeyInfo(work)
             diag.ShowDialog()
+            If diag.PushedButton <> frmEditKeyInfo.Buttons.OK Then Exit Sub
         End Using
+        ki.Name = work.Name : ki.KeyInformation = work.KeyInformation : ki.KeyCode = work.KeyCode
         Projects.KeyDataSaved = False
         UpdateList()
     End Sub

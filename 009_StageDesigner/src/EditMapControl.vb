@@ -131,6 +131,10 @@ Public Class EditMapControl
         RaiseEvent SendEditMessage(Me, e)
     End Sub
 
+    Private Sub EditHitLine_ChangeHitLine(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditHitLine.ChangeHitLine
+        RaiseEvent ChangeHitLine(Me, e)
+    End Sub
+
     Private Sub EditConnectPointUI_SendEditMessage(ByVal sender As Object, ByVal e As EditInfoEventArgs) Handles EditConnectPointUI.SendEditMessage
         RaiseEvent SendEditMessage(Me, e)
     End Sub

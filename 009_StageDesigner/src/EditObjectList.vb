@@ -180,6 +180,7 @@ Public Class EditObjectList
         obj.Name = setName
         obj.EditSaved = False
         ObjectsChanged(obj, "オブジェクトの名称を変更しました。")
+        RaiseSelectedObject()   '選択は変わらないので、編集画面に新しい名称を読み直させる
     End Sub
 
     ''' <summary>オブジェクトのファイルも消す。消したオブジェクトを参照するデータアイテムのために共通データベースの表示も更新させる</summary>

@@ -1061,7 +1061,7 @@ Partial Class frmMain
         Me.lblNowEditLayerName.ContextMenuStrip = Me.mnuLayer
         Me.lblNowEditLayerName.Location = New System.Drawing.Point(90, 6)
         Me.lblNowEditLayerName.Name = "lblNowEditLayerName"
-        Me.lblNowEditLayerName.Size = New System.Drawing.Size(140, 12)
+        Me.lblNowEditLayerName.Size = New System.Drawing.Size(140, 14)
         '
         'btnSetLayer
         '

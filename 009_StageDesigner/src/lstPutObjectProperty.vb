@@ -228,6 +228,11 @@ Public Class lstPutObjectProperty
             lstPutObjects.UpdateObjectList(False)
         Else
             lstPutObjects.UpdateObjectList(e.SelectedPutObject)
+            ' グループで動かした他の配置オブジェクトの行も座標を書き直す
+            For Each row As ListViewItem In lstPutObjects.Items
+                Dim obj As MapPutObject = row.Tag
+                row.SubItems(2).Text = "(" & obj.X & "," & obj.Y & ")"
+            Next
         End If
         ShowSelectedPutObject()
     End Sub

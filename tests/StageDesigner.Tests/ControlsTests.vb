@@ -8,8 +8,13 @@ Imports StageDesigner
 Public Class ControlsTests
     Implements IDisposable
 
-    Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ControlsTests")
+    Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
     Private ReadOnly lForms As New List(Of Form)
+
+    ''' <summary>共有のチップ一覧は前のテストのプロジェクトのものなので、ほかのテストと同じく空にしてから始めます。</summary>
+    Public Sub New()
+        Projects.ChipPictures?.Clear()
+    End Sub
 
     ''' <summary>開いたフォームを閉じます（開いたままだと、後のテストで作るフォームが Mono で使えなくなります）。</summary>
     Public Sub Dispose() Implements IDisposable.Dispose

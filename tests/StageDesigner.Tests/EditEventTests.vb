@@ -12,7 +12,7 @@ Public Class EditEventTests
 
     ''' <summary>frmMain と同じ順に、プロジェクト・開始条件一覧・オブジェクトを渡します。</summary>
     Private Shared Function Wire(frm As Form, obj As MapObjects) As EditEvent
-        If proj Is Nothing Then proj = New Projects(IO.Path.Combine(IO.Path.GetTempPath(), "EditEventTests", "test.prj"), False, True)
+        If proj Is Nothing Then proj = New Projects(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName(), "test.prj"), False, True)
         Dim ed As New EditEvent With {.Dock = DockStyle.Fill}
         frm.Size = New Size(900, 600)
         frm.Controls.Add(ed)
@@ -28,8 +28,8 @@ Public Class EditEventTests
         Return New MapObjects(IO.Path.Combine(IO.Path.GetTempPath(), "EditEventTests", "obj.obj"), IO.Path.GetTempPath(), 32, 32, 1, True)
     End Function
 
-    Private Shared Function Ctl(Of T)(ed As EditEvent, name As String) As T
-        Return CType(GetType(EditEvent).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ed), T)
+    Private Shared Function Ctl(Of T)(ed As Control, name As String) As T
+        Return CType(ed.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ed), T)
     End Function
 
     Private Shared Sub Click(ed As EditEvent, name As String)
@@ -138,6 +138,42 @@ Public Class EditEventTests
             Ctl(Of EventStartUI)(ed, "cmbEventStart").SelectedIndex = 1
             Click(ed, "btnPaste")
             Assert.Equal({Wait}, Commands(obj.EventStartInformation.Item(1).Events))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PasteIntoAnotherObjectPointsTheCommandAtTheCopiedEventItem()
+        Using frm As New Form
+            Dim hero = NewObject()
+            Dim ed = Wire(frm, hero)
+            Dim own = hero.EventStartInformation.Item(0).Events
+            Using AnswerDialog(Of frmInputDiag)("txtInput", "Score")
+                Ctl(Of ToolStripItem)(Ctl(Of EditFlag)(ed, "EditLocalDB"), "btnAddDataItem").PerformClick()
+            End Using
+            AddFromTree(ed, GetType(StageEvent_IntDataBaseValueAdd))
+            ' 計算結果の代入先に、イベントデータベースの Score を選ぶ
+            Using pick As New Timer With {.Interval = 100}
+                AddHandler pick.Tick, Sub()
+                                          Dim f = Application.OpenForms.OfType(Of frmSelectDataItem).FirstOrDefault
+                                          If f Is Nothing Then Return
+                                          pick.Stop()
+                                          Ctl(Of ComboBox)(f, "cmbUseDataBase").SelectedIndex = 1
+                                          Ctl(Of StageDataBaseView)(f, "treSelectDataItem").FindDataItem(own.Datas.Item(0))
+                                          Ctl(Of Button)(f, "btnOK").PerformClick()
+                                      End Sub
+                pick.Start()
+                Ctl(Of Button)(Ctl(Of EditEventParameter)(ed, "lstEventParameter"), "btnSetDataBaseItem").PerformClick()
+            End Using
+            Click(ed, "btnCopy")
+            Dim enemy = NewObject()
+            ed.EditEventStarts = enemy.EventStartInformation
+            ed.EditObject = enemy
+            Click(ed, "btnPaste")
+            ' 貼り付けたコマンドは Enemy のイベントデータベースに複製された Score(<日時>) を指し、Hero のコマンドは Score のまま
+            Dim list = enemy.EventStartInformation.Item(0).Events
+            Assert.Equal("加減算する(" & list.Datas.Item(0).Name & "=0+0)", Ctl(Of EventListUIVer2)(ed, "EventFlow").Item(0).Text)
+            Assert.Same(list.Datas.Item(0), CType(list.Item(0).Parameter, Param_IntDBValAddEvent).refItem)
+            Assert.Same(own.Datas.Item(0), CType(own.Item(0).Parameter, Param_IntDBValAddEvent).refItem)
         End Using
     End Sub
 

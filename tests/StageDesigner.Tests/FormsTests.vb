@@ -26,7 +26,7 @@ Public Class FormsTests
 
     <Fact>
     Public Sub RefObjItem_ReturnsChosenObject_OnlyAfterAChoice()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "FormsTests")
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         Dim proj As New Projects(IO.Path.Combine(dir, "test.prj"), False, True)
         Dim obj As New MapObjects(IO.Path.Combine(dir, "obj.obj"), dir, 32, 32, 1, True) With {.Name = "Enemy"}
         proj.ObjectFileList.Add(obj)

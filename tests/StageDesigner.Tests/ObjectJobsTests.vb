@@ -212,16 +212,28 @@ Public Class ObjectJobsTests
         Click(exp, "btnOK")
         Assert.True(IO.File.Exists(IO.Path.Combine(outDir, "Boss.blk")))
 
-        ' 別のプロジェクトのオブジェクト一覧の「取り込み」で一覧ファイルを選ぶ
+        ' 別のプロジェクトでマップを開き（マップの編集ツールが起動フォルダーの SystemImage\Marker.bmp を絵 ID 30 に加える）、
+        ' オブジェクト一覧の「取り込み」で一覧ファイルを選ぶ
         Dim q = OpenProject("Dst")
         q.EventBlocks.Add(New EventStartList.EventStartListItem(True, -1) With {.Events = New EventList, .Name = "Other"})
+        If lMarker IsNot Nothing Then PictureResourceList.ResourceItems.Add(lMarker)   ' 編集ツールは絵を一度しか足さない
+        Host(New EditMapControl).NewMap("stage1.map", 10, 8, 32, 32, New PictureBoxEx(), Nothing)
+        ' 起動フォルダーはテストではランナーのフォルダーなので、ビルドが StageDesigner.exe の横に置いた絵をその間だけ置く
+        Dim sysDir As String = IO.Path.Combine(Application.StartupPath, "SystemImage")
+        Dim own As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(EditMapControl).Assembly.Location), "SystemImage", "Marker.bmp")
+        Dim placed As Boolean = IO.File.Exists(own) AndAlso Not IO.Directory.Exists(sysDir)
+        If placed Then IO.Directory.CreateDirectory(sysDir) : IO.File.Copy(own, IO.Path.Combine(sysDir, "Marker.bmp"))
         Dim lst = Host(New EditObjectList)
         lst.EditProject = q
         lst.ObjectFileList = q.ObjectFileList
         lst.EditEnable = True
         ChoosePath(IO.Path.Combine(outDir, OutObjectPackageList.PACKAGE_LIST_FILENAME))
         WhenShown(Of frmSetConflictMode_ObjIO)(Sub(f) Click(f, "btnOK"))
-        Click(lst, "btnImportObjects")
+        Try
+            Click(lst, "btnImportObjects")
+        Finally
+            If placed Then IO.Directory.Delete(sysDir, True)
+        End Try
         Dim hero = q.ObjectFileList.SearchObjFromName("hero")
         Dim ev = hero.EventStartInformation.Item(0).Events.Item(0)
         Assert.Equal(q.EventBlocks.SearchItemFromName("Boss").ID, ev.InsideEventBlockID)
@@ -298,6 +310,15 @@ Public Class ObjectJobsTests
                                          Click(f, "btnFinish")
                                      End Sub)
         Click(ed, "btnNewKey")
+        ' 変更してキャンセルすると、名前もキーも元のまま保存される
+        Ctl(Of ListView)(ed, "lstKeys").Items(0).Selected = True
+        WhenShown(Of frmEditKeyInfo)(Sub(f)
+                                         Ctl(Of TextBox)(f, "txtKeyName").Text = "JumpX"
+                                         Click(f, "btnSetKey")
+                                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {New KeyEventArgs(Keys.Z)})
+                                         Click(f, "btnCancel")
+                                     End Sub)
+        Click(ed, "btnEditKey")
         p.SaveProject()
         OpenProject("Key")
         Assert.Equal({"Jump", CStr(CInt(Keys.Space))}, {Projects.StageKey.Item(0).Name, CStr(Projects.StageKey.Item(0).KeyCode)})
@@ -415,8 +436,13 @@ Public Class ObjectJobsTests
         Dim obj = NewObject(p, "hero")
         obj.Save()
         Dim lst = CType(lForms.Last.Controls(0), EditObjectList)
+        Dim info = Host(New EditObjectInfo)
+        info.EditProject = p : info.EditObject = obj
+        AddHandler lst.ChangeSelectedObject, Sub(s, e) info.EditObject = e.SelectedObject   ' frmMain.EditObjects_ChangeSelectedObject
         AnswerName("player")
         Click(lst, "btnRenameObject")
+        ' 情報の名前欄から出ても、改名前の名前が書き戻されない
+        GetType(Control).GetMethod("OnLostFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Ctl(Of TextBox)(info, "txtObjectName"), {EventArgs.Empty})
         Assert.Equal("player", lst.SelectedObject.Name)
         AnswerMessage(DialogResult.Yes)
         Click(lst, "btnDeleteObject")
