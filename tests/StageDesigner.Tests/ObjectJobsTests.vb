@@ -303,21 +303,19 @@ Public Class ObjectJobsTests
         Dim p = OpenProject("Key")
         Dim ed = Host(New EditKey)
         ed.EditKeyDataBase = Projects.StageKey
-        WhenShown(Of frmEditKeyInfo)(Sub(f)
-                                         Ctl(Of TextBox)(f, "txtKeyName").Text = "Jump"
-                                         Click(f, "btnSetKey")
-                                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {New KeyEventArgs(Keys.Space)})
-                                         Click(f, "btnFinish")
-                                     End Sub)
+        ' キー情報の画面で名前を入れ、キーを押して、button で閉じる
+        Dim answer = Sub(name As String, key As Keys, button As String) WhenShown(Of frmEditKeyInfo)(
+            Sub(f)
+                Ctl(Of TextBox)(f, "txtKeyName").Text = name
+                Click(f, "btnSetKey")
+                GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {New KeyEventArgs(key)})
+                Click(f, button)
+            End Sub)
+        answer("Jump", Keys.Space, "btnFinish")
         Click(ed, "btnNewKey")
         ' 変更してキャンセルすると、名前もキーも元のまま保存される
         Ctl(Of ListView)(ed, "lstKeys").Items(0).Selected = True
-        WhenShown(Of frmEditKeyInfo)(Sub(f)
-                                         Ctl(Of TextBox)(f, "txtKeyName").Text = "JumpX"
-                                         Click(f, "btnSetKey")
-                                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {New KeyEventArgs(Keys.Z)})
-                                         Click(f, "btnCancel")
-                                     End Sub)
+        answer("JumpX", Keys.Z, "btnCancel")
         Click(ed, "btnEditKey")
         p.SaveProject()
         OpenProject("Key")
