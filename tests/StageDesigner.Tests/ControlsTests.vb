@@ -21,14 +21,6 @@ Public Class ControlsTests
         For Each f In lForms : f.Dispose() : Next
     End Sub
 
-    Private Shared Function Ctl(Of T)(c As Control, name As String) As T
-        Return CType(c.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c), T)
-    End Function
-
-    Private Shared Sub Click(c As Control, name As String)
-        Ctl(Of ToolStripItem)(c, name).PerformClick()
-    End Sub
-
     ''' <summary>コントロールをフォームに載せて表示します。</summary>
     Private Function Host(Of T As Control)(c As T) As T
         Dim frm As New Form With {.Size = New Size(800, 600)}
@@ -41,20 +33,9 @@ Public Class ControlsTests
 
     ''' <summary>ボタンを押し、それで開く名称入力ダイアログに name を入力して OK を押します。</summary>
     Private Shared Sub ClickAndAnswer(c As Control, button As String, name As String)
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is frmInputDiag Then
-                                         tmr.Stop()
-                                         f.Controls.Find("txtInput", True)(0).Text = name
-                                         CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
-                                         Exit For
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
+        AnswerName(name)
         Click(c, button)
-        tmr.Dispose()
+        StopWaiting()
     End Sub
 
     Private Shared Function NewObject() As MapObjects

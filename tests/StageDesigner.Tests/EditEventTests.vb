@@ -28,29 +28,12 @@ Public Class EditEventTests
         Return New MapObjects(IO.Path.Combine(IO.Path.GetTempPath(), "EditEventTests", "obj.obj"), IO.Path.GetTempPath(), 32, 32, 1, True)
     End Function
 
-    Private Shared Function Ctl(Of T)(ed As Control, name As String) As T
-        Return CType(ed.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ed), T)
-    End Function
-
-    Private Shared Sub Click(ed As EditEvent, name As String)
-        Ctl(Of ToolStripItem)(ed, name).PerformClick()
-    End Sub
-
     ''' <summary>コマンドツリーで type のコマンドを選んでダブルクリックします。</summary>
     Private Shared Sub AddFromTree(ed As EditEvent, type As Type)
         Dim tree = Ctl(Of EventPartsTreeUI)(ed, "treEventParts")
         tree.SelectedNode = FindNode(tree.Nodes, type)
-        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {EventArgs.Empty})
+        DoubleClick(tree)
     End Sub
-
-    Private Shared Function FindNode(nodes As TreeNodeCollection, type As Type) As TreeNode
-        For Each n As TreeNode In nodes
-            If TypeOf n.Tag Is EventDBItem AndAlso CType(n.Tag, EventDBItem).RunEventObject.GetType Is type Then Return n
-            Dim found = FindNode(n.Nodes, type)
-            If found IsNot Nothing Then Return found
-        Next
-        Return Nothing
-    End Function
 
     Private Shared Sub SelectRow(ed As EditEvent, index As Integer)
         Dim flow = Ctl(Of EventListUIVer2)(ed, "EventFlow")

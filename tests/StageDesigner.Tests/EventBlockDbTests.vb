@@ -42,52 +42,9 @@ Public Class EventBlockDbTests
         Return c
     End Function
 
-    Private Shared Function Ctl(Of T)(c As Object, name As String) As T
-        Return CType(c.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(c), T)
-    End Function
-
-    Private Shared Sub Click(c As Object, name As String)
-        Dim b = Ctl(Of Object)(c, name)
-        If TypeOf b Is ToolStripItem Then CType(b, ToolStripItem).PerformClick() Else CType(b, Button).PerformClick()
-    End Sub
-
-    Private Shared Sub DoubleClick(c As Control)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function Rows(lst As ListView) As String()
         Return lst.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
     End Function
-
-    ''' <summary>次に開くフォーム T（typeName があればその型名のもの）に act をさせます（モーダルの間にタイマーで動く）。</summary>
-    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T), Optional typeName As String = Nothing)
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible AndAlso (typeName Is Nothing OrElse f.GetType.Name = typeName) Then
-                                         tmr.Stop()
-                                         act(CType(f, T))
-                                         Exit For
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-    End Sub
-
-    Private Shared Sub AnswerName(name As String)
-        WhenShown(Of frmInputDiag)(Sub(f)
-                                       f.Controls.Find("txtInput", True)(0).Text = name
-                                       CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
-                                   End Sub)
-    End Sub
-
-    ''' <summary>次のメッセージボックス（Mono の MessageBoxForm）に result で答え、その文を text に残します。</summary>
-    Private Shared Sub AnswerMessage(result As DialogResult, Optional text As List(Of String) = Nothing)
-        WhenShown(Of Form)(Sub(f)
-                               text?.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-                               f.DialogResult = result
-                           End Sub, "MessageBoxForm")
-    End Sub
 
     ''' <summary>次のデータアイテム選択（frmSelectDataItem）で item を選んで OK を押します。</summary>
     Private Shared Sub PickDataItem(item As StageDatabaseItem)
@@ -132,15 +89,6 @@ Public Class EventBlockDbTests
         tree.SelectedNode = FindNode(tree.Nodes, type)
         DoubleClick(tree)
     End Sub
-
-    Private Shared Function FindNode(nodes As TreeNodeCollection, type As Type) As TreeNode
-        For Each n As TreeNode In nodes
-            If TypeOf n.Tag Is EventDBItem AndAlso CType(n.Tag, EventDBItem).RunEventObject.GetType Is type Then Return n
-            Dim found = FindNode(n.Nodes, type)
-            If found IsNot Nothing Then Return found
-        Next
-        Return Nothing
-    End Function
 
     ''' <summary>パラメータ一覧の row を選び、その設定ボタン button を押します。</summary>
     Private Shared Sub EditParam(ed As EditEvent, row As Integer, button As String)

@@ -11,14 +11,12 @@ Public Class ObjectJobsTests
 
     Private ReadOnly lDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
     Private ReadOnly lForms As New List(Of Form)
-    Private Shared ReadOnly lTimers As New List(Of Timer)
     ''' <summary>通行マーカーの絵（ID 30）。MapEditTools がプロセスで一度だけ足すので、テストの後に戻します。</summary>
     Private Shared lMarker As PictureResource
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In lForms : f.Dispose() : Next
-        For Each t In lTimers : t.Dispose() : Next   ' 開かなかったダイアログを待つタイマーを残さない
-        lTimers.Clear()
+        StopWaiting()
         If lMarker IsNot Nothing AndAlso PictureResourceList.ResourceItems(30) Is Nothing Then PictureResourceList.ResourceItems.Add(lMarker)
         Try
             IO.Directory.Delete(lDir, True)
@@ -59,31 +57,6 @@ Public Class ObjectJobsTests
         Return c
     End Function
 
-    Private Shared Function Ctl(Of T)(c As Object, name As String) As T
-        Return CType(c.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(c), T)
-    End Function
-
-    Private Shared Sub Click(c As Object, name As String)
-        Dim b = Ctl(Of Object)(c, name)
-        If TypeOf b Is ToolStripItem Then CType(b, ToolStripItem).PerformClick() Else CType(b, Button).PerformClick()
-    End Sub
-
-    ''' <summary>次に開くフォーム T（pick があればそれに合うもの）に act をさせるよう予約します（モーダルの間にタイマーで動く）。</summary>
-    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T), Optional pick As Func(Of Form, Boolean) = Nothing)
-        Dim tmr As New Timer With {.Interval = 50}
-        lTimers.Add(tmr)
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible AndAlso (pick Is Nothing OrElse pick(f)) Then
-                                         tmr.Stop()
-                                         act(CType(f, T))
-                                         Exit For
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-    End Sub
-
     ''' <summary>Mono のファイル・フォルダ選択ダイアログのフォームから、その CommonDialog を返します。</summary>
     Private Shared Function DialogOf(f As Form) As Object
         Dim fld = f.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -104,19 +77,6 @@ Public Class ObjectJobsTests
                                End If
                                CType(fd.GetField(ok, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
                            End Sub, Function(f) TypeOf DialogOf(f) Is CommonDialog)
-    End Sub
-
-    ''' <summary>次に開くメッセージボックスを answer で閉じます。</summary>
-    Private Shared Sub AnswerMessage(Optional answer As DialogResult = DialogResult.OK)
-        WhenShown(Of Form)(Sub(f) f.DialogResult = answer, Function(f) f.GetType.Name = "MessageBoxForm")
-    End Sub
-
-    ''' <summary>次の名称入力ダイアログに name を入れて OK を押します。</summary>
-    Private Shared Sub AnswerName(name As String)
-        WhenShown(Of frmInputDiag)(Sub(f)
-                                       f.Controls.Find("txtInput", True)(0).Text = name
-                                       CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
-                                   End Sub)
     End Sub
 
     Private Shared Sub MouseUp(c As Control, x As Integer, y As Integer)
