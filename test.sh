@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 # One X display for the whole run.
 if [ -z "$TEST_SH_DISPLAY" ]; then
-  TEST_SH_DISPLAY=1 exec xvfb-run -a -n $((100 + RANDOM % 800)) -s "-screen 0 1280x1024x24" "$0" "$@"
+  TEST_SH_DISPLAY=1 exec xvfb-run -a -n $((100 + RANDOM % 800)) -s "-screen 0 1280x1024x24 -noreset" "$0" "$@"
 fi
 if ! dotnet build GameMaker.slnx -c Debug -nologo -v q; then
   echo "0 passed, 1 failed"; exit 1
