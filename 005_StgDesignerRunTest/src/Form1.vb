@@ -33,9 +33,15 @@ Public Class Form1
         CheckerProc.StartInfo.WorkingDirectory = DIR_PROC
         ' The executable is named by its full path: Mono looks a bare name up in the current
         ' directory, not in WorkingDirectory, and takes a "\" in it for part of the file name.
-        CheckerProc.Start()
-        ' Blocks the UI thread; the form is unresponsive until the test program exits.
-        CheckerProc.WaitForExit()
+        Try
+            CheckerProc.Start()
+            ' Blocks the UI thread; the form is unresponsive until the test program exits.
+            CheckerProc.WaitForExit()
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Could not start; the missing result file below reports it.
+        Finally
+            CheckerProc.Dispose()
+        End Try
 
         If System.IO.File.Exists(checkerOutFile) Then
             'プロセスがきちんと終了していればファイルが生成されているはず
@@ -81,8 +87,14 @@ Public Class Form1
         '作業ディレクトリを変更する
         CheckerProc.StartInfo.WorkingDirectory = DIR_PROC
         ' Same rules as the graphic check.
-        CheckerProc.Start()
-        CheckerProc.WaitForExit()
+        Try
+            CheckerProc.Start()
+            CheckerProc.WaitForExit()
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Could not start; the missing result file below reports it.
+        Finally
+            CheckerProc.Dispose()
+        End Try
 
         If System.IO.File.Exists(checkerOutFile) Then
             'プロセスがきちんと終了していればファイルが生成されているはず

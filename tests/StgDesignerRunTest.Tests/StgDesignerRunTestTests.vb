@@ -37,4 +37,22 @@ Public Class StgDesignerRunTestTests
     Public Sub SoundPanelFollowsTheResultLine()
         PanelFollowsTheResultLine("DxAudioTest.exe", "ResultAudioTest.chk", "btnTestSound", "pnlCheckSound", "lblCheckSound", "オーディオデバイスが使用できていない")
     End Sub
+
+    ''' <summary>
+    ''' With no test program in testprograms, each button shows the red 'could not run' result
+    ''' instead of throwing.
+    ''' </summary>
+    <Fact>
+    Public Sub MissingProgramShowsRedPanel()
+        NewDir("StgDesignerRunTestMissing")
+        Dim frm As New StgDesignerRunTest.Form1
+        frm.Show()
+        For Each c In {({"btnTestGraphic", "pnlCheckGraphic", "lblChkGraphic", "DirectX9が正常にインストール"}),
+                       ({"btnTestSound", "pnlCheckSound", "lblCheckSound", "オーディオデバイスが使用できていない"})}
+            CType(frm.Controls(c(0)), Button).PerformClick()
+            Assert.Equal(Color.Red, frm.Controls(c(1)).BackColor)
+            Assert.StartsWith(c(3), frm.Controls(c(1)).Controls(c(2)).Text)
+        Next
+        frm.Close()
+    End Sub
 End Class
