@@ -267,7 +267,7 @@ Partial Public Class RectPicture
             ' Handles are drawn at their stored canvas positions, with no offset added.
             For i = 0 To 2
                 For j = 0 To 2
-                    grp.FillRectangle(System.Drawing.Brushes.Beige, lSizeChangePoint(i, j))
+                    grp.FillRectangle(sb_sel1, lSizeChangePoint(i, j))
                     grp.DrawRectangle(p, lSizeChangePoint(i, j))
                 Next j
             Next i
@@ -292,12 +292,13 @@ Partial Public Class RectPicture
     ' ---------------------------------------------------------------- 
     Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
         MyBase.OnSizeChanged(e)
+        MakeBuffer()
         DrawBuffer()
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         DrawBuffer()
-        Draw()
+        MyBase.OnPaint(e)
     End Sub
 
     '   スクロールバーを除いた描画領域の幅
@@ -654,6 +655,8 @@ Partial Public Class RectPicture
             If SelectedRectangle.SizeChangeEnable Then
                 Dim sizeX As Integer = SelectedRectangle.Width
                 Dim sizeY As Integer = SelectedRectangle.Height
+                Dim orgX As Integer = SelectedRectangle.X
+                Dim orgY As Integer = SelectedRectangle.Y
                 Select Case flgSizeChangeNumber
                     ' The dragged edge follows the cursor and the opposite edge stays fixed. For
                     ' example, with X 10, width 50 and the cursor at item X 4, X becomes 4 and
@@ -688,9 +691,13 @@ Partial Public Class RectPicture
                 ' A new width or height of 2 or less is not applied.
                 If sizeX > 2 Then
                     SelectedRectangle.Width = sizeX
+                Else
+                    SelectedRectangle.X = orgX
                 End If
                 If sizeY > 2 Then
                     SelectedRectangle.Height = sizeY
+                Else
+                    SelectedRectangle.Y = orgY
                 End If
                 CreateSizeChangePoint()
                 DrawBuffer()

@@ -59,6 +59,18 @@ Public Class RectPictureTests
     End Sub
 
     <Fact>
+    Public Sub HandleDraggedPastOppositeEdgeKeepsRect()
+        ' Left handle past the right edge, then top handle past the bottom edge.
+        For Each d In {({59, 69, 95, 69}), ({74, 59, 74, 90})}
+            Dim p = Make(1)
+            p.Down(70, 65)
+            p.Down(d(0), d(1))
+            p.DragTo(d(2), d(3))
+            Assert.Equal(New Rectangle(10, 10, 30, 20), p.Items(1).lRect)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub EmptyClickClearsOnlyWhenSelectNothingEnabled()
         Dim p = Make(1)
         p.Down(70, 65)
