@@ -20,7 +20,7 @@ Imports System.Runtime.InteropServices
         lRect.Width = Width
         lRect.Height = Height
 
-        lPen = New Pen(setColor)
+        lPen.Color = setColor
     End Sub
 
     Public Sub New()
