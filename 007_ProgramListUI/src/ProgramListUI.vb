@@ -155,6 +155,7 @@ Public Class ProgramListUI
             ' Assigning a WithEvents field moves the AddItem and RemoveItem handlers onto the new
             ' list.
             lItem = value
+            BeforeSelIndex = -1
             CheckScrollBar()
         End Set
     End Property
@@ -173,6 +174,10 @@ Public Class ProgramListUI
             lFont = value
             If Not value Is Nothing Then
                 lItemFontSize = value.Size : setItemHeight()
+                If lImageBuffer IsNot Nothing Then lImageBuffer.Dispose()
+                lImageBuffer = Nothing
+                BGAllowItemCount = Math.Floor(Me.Height / lItemHeight)
+                CheckScrollBar()
             End If
             DrawBuffer()
         End Set
@@ -244,6 +249,9 @@ Public Class ProgramListUI
 
     Public Sub setKeyDown(e As KeyEventArgs)
         Dim selectedHeadIndex As Integer = -1
+        For i As Integer = 0 To lItem.Count - 1
+            lItem.Item(i).lIndex = i
+        Next
 
         Try
             If SelectedItems.Count > 0 Then selectedHeadIndex = SelectedItems(0).Index
@@ -333,6 +341,7 @@ Public Class ProgramListUI
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         Render()
+        MyBase.OnPaint(e)
     End Sub
 
     Public Sub Render(Optional DrawBufferEn As Boolean = False)
@@ -341,13 +350,14 @@ Public Class ProgramListUI
             Dim grp As Graphics
             Dim dst As New Rectangle(0, 0, Me.Width - scrY.Width, Me.Height)
             Dim src As Rectangle
-            If scrY.Value + Me.Height < lImageBuffer.Height Then
+            If scrY.Value * lItemHeight + Me.Height <= lImageBuffer.Height Then
                 ' The source starts at the top row's pixel offset, e.g. Value 3 with 16-pixel rows
                 ' reads from y 48.
                 src = New Rectangle(0, scrY.Value * lItemHeight, Me.Width - scrY.Width, Me.Height)
 
             Else
-                src = New Rectangle(0, scrY.Value * lItemHeight, Me.Width - scrY.Width, lImageBuffer.Height)
+                src = New Rectangle(0, scrY.Value * lItemHeight, Me.Width - scrY.Width, lImageBuffer.Height - scrY.Value * lItemHeight)
+                dst.Height = src.Height
             End If
             ' Draws straight onto the window handle so Render works outside a paint event as well.
             grp = Graphics.FromHwnd(Me.Handle)
@@ -387,6 +397,7 @@ Public Class ProgramListUI
     End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
         'Selected Index Changed flg (for raise event)
         Dim SelectedIndexChangedFlg As Boolean = False
 
@@ -538,6 +549,7 @@ Public Class ProgramListUI
         If lImageBuffer Is Nothing Or BGAllowItemCount < lItem.Count Then
             If lImageBuffer IsNot Nothing Then lImageBuffer.Dispose()
             BGAllowItemCount = BGAllowItemCount + BGScreenAddCount
+            If BGAllowItemCount < lItem.Count Then BGAllowItemCount = lItem.Count + BGScreenAddCount
             lImageBuffer = New Bitmap(Me.Width, Me.Height + (BGAllowItemCount * lItemHeight))
         End If
 
@@ -563,8 +575,8 @@ Public Class ProgramListUI
             Dim endVal As Integer = lItem.Count - 1
             For i As Integer = startVal To endVal
                 Dim tmp As ProgramListItem = lItem.Item(i)
-                ' Index is assigned only here, so the Index values read by the mouse and key
-                ' handlers match list positions only after DrawBuffer has run since the list last
+                ' Index is assigned here and in setKeyDown, so the Index values read by the mouse
+                ' handler match list positions only after DrawBuffer has run since the list last
                 ' changed.
                 tmp.lIndex = i
 

@@ -47,4 +47,33 @@ Public Class ProgramListUITests
             Assert.Equal(1, lst.Item(0).CheckFlag)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ShiftClickAfterShorterListSelectsRowsAbove()
+        Using frm As New Form
+            Dim lst = MakeList(frm)
+            For k As Integer = 3 To 9
+                lst.Item.Add(New ProgramListItem With {.Text = "row" & k})
+            Next
+            lst.DrawBuffer()
+            ' Row height as the control hit-tests it: the first y past it selects row 1.
+            Dim h As Integer = 0
+            Do
+                h += 1
+                lst.ClickAt(150, h)
+            Loop Until lst.Item(1).Selected
+            h -= 1
+            lst.ClickAt(150, h * 8 + h \ 2)
+            Assert.Equal("row8", lst.SelectedItems.Single().Text)
+            Dim shorter As New ProgList
+            For Each t In {"a", "b", "c"}
+                shorter.Add(New ProgramListItem With {.Text = t})
+            Next
+            lst.Item = shorter
+            lst.DrawBuffer()
+            lst.setKeyDown(New KeyEventArgs(Keys.ShiftKey))
+            lst.ClickAt(150, h * 2 + h \ 2)
+            Assert.Equal({"a", "b", "c"}, lst.SelectedItems.Select(Function(i) i.Text).ToArray())
+        End Using
+    End Sub
 End Class
