@@ -94,9 +94,11 @@ Partial Public Class BezierRouteGuider
     End Property
 
     Public Overrides Function DeepClone() As RouteStack
-        ' MemberwiseClone is shallow. Only these three vectors get their own copies, while
-        ' lCtrlVector, lEndPositionVector and Lines stay shared with the original.
+        ' MemberwiseClone is shallow. Only these five vectors get their own copies, while
+        ' Lines stays shared with the original.
         Dim CopyObj As BezierRouteGuider = Me.MemberwiseClone
+        CopyObj.lCtrlVector = Me.lCtrlVector.DeepClone
+        CopyObj.lEndPositionVector = Me.lEndPositionVector.DeepClone
         CopyObj.NormalizeVector = Me.NormalizeVector.DeepClone
         CopyObj.AccelelationVector = Me.AccelelationVector.DeepClone
         CopyObj.DirectionVector = Me.DirectionVector.DeepClone

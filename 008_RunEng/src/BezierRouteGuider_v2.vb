@@ -68,9 +68,13 @@ Public Class BezierRouteGuider_v2
     End Property
 
     Public Overrides Function DeepClone() As RouteStack
-        ' MemberwiseClone copies references, so lCtrlVector, lPartInfo and Lines are shared with
-        ' the original. Only the three vectors below are copied.
+        ' MemberwiseClone copies references, so Lines is shared with the original. The vectors
+        ' (end point included) and the part list below are copied.
         Dim sb = DirectCast(MyBase.MemberwiseClone(), BezierRouteGuider_v2)
+
+        sb.lCtrlVector = lCtrlVector.DeepClone()
+        sb.lEndPositionVector = lEndPositionVector.DeepClone()
+        sb.lPartInfo = New List(Of BezierRoutePartInfo)(lPartInfo)
 
         sb.NormalizeVector = NormalizeVector.DeepClone()
         sb.AccelelationVector = AccelelationVector.DeepClone()
@@ -116,7 +120,8 @@ Public Class BezierRouteGuider_v2
 
         ' Index tt*100 runs 0..100, which fits the 101 chips. Nothing is drawn at tt=0 because no
         ' previous point exists yet.
-        For tt As Double = 0 To 1 Step 0.01
+        For ti As Integer = 0 To 100
+            Dim tt As Double = ti / 100.0R
 
             lTemp = getBezierVector(tt, vStartVec)
 
@@ -130,7 +135,7 @@ Public Class BezierRouteGuider_v2
             End If
             lBufTemp = lTemp
 
-        Next tt
+        Next ti
 
         Dim x1 As Integer
         Dim y1 As Integer
@@ -221,6 +226,7 @@ Public Class BezierRouteGuider_v2
         ' With lPartCount 0 the loop does not run and lPartInfo stays empty.
         Dim partStepLen As Double = 1 / Me.lPartCount
 
+        Dim oldPartInfo As New List(Of BezierRoutePartInfo)(Me.lPartInfo)
         Me.lPartInfo.Clear()
 
         For i As Integer = 0 To Me.lPartCount - 1
@@ -231,9 +237,9 @@ Public Class BezierRouteGuider_v2
             Dim tt_end As Double = partStepLen * (i + 1)
             Dim ggx As Double = lTargetVelocity
 
-            If i < Me.lPartInfo.Count Then
+            If i < oldPartInfo.Count Then
 
-                ggx = Me.lPartInfo(i).TargetVelocity
+                ggx = oldPartInfo(i).TargetVelocity
 
             End If
 
@@ -302,6 +308,7 @@ Public Class BezierRouteGuider_v2
             Me.lPartCount = CInt(sR.ReadLine)
 
             Dim piStr As String = sR.ReadLine()
+            Dim partLoaded As Boolean = (piStr = PARTINFO_START)
 
             ' Part lines are read only when this marker line equals PARTINFO_START.
             If piStr = PARTINFO_START Then
@@ -331,6 +338,10 @@ Public Class BezierRouteGuider_v2
             ' keeps its current value.
             If piStr <> "" Then
                 Me.ReverseRoute = CBool(piStr)
+            End If
+
+            If Not partLoaded Then
+                Me.CreateParam()
             End If
 
 
@@ -408,6 +419,7 @@ Public Class BezierRouteGuider_v2
             Select Case Index
                 Case 0
                     Me.lTargetVelocity = CDbl(lEditListItem(Index).setValue)
+                    Me.lPartInfo.Clear()
                     CreateParam()
                 Case 1
                     Me.lPartCount = CInt(Me.lEditListItem(Index).setValue)
@@ -514,16 +526,16 @@ Public Class BezierRouteGuider_v2
 
         lBufTemp = getBezierVector(t_start)
 
-        ' Because t is accumulated in floating point, the last sample can land just short of
-        ' t_end.
-        For tt As Double = t_start + tt_d To t_end Step tt_d
+        ' t is computed from the chord index so that all t_cycle chords are sampled.
+        For k As Integer = 1 To t_cycle
+            Dim tt As Double = t_start + tt_d * k
 
             lTemp = getBezierVector(tt)
             resLen += VectorManage.VectorLength(VectorManage.VectorSubtraction(lTemp, lBufTemp))
 
             lBufTemp.X1 = lTemp.X1
             lBufTemp.Y1 = lTemp.Y1
-        Next tt
+        Next k
 
         Return resLen
 
@@ -647,7 +659,7 @@ Public Class BezierRouteGuider_v2
 
         Dim isTemp = New BezierRouteGuider_v2(1.0, 0, 0, Nothing, PositionUnitMode.Absolute)
 
-        EditMode = setEditMode
+        isTemp.EditMode = setEditMode
 
         Return isTemp
     End Function

@@ -500,9 +500,11 @@ Partial Public Class SinWaveRouteGuider_v2
         Return ret
     End Function
     Public Overrides Function DeepClone() As RouteStack
-        ' MemberwiseClone is shallow, so the clone shares the handle vectors and lists with this
-        ' instance.
+        ' MemberwiseClone is shallow: the end and wave height vectors get their own copies, and the
+        ' lists stay shared with this instance.
         Dim ret As SinWaveRouteGuider_v2 = MyBase.MemberwiseClone
+        ret.lEndPositionVector = lEndPositionVector.DeepClone
+        ret.vecWaveHeight = vecWaveHeight.DeepClone
         Return ret
     End Function
     Public Overrides Function MakeReverseRoute() As RouteStack
