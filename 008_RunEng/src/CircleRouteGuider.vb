@@ -28,6 +28,17 @@ Public Class CircleRouteGuider : Inherits RouteStack : Implements IRouteStackInv
 
     Public Overrides Function DeepClone() As RouteStack
         Dim ret As CircleRouteGuider = Me.MemberwiseClone
+        Dim fresh As New CircleRouteGuider(Me.XCoefficientVec.X1, Me.YCoefficientVec.Y1, lInitialAngle, lMoveItem, Me.PositionUnit)
+        ret.XCoefficientVec = fresh.XCoefficientVec
+        ret.XCoefficientVec.X1 = Me.XCoefficientVec.X1
+        ret.YCoefficientVec = fresh.YCoefficientVec
+        ret.YCoefficientVec.Y1 = Me.YCoefficientVec.Y1
+        ret.chpRouteLine = fresh.chpRouteLine
+        ret.flgInitializeRender = True
+        ret.lEditListItem = fresh.lEditListItem
+        For i As Integer = 0 To Math.Min(Me.lEditListItem.Count, ret.lEditListItem.Count) - 1
+            ret.lEditListItem(i).setValue = Me.lEditListItem(i).setValue
+        Next
         Return ret
     End Function
 
@@ -314,7 +325,7 @@ Public Class CircleRouteGuider : Inherits RouteStack : Implements IRouteStackInv
 
     Public Overrides Function CreateMe(setEditMode As Boolean) As RouteStack
         Dim ret As New CircleRouteGuider(100, 100, 0.0F, Nothing, RouteStack.PositionUnitMode.Relativity)
-        EditMode = setEditMode
+        ret.EditMode = setEditMode
         Return ret
     End Function
 End Class
