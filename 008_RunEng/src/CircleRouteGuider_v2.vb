@@ -28,6 +28,11 @@ Public Class CircleRouteGuider_v2 : Inherits RouteStack : Implements IRouteStack
 
     Public Overrides Function DeepClone() As RouteStack
         Dim ret As CircleRouteGuider_v2 = Me.MemberwiseClone
+        ret.XCoefficientVec = New Vector(Me.XCoefficientVec.X1, Me.XCoefficientVec.Y1)
+        ret.YCoefficientVec = New Vector(Me.YCoefficientVec.X1, Me.YCoefficientVec.Y1)
+        If Me.lEndPositionVector IsNot Nothing Then
+            ret.lEndPositionVector = New Vector(Me.lEndPositionVector.X1, Me.lEndPositionVector.Y1)
+        End If
         Return ret
     End Function
 
@@ -55,8 +60,8 @@ Public Class CircleRouteGuider_v2 : Inherits RouteStack : Implements IRouteStack
             ' Count >= chpRouteLine.Length stops the loop at 101 vertices before it indexes past
             ' the array. At 5 degree steps that is about 505 degrees, so a longer arc is drawn
             ' only in part.
-            Do Until (lTargetAngle >= 0.0F) And (DrawAngle > (lTargetAngle + 180.0F * Math.PI / 180.0F)) _
-           Or (lTargetAngle < 0.0F) And (DrawAngle < (lTargetAngle + 180.0F * Math.PI / 180.0F)) Or Count >= chpRouteLine.Length
+            Do Until (lInitialVelocity >= 0.0F) And (DrawAngle > (lTargetAngle + 180.0F * Math.PI / 180.0F)) _
+           Or (lInitialVelocity < 0.0F) And (DrawAngle < (lTargetAngle + 180.0F * Math.PI / 180.0F)) Or Count >= chpRouteLine.Length
                 DrawNextx = startX - Me.XCoefficientVec.X1 * Math.Cos(DrawAngle) - InitPosX
                 DrawNexty = startY - Me.YCoefficientVec.Y1 * Math.Sin(DrawAngle) - InitPosY
 
@@ -297,7 +302,7 @@ Public Class CircleRouteGuider_v2 : Inherits RouteStack : Implements IRouteStack
     End Function
 
     Public Overrides Function MakeReverseRoute(StartX As Integer, StartY As Integer) As RouteStack
-        Dim ret As New CircleRouteGuider_v2(Me.XCoefficientVec.X1, Me.YCoefficientVec.Y1, lInitialAngle, -Me.lInitialVelocity, -lTargetAngle, lMoveItem, Me.PositionUnit)
+        Dim ret As New CircleRouteGuider_v2(Me.XCoefficientVec.X1, Me.YCoefficientVec.Y1, 180.0F / Math.PI * lInitialAngle, -180.0F / Math.PI * Me.lInitialVelocity, -180.0F / Math.PI * lTargetAngle, lMoveItem, Me.PositionUnit)
         ret.EditMode = Me.EditMode
         ret.ReverseRoute = True
         Return ret
@@ -418,7 +423,7 @@ Public Class CircleRouteGuider_v2 : Inherits RouteStack : Implements IRouteStack
     Public Overrides Function CreateMe(setEditMode As Boolean) As RouteStack
         ' Default: a circle of radius 100 from 0 to 360 degrees, starting at 1 degree per frame.
         Dim ret As New CircleRouteGuider_v2(100, 100, 0.0F, 1.0F, 360.0F, Nothing, RouteStack.PositionUnitMode.Relativity)
-        EditMode = setEditMode
+        ret.EditMode = setEditMode
         Return ret
     End Function
 End Class
