@@ -66,11 +66,12 @@ Public Class ConnectPointList
         Dim Buffer As String = ""
         While True
             Buffer = sr.ReadLine
-            If Buffer = CMD_STOP Then Exit While
+            If Buffer Is Nothing OrElse Buffer = CMD_STOP Then Exit While
 
             Dim vLoad As String = ""
             While True
                 Buffer = sr.ReadLine
+                If Buffer Is Nothing Then Exit Sub
                 If Buffer = CMD_END Then Exit While
                 vLoad &= Buffer & vbCrLf
             End While
