@@ -357,7 +357,7 @@ Public Class EventList
                     CallCounter -= 1
                     If TrueResultBuffer(CallCounter).TrueResultBuffer = TrueResults.TrueResult Then
                         IfElseRunCount(leventdb, True)
-                        EndIfEvent()                    '上の関数では余計にカウントアップされてしまう
+                        TrueResultBuffer(CallCounter).TrueResultBuffer = TrueResults.NullResult    'このブロックのスロットを空に戻す
                         rt = IStageEvent.RunInfo.Done
                     End If
                 End If

@@ -304,4 +304,51 @@ Public Class ProjectJobsTests
         Assert.InRange(xs.Last, 96 + 64 - 2, 96 + 64)
         Assert.True(xs.Distinct.Count > 20)
     End Sub
+
+    <Fact>
+    Public Sub ElseOfTakenInnerIfLeavesTheOuterIfOpen()
+        MakeProject(Sub(ev, ob)
+                        AddEvent(ev, 1, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
+                        AddEvent(ev, 1, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
+                        AddCalc(ev, lTrace, 10, 1)
+                        AddEvent(ev, 3)
+                        AddCalc(ev, lTrace, 10, 9)
+                        AddEvent(ev, 2)
+                        AddCalc(ev, lTrace, 10, 2)
+                        AddEvent(ev, 3)
+                        AddCalc(ev, lTrace, 10, 3)
+                        AddEvent(ev, 2)
+                        AddCalc(ev, lTrace, 10, 4)
+                    End Sub)
+        Play(Function(g) DataValue(g, "Trace") >= 124)
+        Assert.Equal(124, DataValue(lGame, "Trace"))   ' both If branches, never the outer Else
+    End Sub
+
+    <Fact>
+    Public Sub HitLineMissesRectsOffTheSegmentAndHitsOnesOverItsEnd()
+        Dim rising As New HitLine, floor As New HitLine
+        rising.SetPointPosition(100, 150, 200, 250)         ' parallel to one diagonal of the rect
+        floor.SetPointPosition(100, 0, 200, 0)
+        Assert.Equal(HitLine.HitCheckResult.Null, rising.HitCheck(New Rectangle(-10, -10, 20, 20), 0))
+        Assert.Equal(HitLine.HitCheckResult.Null, floor.HitCheck(New Rectangle(-10, -10, 20, 20), 0))      ' on its extension only
+        Assert.NotEqual(HitLine.HitCheckResult.Null, floor.HitCheck(New Rectangle(195, -10, 20, 20), 0))   ' over its end point
+    End Sub
+
+    <Fact>
+    Public Sub EditingAClonedRouteLeavesTheOriginalAlone()
+        Dim routes As RouteStack() = {New LineRouteGuider(2D, 1D, 64, 0, Nothing, RouteStack.PositionUnitMode.Relativity),
+                                      New BezierRouteGuider_v2(2, 64, 0, Nothing, RouteStack.PositionUnitMode.Relativity),
+                                      New CircleRouteGuider(), New CircleRouteGuider_v2()}
+        For Each src In routes
+            Dim before = src.OutputSaveStr()
+            Dim clone = src.DeepClone()
+            If src.EndPositionVecEnable Then clone.EndPositionVec.X1 = 10
+            For Each i In If(TypeOf src Is LineRouteGuider, {}, {0, 2})
+                clone.lEditListItem(i).setValue = 40
+                clone.AcceptEdit(i)
+            Next
+            Assert.NotEqual(before, clone.OutputSaveStr())
+            Assert.Equal(before, src.OutputSaveStr())
+        Next
+    End Sub
 End Class
