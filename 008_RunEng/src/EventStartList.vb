@@ -48,7 +48,7 @@ Public Class EventStartList
 
 
         ''' <summary>
-        ''' lEvents is Nothing until Events is set or InputLoadStr runs, so this property throws on
+        ''' lEvents is Nothing until Events is set or InputLoadStr or OutputSaveStr runs, so this property throws on
         ''' a new item.
         ''' </summary>
         Public Property CameraOutEnable() As Boolean
@@ -120,6 +120,10 @@ Public Class EventStartList
         Public Function OutputSaveStr(Optional ByVal IgnoreId As Boolean = False) As String
 
             Dim wstr As String = ""
+            If lEvents Is Nothing Then
+                lEvents = New EventList
+                lEvents.ListID = lId
+            End If
             If IgnoreId = False Then
                 wstr = wstr & lId & "," & flgIsNotConst & vbCrLf
             End If
@@ -405,8 +409,9 @@ Public Class EventStartList
     Public Sub Save(ByVal FileName As String)
         ' WriteLine adds one line break after EVENTLIST_END. The reader stops at EVENTLIST_END, so
         ' the break is ignored.
+        Dim wText As String = OutputSaveStr()
         Dim mStr As New StreamWriter(FileName)
-        mStr.WriteLine(OutputSaveStr())
+        mStr.WriteLine(wText)
         mStr.Close()
         mStr.Dispose()
     End Sub
