@@ -261,6 +261,11 @@ Partial Public Class HitLine
         Return result
     End Function
 
+    Private Function IsSegmentNearRect(ByVal rect As Rectangle, ByVal rectOffset As Integer) As Boolean
+        Return Math.Max(lStartPosX, lEndPosX) > rect.X - rectOffset AndAlso Math.Min(lStartPosX, lEndPosX) < rect.Right + rectOffset AndAlso _
+            Math.Max(lStartPosY, lEndPosY) > rect.Y - rectOffset AndAlso Math.Min(lStartPosY, lEndPosY) < rect.Bottom + rectOffset
+    End Function
+
 
     ''' <summary>
     ''' 矩形とのあたり判定（返す値は矩形直線において直線の罹り方（上、下））
@@ -291,28 +296,32 @@ Partial Public Class HitLine
             .EndPosY = rect.Bottom
         End With
         Dim CrossPointA As New Vector(0, 0) '交差地点
-        ' The Boolean result is ignored. When the lines are parallel, the crossing stays at (0,0)
-        ' and is tested against the rectangle like any other point.
-        getCrossPoint(LineA, CrossPointA.X1, CrossPointA.Y1)
+        ' When the lines are parallel, the Boolean result is False and the crossing is not tested
+        ' against the rectangle.
+        Dim flgCrossA As Boolean = getCrossPoint(LineA, CrossPointA.X1, CrossPointA.Y1)
         Dim CrossPointB As New Vector(0, 0) '交差地点
-        getCrossPoint(LineB, CrossPointB.X1, CrossPointB.Y1)
+        Dim flgCrossB As Boolean = getCrossPoint(LineB, CrossPointB.X1, CrossPointB.Y1)
         Dim flgHit As Boolean = False
         Dim flgHitU As Boolean = True
         ' The comparisons are strict, so a crossing exactly on the widened border does not count.
         ' rectOffset widens the box on every side, and a negative value shrinks it.
-        If CrossPointA.X1 > rect.X - rectOffset And _
+        If flgCrossA And _
+                CrossPointA.X1 > rect.X - rectOffset And _
                 CrossPointA.X1 < rect.Right + rectOffset And _
                 CrossPointA.Y1 > rect.Y - rectOffset And _
-                CrossPointA.Y1 < rect.Bottom + rectOffset Then '接するならば
+                CrossPointA.Y1 < rect.Bottom + rectOffset And _
+                IsSegmentNearRect(rect, rectOffset) Then '接するならば
             flgHit = True
         End If
         ' The second diagonal is only tried when the first misses, so when both cross, the result
         ' always comes from LineA.
         If Not flgHit Then
-            If CrossPointB.X1 > rect.X - rectOffset And _
+            If flgCrossB And _
+                CrossPointB.X1 > rect.X - rectOffset And _
                 CrossPointB.X1 < rect.Right + rectOffset And _
                 CrossPointB.Y1 > rect.Y - rectOffset And _
-                CrossPointB.Y1 < rect.Bottom + rectOffset Then '接するならば
+                CrossPointB.Y1 < rect.Bottom + rectOffset And _
+                IsSegmentNearRect(rect, rectOffset) Then '接するならば
                 flgHit = True
                 flgHitU = False
             End If
@@ -465,7 +474,7 @@ Partial Public Class HitLine
         Dim NorP1 As Vector = VectorManage.VectorAdd(BoA, LnA)   '１
         ' Each tip is 5 times the normal plus or minus the line direction, drawn from the end of
         ' the normal shaft.
-        Dim NorP2 As Vector = VectorManage.VectorSubtraction(LnA, BoA)   '２
+        Dim NorP2 As Vector = VectorManage.VectorSubtraction(BoA, LnA)   '２
         NorP1 = VectorManage.VectorScaling(NorP1, 5)    '１
         NorP2 = VectorManage.VectorScaling(NorP2, 5)    '２
         ' The tips are reversed for Up while the shaft below is reversed for Dn. Both flips must
@@ -576,6 +585,7 @@ Public Class HitLineList
     ''' </summary>
     Private lLinePosMap As List(Of HitLine)(,) '高速化の為に経由を描きこんだ配列を用意する。
     Private flgMadeLinePosMap As Boolean = False '高速化地図は作ったの？って意味
+    Private flgLineMapChanged As Boolean = False
     Private lCameraInLines As New List(Of HitLine)() 'カメラ範囲内の当たり判定ライン判定（通り抜けたら即座に消える）
 
     Private posMapCellSizeX As Integer
@@ -616,10 +626,11 @@ Public Class HitLineList
         If camPos.X < 0 Or camPos.X > mapXsize Then Return
         If camPos.Y < 0 Or camPos.Y > mapYsize Then Return
         ' Static locals in an instance method are kept per list instance. The set is rebuilt only
-        ' when the camera enters another cell.
+        ' when the camera enters another cell or the grid has been rebuilt.
         Static pastX As Integer = -1, pastY As Integer = -1
-        If camPos.X <> pastX Or camPos.Y <> pastY Then
+        If flgLineMapChanged Or camPos.X <> pastX Or camPos.Y <> pastY Then
             lCameraInLines.Clear()
+            flgLineMapChanged = False
 
             ' Covers cells camPos to camPos + 2 inclusive, each half a camera wide. Camera 640
             ' wide at X = 700: cell size 320, cell 2, so cells 2 to 4 cover X 640 to 1599.
@@ -693,6 +704,7 @@ Public Class HitLineList
             Next
         Next
         flgMadeLinePosMap = True
+        flgLineMapChanged = True
     End Sub
 
     Public Shadows Sub Add(ByVal setLine As HitLine)
