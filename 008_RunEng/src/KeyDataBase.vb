@@ -64,18 +64,18 @@ Public Class KeyDataBase : Inherits ItemManageList(Of KeyDataBaseItem)
         Clear()
         Dim str As String
 
-        Dim streamRead As New StreamReader(FileName)
+        Using streamRead As New StreamReader(FileName)
         streamRead.ReadLine()
 
         WaitInfo.SetWaitMsg("キー情報を読み込んでいます...")
         WaitInfo.SetVal(0)
         Dim i As Integer = 0
-        ' The only exit is the end marker line, so the file must end with it.
+        ' The loop ends at the end marker line or at the end of the file.
         While True
             WaitInfo.SetVal(i)
             Dim ki As New KeyDataBaseItem(0)
             str = streamRead.ReadLine
-            If str = CMD_EOF Then
+            If str Is Nothing OrElse str = CMD_EOF Then
                 Exit While
             Else
                 ki.Name = str
@@ -90,5 +90,6 @@ Public Class KeyDataBase : Inherits ItemManageList(Of KeyDataBaseItem)
         End While
         streamRead.Close()
         streamRead.Dispose()
+        End Using
     End Sub
 End Class
