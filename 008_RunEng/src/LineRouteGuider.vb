@@ -30,7 +30,7 @@
         End Get
     End Property
     ''' <summary>
-    ''' MemberwiseClone copies references. Only these three vectors become separate copies; every
+    ''' MemberwiseClone copies references. Only these four vectors become separate copies; every
     ''' other reference field still points at the original's objects.
     ''' </summary>
     Public Overrides Function DeepClone() As RouteStack
@@ -38,6 +38,7 @@
         ret.NormalizeVector = Me.NormalizeVector.DeepClone
         ret.AccelelationVector = Me.AccelelationVector.DeepClone
         ret.DirectionVector = Me.DirectionVector.DeepClone
+        ret.lEndPositionVector = Me.lEndPositionVector.DeepClone
         Return ret
     End Function
     ''' <summary>
@@ -313,8 +314,9 @@
                 lMaxCount = MaxVelocity / Accelelation
             End If
             ' Sums a + 2a + ... + na, the distance covered while speeding up to the maximum. With
-            ' max 4 and acceleration 1, that is 1+2+3+4 = 10. The result adds onto bufMaxLength,
-            ' which only the finish branch zeroes.
+            ' max 4 and acceleration 1, that is 1+2+3+4 = 10. The result is stored in bufMaxLength,
+            ' which is zeroed first.
+            bufMaxLength = 0
             For lMutVal As Integer = 1 To lMaxCount
                 _bDistance += Accelelation
                 bufMaxLength += _bDistance
@@ -352,7 +354,7 @@
             '移動ベクトルXY座標量が、設定したルートベクトルXYの場合、移動計算を停止する
             '移動量ベクトルを規格化する 正規化。　Ｙ÷Ｘ　　移動量ベクトルを：加速度とした長さであることを確認する。
             '終点に対し、今の位置が自動減速～に入ってるための、チェック
-            Dim _bLength As Double = VectorManage.VectorLength(VectorManage.VectorSubtraction(MoveItem.PositionVector, lEndPositionVector))
+            Dim _bLength As Double = VectorManage.VectorLength(VectorManage.VectorSubtraction(MoveItem.PositionVector, If(Me.PositionUnit = PositionUnitMode.Absolute, lEndPositionVector, New Vector(bufEndPoint.X, bufEndPoint.Y))))
             ' Slowing down happens only when the remaining distance is within the acceleration
             ' distance and past the halfway point. Inside that distance but before halfway, the
             ' speed is left unchanged.
@@ -418,7 +420,7 @@
     Public Overrides Function CreateMe(ByVal setEditMode As Boolean) As RouteStack
         ' Default route: max speed 2, acceleration 1, absolute end point (0,0), no object.
         Dim list As New LineRouteGuider(2D, 1D, 0, 0, Nothing, PositionUnitMode.Absolute)
-        EditMode = setEditMode
+        list.EditMode = setEditMode
         Return list
     End Function
 End Class
