@@ -31,12 +31,13 @@
         End Get
     End Property
     Public Overrides Function DeepClone() As RouteStack
-        ' Only these three vectors get separate copies. Other reference fields are shared with the
+        ' Only these four vectors get separate copies. Other reference fields are shared with the
         ' original.
         Dim ret As LineRouteGuider_v2 = MemberwiseClone()
         ret.NormalizeVector = Me.NormalizeVector.DeepClone
         ret.AccelelationVector = Me.AccelelationVector.DeepClone
         ret.DirectionVector = Me.DirectionVector.DeepClone
+        ret.lEndPositionVector = Me.lEndPositionVector.DeepClone
         Return ret
     End Function
     ''' <summary>
@@ -332,9 +333,9 @@
 
                 Accelelation = ((System.Math.Pow(TargetVelocity, 2)) - System.Math.Pow(InitialVelocity, 2)) / (2 * bufDirectionVectorLength)
             End If
-            ' The nudge is written back to the field. Without auto control, each setup moves a
-            ' negative acceleration another 0.00015 toward zero.
-            If Accelelation < 0 Then
+            ' The nudge is written back to the field. It applies only with auto control on, where
+            ' each setup recomputes the acceleration first.
+            If flgAutoAccelelationCtrl And Accelelation < 0 Then
                 '１フレーム目で０になってしまうケース
                 Accelelation += 0.00015
             End If
@@ -428,7 +429,7 @@
         ' Default route: target 1, acceleration 1, initial speed 1, auto control on, absolute end
         ' point (0,0).
         Dim list As New LineRouteGuider_v2(1, 1, 1, True, 0, 0, Nothing, PositionUnitMode.Absolute)
-        EditMode = setEditMode
+        list.EditMode = setEditMode
         Return list
     End Function
 
