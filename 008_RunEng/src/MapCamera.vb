@@ -703,6 +703,9 @@ Public Class RouteList
                 Dim bufListItemStr = ""
                 Do
                     bufRead = mySR.ReadLine()
+                    If bufRead Is Nothing Then
+                        Exit Sub
+                    End If
                     ' The lines between the markers are handed to CameraRoute as one block.
                     If bufRead = LISTITEM_END Then
                         Exit Do
