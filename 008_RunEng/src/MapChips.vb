@@ -171,7 +171,7 @@ Partial Public Class MapChips
 
                     Do
                         getstr = sr.ReadLine
-                        If getstr = CMD_MOVEVALEND Then Exit Do
+                        If getstr Is Nothing OrElse getstr = CMD_MOVEVALEND Then Exit Do
                         lstr = lstr & getstr & vbNewLine
                     Loop
                     LoadVal(x, y) = New RectMoveCoefficient
@@ -291,7 +291,9 @@ Partial Public Class MapChips
         End If
     End Sub
     Public Sub New(ByVal SetStr As String, ByVal setEditMode As Boolean)
-        Me.InputLoadStr(SetStr, setEditMode)
+        If Not Me.InputLoadStr(SetStr, setEditMode) Then
+            Me.flgErr = True
+        End If
     End Sub
     Public Sub New(ByVal setEditMode As Boolean)
         flgEdit = setEditMode
@@ -367,7 +369,7 @@ Partial Public Class MapChips
             Return Me.lThroughInfo(x, y)
         End Get
         Set(ByVal value As Integer)
-            If x >= 0 And y >= 0 And x < Me.lCampusWidth And y < Me.lCampusHeight Then
+            If x >= 0 And y >= 0 And x <= Me.lEditCampusWidth And y <= Me.lEditCampusHeight Then
                 lThroughInfo(x, y) = value
             End If
         End Set
@@ -375,6 +377,8 @@ Partial Public Class MapChips
 
 
     Public Shared Operator <>(ByVal c1 As MapChips, ByVal c2 As MapChips) As Boolean
+        If c1 Is Nothing Or c2 Is Nothing Then Return True
+
         If c1.FullFileName <> c2.FullFileName Or Not c1.lPictureID = c2.lPictureID Then
             Return True
         Else : Return False
@@ -400,7 +404,7 @@ Partial Public Class MapChips
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
             Me.lMoveValInfo = Nothing
-            Me.lMoveValInfo = Nothing
+            Me.lThroughInfo = Nothing
         End If
         Me.disposedValue = True
     End Sub
