@@ -139,10 +139,10 @@ Public Class MapEditTools
     Public Sub RenderEditInfo()
         '可視範囲を計算
         '左上座標
-        Dim MinEditCampusX As Integer = CInt(sourceMap.Camera.X / sourceMap.EditWidth)
-        ' CInt rounds to the nearest value instead of truncating. For example, Camera.X 40 with
-        ' EditWidth 32 gives 1.25, which becomes 1.
-        Dim MinEditCampusY As Integer = CInt(sourceMap.Camera.Y / sourceMap.EditHeight)
+        Dim MinEditCampusX As Integer = CInt(Math.Floor(sourceMap.Camera.X / sourceMap.EditWidth))
+        ' Math.Floor rounds down, so a partly visible first cell is drawn. For example, Camera.X
+        ' 48 with EditWidth 32 gives 1.5, which becomes 1.
+        Dim MinEditCampusY As Integer = CInt(Math.Floor(sourceMap.Camera.Y / sourceMap.EditHeight))
         '右下座標
         Dim MaxEditCampusX As Integer = CInt((sourceMap.Camera.X + sourceMap.Camera.RenderWidth) / sourceMap.EditWidth)
         Dim MaxEditCampusY As Integer = CInt((sourceMap.Camera.Y + sourceMap.Camera.RenderHeight) / sourceMap.EditHeight)
