@@ -137,7 +137,7 @@ Public Class MapObjects
             For mci As Integer = 0 To setMyBase.ChildItem.Count - 1
                 If setBase.ChildItem(ci).ID = setMyBase.ChildItem(mci).ID Then
                     Dim mychild As StageDatabase = setMyBase.ChildItem(mci)
-                    If mychild.Name = mychild.Name Then
+                    If child.Name = mychild.Name Then
                         lSetDataBaseDiff(child, mychild)
                         found = True
                     End If
@@ -165,9 +165,12 @@ Public Class MapObjects
     ''' </summary>
     Public Sub Load()
         Dim getFile As New StreamReader(FullFileName)
-        InputLoadStr(getFile.ReadToEnd)
-        getFile.Close()
-        getFile.Dispose()
+        Try
+            InputLoadStr(getFile.ReadToEnd)
+        Finally
+            getFile.Close()
+            getFile.Dispose()
+        End Try
         If lObjectDatabaseEnable Then
             lObjectDatabase = New StageDatabase
             lObjectDatabase.Load(lObjectDataBaseFileName)
@@ -265,6 +268,7 @@ Public Class MapObjects
         ' are dropped.
         While True     '文字列まで
             getStr = setFile.ReadLine()
+            If getStr Is Nothing Then Throw New InvalidDataException()
             If getStr = CMD_ENDSTR Then Exit While
             If wStr <> "" Then
                 wStr &= vbNewLine
