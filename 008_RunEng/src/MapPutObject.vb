@@ -3459,7 +3459,7 @@ Partial Public Class MapPutObject
                             Dim hf As HitEventArgs.Hits = HitCheck(myObj, exObj, mpo, objChk, resultTrafficHit)
                             resultObjHit = resultObjHit Or objChk
 
-                            If objChk Or resultTrafficHit Then
+                            If objChk Then
 
                                 If MPutO Is Nothing Then MPutO = New CounterList(Of MapPutObject)
                                 ' In edit mode every overlap raises Hit. In play mode Hit is
@@ -3496,6 +3496,7 @@ Partial Public Class MapPutObject
                     If MPutO IsNot Nothing Then
                         getEvent_Hit(MPutO)
                         lHitPutObject.AddRange(MPutO)
+                        MPutO = Nothing
                     End If
 
                 Else
@@ -3978,7 +3979,7 @@ Partial Public Class MapPutObject
                                 Dim iiix As Integer = px - lxx * lMap.EditWidth
                                 Dim iiiy As Integer = py - lyy * lMap.EditHeight
 
-                                If Math.Abs(iiix * lMap.EditWidth) > Math.Abs(iiiy) Then
+                                If Math.Abs(iiix) > Math.Abs(iiiy) Then
                                     frictionAngle = Math.PI
                                     lImplementHit = HitEventArgs.Hits.Top
                                     getEvent_TrafficTop()
