@@ -239,9 +239,11 @@ Public Class StageEvent_ObjectInheritsVer2_1
                             Me(7).RefMapId = lMapInfo.MapID
                         Case 1
                             lRefDataBaseMap = CType(Me(Index).setValue, StageEventParam_DataBase)
-                            Dim mapInfoForRefConnectPoint As StageData_MapID = lRefDataBaseMap.ReferenceDataItem.Value
-                            Me(4).RefMapId = mapInfoForRefConnectPoint.MapInfo.MapID
-                            Me(7).RefMapId = mapInfoForRefConnectPoint.MapInfo.MapID
+                            If lRefDataBaseMap.UseDataBase <> EventParameter.EditEventItem.ParamDataBaseSelect.None Then
+                                Dim mapInfoForRefConnectPoint As StageData_MapID = lRefDataBaseMap.ReferenceDataItem.Value
+                                Me(4).RefMapId = mapInfoForRefConnectPoint.MapInfo.MapID
+                                Me(7).RefMapId = mapInfoForRefConnectPoint.MapInfo.MapID
+                            End If
                         Case 2
                             SetObj = CType(Me(Index).setValue, StageEventParam_WhoObject)
                         Case 4

@@ -230,10 +230,12 @@
                         Case 1
                             lRefDataBaseMap = CType(Me(Index).setValue, StageEventParam_DataBase)
 
-                            Dim ocInfo As StageData_MapID = _
-                                lRefDataBaseMap.ReferenceDataItem.Value
-                            Me(4).RefMapId = ocInfo.MapInfo.MapID
-                            Me(7).RefMapId = ocInfo.MapInfo.MapID
+                            If lRefDataBaseMap.UseDataBase <> EditEventItem.ParamDataBaseSelect.None Then
+                                Dim ocInfo As StageData_MapID = _
+                                    lRefDataBaseMap.ReferenceDataItem.Value
+                                Me(4).RefMapId = ocInfo.MapInfo.MapID
+                                Me(7).RefMapId = ocInfo.MapInfo.MapID
+                            End If
                         Case 3
 
                             SetObj = CType(Me(Index).setValue, StageEventParam_WhoObject)
