@@ -237,6 +237,7 @@ Public Class SetPutObjDataItemList
             '各アイテム内のロード　※開始コマンドは読み込み済み
             Do
                 TmpStr = R.ReadLine()
+                If TmpStr Is Nothing Then Return False
                 If TmpStr = CMD_ITEMEND Then
                     Dim SubItem As New SetPutObjDataItemInfo
                     SubItem.InputLoadStr(ItemStr)
