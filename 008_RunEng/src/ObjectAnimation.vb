@@ -642,7 +642,7 @@ End Class
     End Function
     '+++ 追加 +++++ Cloneメソッドの追加　元々埋め込んでいた物の外出し　++++++++++++++++++++++++
     Private Function IclnClone() As Object Implements System.ICloneable.Clone
-        Return (Me.MemberwiseClone)
+        Return (Me.Clone())
     End Function
 
 #Region "IDisposable Support"
