@@ -114,7 +114,8 @@ Public Class ObjectList
                 fileNameBuf = tmp & ".obj"
             End If
             If IO.File.Exists(ObjectRootPath & fileNameBuf) Then
-                tmp = setStr & "-" & ch & ".obj"
+                tmp = setStr & "-" & ch
+                tmp2 = ""
                 ch += 1
             Else
                 Exit Do
