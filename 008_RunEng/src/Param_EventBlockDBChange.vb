@@ -69,7 +69,7 @@ Public Class Param_EventBlockDBChange
         v.flgEditMode = flgEditMode
         For i As Integer = 0 To SetValue.Count - 1
             v.SetValue.Add(SetValue(i).DeepClone)
-            SetValue(i).refData.ParentEventParameter = v
+            v.SetValue(i).refData.ParentEventParameter = v
         Next
         Return v
     End Function
@@ -766,10 +766,15 @@ End Class
         Return New SetVal_ConnectPoint
     End Function
     ''' <summary>
-    ''' MemberwiseClone is shallow: the clone shares lValue and lrefData with the source.
+    ''' The clone gets its own lValue and lrefData, copied through their save text.
     ''' </summary>
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
-        Return DirectCast(MyBase.MemberwiseClone, ISetVal)
+        Dim v As SetVal_ConnectPoint = DirectCast(MyBase.MemberwiseClone, SetVal_ConnectPoint)
+        v.lValue = New ValBase_ConnectPoint
+        v.lValue.InputLoadStr(lValue.OutputSaveStr)
+        v.lrefData = New StageEventParam_DataBase(Nothing)
+        v.lrefData.InputLoadStr(lrefData.OutputSaveStr, 0)
+        Return v
     End Function
 
     Public Sub InputLoadStr(ByVal setStr As String) Implements ISetVal.InputLoadStr
@@ -785,6 +790,7 @@ End Class
 ''' <summary>
 ''' One double argument. Its value is saved as a single line of text.
 ''' </summary>
+<Serializable()> _
 Public Class SetVal_Dbl
     Implements ISetVal, IManageListItem
 
@@ -852,12 +858,13 @@ Public Class SetVal_Dbl
     Public Sub InputLoadStr(ByVal setStr As String) Implements ISetVal.InputLoadStr
         Dim sr As New IO.StringReader(setStr)
         ' Only the first line is read.
-        lValue = CDbl(sr.ReadLine)
+        Dim line As String = sr.ReadLine
+        If Not Double.TryParse(line, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, lValue) Then lValue = CDbl(line)
     End Sub
 
     Public Function OutputSaveStr() As String Implements ISetVal.OutputSaveStr
-        ' CStr and CDbl follow the current culture, so 1.5 may be written as "1,5". The text reads
-        ' back only under a culture with the same decimal separator.
+        ' CStr follows the current culture, so 1.5 may be written as "1,5". Text with a point
+        ' reads back under any culture; text with a comma only under a comma culture.
         Return CStr(lValue)
     End Function
 
