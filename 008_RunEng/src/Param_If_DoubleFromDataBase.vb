@@ -118,6 +118,7 @@ Public Class Param_If_DoubleFromDataBase
     End Property
 
     Public Overrides Function ToString() As String Implements IParam_If_Param.ToString
+        If lRefData.ReferenceDataItem Is Nothing Then Return PARAM_NAME
         Return lRefData.ReferenceDataItem.Name
     End Function
 
