@@ -87,7 +87,8 @@ Public Class Param_If_HitObj
 
         ' An object none of whose judged rectangles match by ID and tag yields "-1", so it
         ' fails the comparison.
-        If setRectInfo.UsingRectIs = Param_HitRectInfo.RectSelectMode.SelectRect Then
+        If setRectInfo.UsingRectIs = Param_HitRectInfo.RectSelectMode.SelectRect AndAlso
+           EventParam.PutHitObjects(readCount) IsNot Nothing Then
             'この場合ヒットした配置オブジェクトの内指定判定矩形内に入っている物のみを返す。
             Dim setF As Boolean = False
             For Each p_rect In EventParam.PutHitObjects(readCount).HitExamJudgeRectList
