@@ -126,8 +126,11 @@ Public Class Param_If_HitPutObj
     End Function
 
     Function DeepClone() As IParam_If_Param Implements IParam_If_Param.DeepClone
-        ' The shallow copy shares setRectInfo with the original.
-        Return CType(MemberwiseClone(), IParam_If_Param)
+        ' The copy gets its own setRectInfo, rebuilt from the original's save text.
+        Dim ret As Param_If_HitPutObj = CType(MemberwiseClone(), Param_If_HitPutObj)
+        ret.setRectInfo = New Param_HitRectInfo()
+        ret.setRectInfo.InputLoadStr(setRectInfo.OutputSaveStr)
+        Return ret
     End Function
     Public Sub Reset() Implements IParam_If_Param.Reset
         readCount = 0
