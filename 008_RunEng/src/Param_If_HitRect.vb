@@ -89,9 +89,13 @@
     End Property
 
     Public Function DeepClone() As IParam_If_Param Implements IParam_If_Param.DeepClone
-        ' MemberwiseClone copies the reference to setRectInfo, so the clone and the original share
-        ' one rectangle setting until one of them is given a new one.
-        Return DirectCast(Me.MemberwiseClone, IParam_If_Param)
+        ' MemberwiseClone copies the reference to setRectInfo, so the clone is given its own
+        ' rectangle setting built from the original's saved text and ObjID.
+        Dim cloned As Param_If_HitRect = DirectCast(Me.MemberwiseClone, Param_If_HitRect)
+        cloned.setRectInfo = New Param_HitRectInfo
+        cloned.InputLoadStr(setRectInfo.OutputSaveStr)
+        cloned.setRectInfo.ObjID = setRectInfo.ObjID
+        Return cloned
     End Function
 
     Public ReadOnly Property Name() As String Implements IParam_If_Param.Name
@@ -157,7 +161,7 @@
             Return setRectInfo.ObjID
         End Get
         Set(ByVal value As Integer)
-            ' This writes into setRectInfo, so clones made by DeepClone see the new ID too.
+            ' This writes into setRectInfo, which each clone made by DeepClone holds on its own.
             setRectInfo.ObjID = value
         End Set
     End Property
