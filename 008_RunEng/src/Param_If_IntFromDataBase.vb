@@ -114,6 +114,9 @@
         End Get
     End Property
     Public Overrides Function ToString() As String
+        If lRefData.ReferenceDataItem Is Nothing Then
+            Return ""
+        End If
         Return lRefData.ReferenceDataItem.Name
     End Function
     Public Overrides Property IntValue() As Integer
