@@ -61,9 +61,12 @@
     End Function
 
     Public Function DeepClone() As IParam_If_Param Implements IParam_If_Param.DeepClone
-        ' MemberwiseClone copies the lobjInfo reference, so ObjID or ObjStrTag set on a clone also
-        ' changes the original.
-        Return DirectCast(Me.MemberwiseClone, IParam_If_Param)
+        ' The clone gets its own lobjInfo, so ObjID or ObjStrTag set on a clone leaves the original as it is.
+        Dim cloneParam As Param_If_Object = DirectCast(Me.MemberwiseClone, Param_If_Object)
+        cloneParam.lobjInfo = New Param_ObjectInfo
+        cloneParam.lobjInfo.ObjectID = lobjInfo.ObjectID
+        cloneParam.lobjInfo.StringTag = lobjInfo.StringTag
+        Return cloneParam
     End Function
 
     Public ReadOnly Property Name() As String Implements IParam_If_Param.Name
