@@ -203,6 +203,7 @@ Public Class Param_If_ObjKindFromDataBase
         End Get
     End Property
     Public Overrides Function ToString() As String Implements IParam_If_Param.ToString
+        If lRefData.ReferenceDataItem Is Nothing Then Return ""
         Return lRefData.ReferenceDataItem.Name
     End Function
     Public Property ReferenceDataIs() As EventParameter.EditEventItem.ParamDataBaseSelect Implements IParam_If_ReferenceDataBase.ReferenceDataIs

@@ -48,7 +48,8 @@
         If TypeOf lRefData.ReferenceDataItem.Value Is StageData_PutObj Then
             DataItem = DirectCast(lRefData.ReferenceDataItem.Value, StageData_PutObj)
         ElseIf TypeOf lRefData.ReferenceDataItem.Value Is StageData_Reference_PutObj Then
-            DataItem = DirectCast(DirectCast(lRefData.ReferenceDataItem.Value, StageData_Reference_PutObj).ReferenceItem.ReferenceDataItem.Value, StageData_PutObj)
+            Dim tmpDataItem As StageDatabaseItem = DirectCast(lRefData.ReferenceDataItem.Value, StageData_Reference_PutObj).ReferenceItem.ReferenceDataItem
+            If tmpDataItem IsNot Nothing Then DataItem = TryCast(tmpDataItem.Value, StageData_PutObj)
         End If
 
         If DataItem Is Nothing = False Then
@@ -80,6 +81,7 @@
         End Get
     End Property
     Public Overrides Function ToString() As String
+        If lRefData.ReferenceDataItem Is Nothing Then Return ""
         Return lRefData.ReferenceDataItem.Name
     End Function
     Public Overrides Property ID() As Integer
