@@ -60,14 +60,20 @@
         Get
             ' The setter discards its value, because the value always comes from RndVal with lLow
             ' and lHigh as bounds.
-            Return Projects.RndVal.Next(lLow, lHigh)
+            Return DrawValue()
         End Get
         Set(ByVal value As Integer)
 
         End Set
     End Property
     Public Overrides Function CompareValue() As String
-        Return Projects.RndVal.Next(lLow, lHigh)
+        Return DrawValue()
+    End Function
+
+    Private Function DrawValue() As Integer
+        Dim lo As Integer = Math.Min(lLow, lHigh)
+        Dim hi As Integer = Math.Max(lLow, lHigh)
+        Return CInt(lo + Math.Floor(Projects.RndVal.NextDouble() * (CLng(hi) - lo + 1)))
     End Function
 
     Public Overrides ReadOnly Property Name() As String
