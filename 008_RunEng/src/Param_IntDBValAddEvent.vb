@@ -203,6 +203,10 @@
             Else
                 lValue1_Int = CInt(tmpStr1)
                 lValue2_Int = CInt(sr.ReadLine)
+                If flgEditMode = True Then
+                    lEditListItem(1).setValue = lValue1_Int
+                    lEditListItem(3).setValue = lValue2_Int
+                End If
             End If
 
             ' The remaining text goes to all three references, and indexes 0, 1 and 2 pick which
