@@ -81,12 +81,15 @@ Public Class PlaySoundRules
             Dim mLine As String
             ' This reads the [itemstart] marker or [infoend]. Only [infoend] is checked.
             mLine = sr.ReadLine()
-            If mLine = CMD_END Then
+            If mLine Is Nothing OrElse mLine = CMD_END Then
                 Exit Do
             End If
 
             Do
                 mLine = sr.ReadLine()
+                If mLine Is Nothing Then
+                    Exit Do
+                End If
                 If mLine = CMD_ITEMEND Then
                     Dim mTar As New PlaySoundRuleItem
                     mTar.InputLoadStr(strBuf)
