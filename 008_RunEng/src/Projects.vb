@@ -478,7 +478,7 @@ Public Class Projects
                         ' are set, so they start from the new place.
                         .InitializeMoveVector()
                         .InitializePositionVector()
-                        If prevMap.Camera.FocusObject IsNot Nothing Then
+                        If prevMap IsNot Nothing AndAlso prevMap.Camera.FocusObject IsNot Nothing Then
                             bufMap.Camera.FocusObject = prevMap.Camera.FocusObject
                         End If
                         ' In rank mode, the layer is picked by rank instead of by stored layer ID.
@@ -540,7 +540,7 @@ Public Class Projects
                     ' The object is added to the new map before it is taken out of the old one,
                     ' and the old map is disposed only later, at the end of this method.
                     bufMap.PutObjects.Add(mpj)
-                    prevMap.PutObjects.Remove(mpj)
+                    If prevMap IsNot Nothing Then prevMap.PutObjects.Remove(mpj)
                     ' AddInheritPutObj cleared DisposeEnable while the object waited in
                     ' InheritObject. It is set again once the object belongs to the new map.
                     mpj.DisposeEnable = True
@@ -671,7 +671,7 @@ Public Class Projects
     Public Sub DisposeRunMap(ByVal MapID As Integer)
         Dim i As Integer
         For i = 0 To lRunMaps.Count - 1
-            If lRunMaps(i).FullFileName = MapFileList(MapID).FullFileName Then
+            If lRunMaps(i) IsNot Nothing AndAlso lRunMaps(i).FullFileName = MapFileList(MapID).FullFileName Then
                 lRunMaps(i).Dispose()
                 lRunMaps(i) = Nothing
                 Exit For
@@ -691,7 +691,7 @@ Public Class Projects
         For Each cpMap As Maps In lRunMaps
             Dim mli As MapListItem = MapFileList(MapID)
             If mli IsNot Nothing Then
-                If mli.FullFileName = cpMap.FullFileName Then
+                If cpMap IsNot Nothing AndAlso mli.FullFileName = cpMap.FullFileName Then
                     bufMap = cpMap
                     Exit For
                 End If
@@ -1116,7 +1116,7 @@ Public Class Projects
                     If CInt(AppVer) < FileVer Then
                         rv = LOADERR_FILEVER
                         Exit Try
-                    ElseIf CInt(AppVer) > FileVer Then
+                    ElseIf CInt(AppVer) > FileVer AndAlso rv = LOADERR_NONE Then
                         rv = LOADERR_FILEVER_OLD
                     End If
 

@@ -205,6 +205,18 @@ Public Class ProjectJobsTests
     End Sub
 
     <Fact>
+    Public Sub FileOfAnotherKindIsRefusedWhateverItsVersion()
+        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        Dim lines = IO.File.ReadAllLines(lPrj)
+        lines(0) = "OtherTool/ProjectFile/1"
+        IO.File.WriteAllLines(lPrj, lines)
+        ClearSharedLists()
+        Dim p As New Projects(lPrj, True, True)
+        Assert.Equal(Projects.LOADERR_SOMETHING, p.LoadError)
+        Assert.Equal(0, p.MapFileList.Count)
+    End Sub
+
+    <Fact>
     Public Sub OlderFileLoadsAndBrokenFileLeavesNothingLoaded()
         MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
         Dim lines = IO.File.ReadAllLines(lPrj)
