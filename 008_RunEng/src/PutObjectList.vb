@@ -75,10 +75,9 @@ Public Class PutObjectList
 
     'オブジェクトを１フレームの時間だけ動かす
     Public Sub RunObjects()
-        ' Static in an instance method keeps its value per instance across calls. Only the
-        ' very first pass of the first RunObjects call on this list leaves cntID unchanged;
-        ' every later pass advances it.
-        Static flgGetOut As Boolean = True
+        ' Static in an instance method keeps its value per instance across calls. Every pass
+        ' advances cntID.
+        Static flgGetOut As Boolean = False
         Dim AfterRefAttachPutObjs As List(Of List(Of MapPutObject))
         Dim SetRunObject As Boolean
 
@@ -174,11 +173,11 @@ Public Class PutObjectList
                             End If
                             Me.RemoveAt(cntID)
                         End If
-                        ' After a removal, this keeps cntID from pointing past the end when
-                        ' the last item was taken out. If the list becomes empty, cntID goes
-                        ' to -1, the increment brings it to 0, and the Count check below ends
-                        ' the loop.
-                        If cntID >= Me.Count Then cntID -= 1
+                        ' After a removal, this steps cntID back so the increment lands on the
+                        ' object that moved into the freed index. If the list becomes empty,
+                        ' cntID goes to -1, the increment brings it to 0, and the Count check
+                        ' below ends the loop.
+                        If RemoveObjFlag Then cntID -= 1
                     End If
                     If Not RemoveObjFlag Then .RunRoute()
                 End If
@@ -353,8 +352,12 @@ Public Class PutObjectList
                             ' Two groups meet through this object. The pair's group is folded
                             ' into AttachList and dropped from AttachLists, so the returned
                             ' lists do not keep the merged group twice.
-                            AttachLists.Remove(ri.pairObj.attachedList)
-                            AttachList.AddRange(ri.pairObj.attachedList)
+                            Dim MergedList As List(Of MapPutObject) = ri.pairObj.attachedList
+                            AttachLists.Remove(MergedList)
+                            AttachList.AddRange(MergedList)
+                            For Each PAF As MapPutObject In MergedList
+                                PAF.attachedList = AttachList
+                            Next
                             DelListF = True
                         End If
                     Else
@@ -362,8 +365,8 @@ Public Class PutObjectList
                     End If
                 End If
             Next
-            ' Members from the folded group still point at their old list until this loop
-            ' repoints them.
+            ' Members from a folded group are repointed as it is merged; this loop points every
+            ' member of the merged list at it once more.
             If DelListF Then
                 For Each PAF As MapPutObject In AttachList
                     PAF.attachedList = AttachList
@@ -983,7 +986,7 @@ Public Class PutObjectList
                                     '自分が動かない場合、相手の速度を自分に合わせる
                                 ElseIf (Not Pitem.putObj.OutsideForceEnable Or Pitem.putObj.HitInfoBuffer.objSpdFixedY) And Pitem.pairObj.OutsideForceEnable Then
                                     Pitem.pairObj.SpeedVector.Y1 = Pitem.putObj.SpeedVector.Y1
-                                    Pitem.pairObj.SpeedVector = VectorManage.VectorAdd(Pitem.pairObj.SpeedVector, ObjAddRepulsionResult)
+                                    Pitem.pairObj.SpeedVector = VectorManage.VectorAdd(Pitem.pairObj.SpeedVector, pairObjAddRepulsionResult)
                                     Pitem.pairObj.HitInfoBuffer.objSpdFixedY = True
 
                                     'お互いが動く場合
@@ -1030,7 +1033,7 @@ Public Class PutObjectList
                                 End If
 
                                 'めり込みの場合はチップめり込み判定と修正が行われていないため行う
-                                Pitem.pairObj.HitChipCheck(CInt(Math.Floor(Pitem.pairObj.SpeedVector.Y1)), _
+                                Pitem.pairObj.HitChipCheck(CInt(Math.Floor(Pitem.pairObj.SpeedVector.X1)), _
                                                            CInt(Math.Floor(Pitem.pairObj.SpeedVector.Y1 + Projects.lGravityAcceleration)), _
                                                            False, True)
                                 ' The chip check just above uses the traded speed, with
@@ -1052,10 +1055,10 @@ Public Class PutObjectList
                                 ' contacts whose bit is set.
                                 If Pitem.ModefyDirectionInfo = MapPutObject.modefyDirection.TopSide Then
                                     Pitem.putObj.HitInfoBuffer.flgSpdVecRefreshed = CUShort(Pitem.putObj.HitInfoBuffer.flgSpdVecRefreshed Or 2)
-                                    Pitem.pairObj.HitInfoBuffer.flgSpdVecRefreshed = CUShort(Pitem.putObj.HitInfoBuffer.flgSpdVecRefreshed Or 2)
+                                    Pitem.pairObj.HitInfoBuffer.flgSpdVecRefreshed = CUShort(Pitem.pairObj.HitInfoBuffer.flgSpdVecRefreshed Or 2)
                                 Else
                                     Pitem.putObj.HitInfoBuffer.flgSpdVecRefreshed = CUShort(Pitem.putObj.HitInfoBuffer.flgSpdVecRefreshed Or 4)
-                                    Pitem.pairObj.HitInfoBuffer.flgSpdVecRefreshed = CUShort(Pitem.putObj.HitInfoBuffer.flgSpdVecRefreshed Or 4)
+                                    Pitem.pairObj.HitInfoBuffer.flgSpdVecRefreshed = CUShort(Pitem.pairObj.HitInfoBuffer.flgSpdVecRefreshed Or 4)
                                 End If
                             End If
 
@@ -1508,11 +1511,11 @@ Public Class PutObjectList
                 If lstr <> CMD_PUTOBJSTART Then Exit Do
 
                 OBJstr = ""
-                ' Each "[pobstr]" must be closed by "[pobend]"; this loop exits only on that
-                ' line.
+                ' Each "[pobstr]" must be closed by "[pobend]"; this loop exits on that line
+                ' or at the end of the text.
                 Do
                     lstr = .ReadLine
-                    If lstr = CMD_PUTOBJEND Then Exit Do
+                    If lstr Is Nothing OrElse lstr = CMD_PUTOBJEND Then Exit Do
                     OBJstr &= lstr & ControlChars.NewLine
                 Loop
 
@@ -1526,12 +1529,9 @@ Public Class PutObjectList
                     .ParentList = Me
 
 
-                    ' Trace is registered before the duplicate check, so an object skipped as
-                    ' a duplicate is still put into ReserveTracePutObjs and raises SetTrace.
+                    ' Trace is registered only after the object is added, so an object skipped
+                    ' as a duplicate is not put into ReserveTracePutObjs.
                     If Not flgErrCatched Then
-                        If .TraceEnable Then
-                            SetTraceObject(LoadObj)
-                        End If
 
                         '重複が許可されていないオブジェクトは、まだ作成されていない場合のみ追加する
                         If Not .DuplicationEnable And Not flgEditMode Then
@@ -1542,9 +1542,15 @@ Public Class PutObjectList
                                 ' PutMap is read here, so the object's InputLoadStr must have
                                 ' set it.
                                 MadePutObjInformation.Add(New MadePutObjInfo(.ID, .PutMap.MapID))
+                                If .TraceEnable Then
+                                    SetTraceObject(LoadObj)
+                                End If
                             End If
                         Else
                             MyBase.Add(LoadObj)
+                            If .TraceEnable Then
+                                SetTraceObject(LoadObj)
+                            End If
 
                         End If
                     Else
