@@ -78,12 +78,15 @@ Public Class ReferenceTrace
             WaitInfo.SetVal(i)
             ' Reads the [cmdstart] line, or [refend], which ends the load.
             readL = setR.ReadLine
-            If readL = CMD_END Then
+            If readL Is Nothing OrElse readL = CMD_END Then
                 Exit Do
             End If
             Dim setItemStr As String = ""
             Do
                 readL = setR.ReadLine
+                If readL Is Nothing Then
+                    Exit Sub
+                End If
                 ' The [cmdend] line is appended too. ReferenceTraceItem stops at [ecmdid] and
                 ' reads the ID line before it.
                 setItemStr &= readL & vbCrLf
