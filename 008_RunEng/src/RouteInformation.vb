@@ -306,13 +306,13 @@ Public Class RouteInformation
             End If
 
             With newItem
-                If Me(SortCount + j2) IsNot Nothing Then
-                    .AnimationID = Me(SortCount + j2).AnimationID
-                    .AutoSlowDown = Me(SortCount + j2).AutoSlowDown
-                    .EndMode = Me(SortCount + j2).EndMode
-                    .ID = Me(SortCount + j2).ID
-                    .Name = Me(SortCount + j2).Name
-                    .NextEventStartId = Me(SortCount + j2).NextEventStartId
+                If Me(Me.Count - j2 - 1) IsNot Nothing Then
+                    .AnimationID = Me(Me.Count - j2 - 1).AnimationID
+                    .AutoSlowDown = Me(Me.Count - j2 - 1).AutoSlowDown
+                    .EndMode = Me(Me.Count - j2 - 1).EndMode
+                    .ID = Me(Me.Count - j2 - 1).ID
+                    .Name = Me(Me.Count - j2 - 1).Name
+                    .NextEventStartId = Me(Me.Count - j2 - 1).NextEventStartId
                 End If
             End With
 
@@ -766,6 +766,7 @@ Public Class RouteInformation
             ' always receives 0, not the index of the item that was cancelled.
             EndRouteProcess()
             ans = RunningInformation.Canceled
+            lPlayingInformation = RunningInformation.Canceled
             If SendNextRoute IsNot Nothing Then
                 SendNextRoute(lRunCount)
             End If
@@ -807,8 +808,8 @@ Public Class RouteInformation
         lRunCount = 0
         RaiseEvent EndRoute(Me, New EventArgs)
 
-        lPlayingInformation = RunningInformation.Doing
-        ' PlayingInformation stays Doing, and only the initialize flag marks the restart.
+        lPlayingInformation = RunningInformation.Done
+        ' PlayingInformation becomes Done, and the initialize flag marks the restart.
         flgInitialize = True
     End Sub
 
