@@ -39,7 +39,7 @@ Imports System.Runtime.InteropServices.DllImportAttribute
 
         If Not Me.lRefDataItem Is Nothing Then
             r.lRefDataItem = Me.lRefDataItem.DeepClone
-            Me.lRefDataItem.ParentEventParameter = r.ParentEventParameter
+            r.lRefDataItem.ParentEventParameter = r.ParentEventParameter
         End If
 
         Return (r)
