@@ -38,7 +38,7 @@ Public Class Setval_Map : Implements ISetVal, IManageListItem
             Return lMapInfo.MapID
         End Get
         Set(ByVal value As Integer)
-            ' This writes into the shared lMapInfo object, so every holder sharing that object
+            ' This writes into lMapInfo, so a holder given the same object through MapInformation
             ' sees the new MapID.
             lMapInfo.MapID = value
         End Set
@@ -91,9 +91,14 @@ Public Class Setval_Map : Implements ISetVal, IManageListItem
     End Function
 
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
-        ' MemberwiseClone shares lMapInfo, so changing the map on a clone also changes the
-        ' original until a new object is assigned.
-        Return CType(MemberwiseClone(), ISetVal)
+        ' The clone gets its own Param_MapInfo, rebuilt from the saved string of the original,
+        ' so changing the map on a clone leaves the original as it was.
+        Dim c As Setval_Map = CType(MemberwiseClone(), Setval_Map)
+        If lMapInfo IsNot Nothing Then
+            c.lMapInfo = New Param_MapInfo
+            c.lMapInfo.InputLoadStr(lMapInfo.OutputSaveStr)
+        End If
+        Return c
     End Function
 
     Public Sub InputLoadStr(ByVal setStr As String) Implements ISetVal.InputLoadStr
