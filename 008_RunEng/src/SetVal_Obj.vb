@@ -75,8 +75,11 @@
     End Function
 
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
-        ' The clone shares lObjInfo and lrefData with the original.
-        Return CType(MemberwiseClone(), ISetVal)
+        ' The clone shares lrefData with the original; lObjInfo is copied.
+        Dim ans As SetVal_Obj = CType(MemberwiseClone(), SetVal_Obj)
+        ans.lObjInfo = New Param_ObjectInfo
+        ans.lObjInfo.InputLoadStr(lObjInfo.OutputSaveStr)
+        Return ans
     End Function
 
     Public Sub InputLoadStr(ByVal setStr As String) Implements ISetVal.InputLoadStr
