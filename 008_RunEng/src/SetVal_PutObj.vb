@@ -76,8 +76,11 @@
     End Function
 
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
-        ' The clone shares lPutObj and lrefData with the original.
-        Return CType(MemberwiseClone(), ISetVal)
+        ' The clone shares lrefData with the original and gets its own copy of lPutObj.
+        Dim ans As SetVal_PutObj = CType(MemberwiseClone(), SetVal_PutObj)
+        ans.lPutObj = New StageEventParam_WhoObject(Nothing)
+        ans.lPutObj.InputLoadStr(lPutObj.OutputSaveStr, 0)
+        Return ans
     End Function
 
     Public Sub InputLoadStr(ByVal setStr As String) Implements ISetVal.InputLoadStr
