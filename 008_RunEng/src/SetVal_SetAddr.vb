@@ -64,8 +64,13 @@
     End Function
 
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
-        ' Shallow copy: both references are shared with the original.
-        Return CType(MemberwiseClone(), ISetVal)
+        ' lrefData is shared with the original; lSetRefData is copied through its saved string.
+        Dim clone As SetVal_SetAddr = CType(MemberwiseClone(), SetVal_SetAddr)
+        If lSetRefData IsNot Nothing Then
+            clone.lSetRefData = New StageEventParam_DataBase(Nothing)
+            clone.lSetRefData.InputLoadStr(lSetRefData.OutputSaveStr, 0)
+        End If
+        Return clone
     End Function
 
     Public Sub InputLoadStr(ByVal setStr As String) Implements ISetVal.InputLoadStr
