@@ -129,6 +129,7 @@ Public Class ShotRouteGuider
             Dim lPut As MapPutObject = MoveItem
             ' The preview moves a separate object, so the real MoveItem keeps its position and
             ' speed.
+            If oObj IsNot Nothing Then oObj.Dispose()
             oObj = New MapPutObject(Nothing, True, Nothing)
             oObj.X = MoveItem.X
             oObj.Y = MoveItem.Y
@@ -206,7 +207,7 @@ Public Class ShotRouteGuider
             ReDim chpRouteLine(oPoint.Count)
             For j = 0 To oPoint.Count - 1
                 ShowDevice.DxObj.AddVertex(chpRouteLine(j), oPoint(j).X, oPoint(j).Y, 5, 5, Nothing, 0, 0, 8, 8, 150)
-                ShowDevice.DxObj.SetColor(255, 0, 0, 255, chpPoint)
+                ShowDevice.DxObj.SetColor(255, 0, 0, 255, chpRouteLine(j))
             Next
         End If
         For j = 0 To oPoint.Count - 1
@@ -307,7 +308,7 @@ Public Class ShotRouteGuider
         initY = -lInitialVector.Y1
 
         Dim retV As ShotRouteGuider
-        retV = New ShotRouteGuider(MaxVelocity, lMoveItem)
+        retV = New ShotRouteGuider(InitialVelocity, lMoveItem)
 
         retV.EndPositionVec.X1 = newX
         retV.EndPositionVec.Y1 = newY
@@ -392,7 +393,7 @@ Public Class ShotRouteGuider
 
     Public Overrides Function CreateMe(setEditMode As Boolean) As RouteStack
         Dim lNew As New ShotRouteGuider(0, Nothing)
-        Me.EditMode = setEditMode
+        lNew.EditMode = setEditMode
         Return lNew
     End Function
 End Class
@@ -476,6 +477,8 @@ Partial Public Class SinWaveRouteGuider
         Visible = False
         MaxVelocity = MaxV
         Accelelation = MaxA
+        CycleCount = setCycle
+        Me.MoveItem = setMoveItem
         lID = 4
 
         PositionUnit = PositionUnitMode.Relativity
@@ -776,7 +779,7 @@ Partial Public Class SinWaveRouteGuider
 
     Public Overrides Function CreateMe(setEditMode As Boolean) As RouteStack
         Dim ret As SinWaveRouteGuider = New SinWaveRouteGuider(1, 1, 1, Nothing)
-        Me.EditMode = setEditMode
+        ret.EditMode = setEditMode
         Return ret
     End Function
     ''' <summary>
