@@ -72,6 +72,7 @@ Public Class SoundDataItem_Wave
     ''' </summary>
     Public Overrides ReadOnly Property Playing() As Boolean
         Get
+            If PlayObj Is Nothing Then Return False
             Return PlayObj.Playing
         End Get
     End Property
@@ -84,7 +85,7 @@ Public Class SoundDataItem_Wave
 
 
     Public Overrides Sub OnSetLoopPlay()
-        PlayObj.LoopPlayEn = lLoopPlay
+        If PlayObj IsNot Nothing Then PlayObj.LoopPlayEn = lLoopPlay
     End Sub
 
     ''' <summary>
