@@ -19,9 +19,13 @@ Public Class StageData_ConnectPoint
     Private CMD_CONNECTNONE As String = "[connectnone]" '接続点無し指定
 
     Public Function DeepClone() As IDataValue Implements IDataValue.DeepClone
-        ' MemberwiseClone copies the reference, so the copy and this instance share one
-        ' ValBase_ConnectPoint until Value or SetData replaces it.
+        ' The held ValBase_ConnectPoint is copied through its save string, so the copy and
+        ' this instance do not share one.
         Dim setData As StageData_ConnectPoint = CType(MemberwiseClone(), IDataValue)
+        If setConnectPointInfo IsNot Nothing Then
+            setData.setConnectPointInfo = New ValBase_ConnectPoint()
+            setData.setConnectPointInfo.InputLoadStr(setConnectPointInfo.OutputSaveStr)
+        End If
         Return setData
     End Function
 
@@ -36,8 +40,7 @@ Public Class StageData_ConnectPoint
     End Property
 
     ''' <summary>
-    ''' Reads and writes the currently held connect point, which includes one shared with a
-    ''' clone.
+    ''' Reads and writes the currently held connect point.
     ''' </summary>
     Public Property MapInfo As Param_MapInfo
         Get
