@@ -36,6 +36,7 @@ Public Class StageData_EnumInt
         With retObj
             .lDataItemID = Me.lDataItemID
             .flgValMode = Me.flgValMode
+            .intValue = Me.intValue
             .lEnumID = Me.lEnumID
 
             If (Me.lEnumItem IsNot Nothing) Then
@@ -112,7 +113,7 @@ Public Class StageData_EnumInt
                 lEnumID = sR.ReadLine
 
                 ' In shared mode the members come from the shared list, not from the saved text.
-                lEnumItem = Projects.StageEnumList(lEnumID).Item
+                UpdateCommonEnumList()
 
             Else
                 lEnumItem = New ItemManageList(Of StageDataEnumItem)
@@ -248,6 +249,7 @@ Public Class StageData_EnumInt
         lEnumID = tgtStageData.lEnumID
         lEnumItem = tgtStageData.lEnumItem
         flgValMode = tgtStageData.flgValMode
+        intValue = tgtStageData.intValue
         If tgtStageData.lDataItemID <> -1 Then
             lDataItemID = tgtStageData.lDataItemID
         End If

@@ -122,6 +122,21 @@ Public Class DataStoreTests
     End Sub
 
     <Fact>
+    Public Sub ValueDeepCloneKeepsTheValueAndOwnsItsMapInfo()
+        Dim en As New StageData_EnumInt : en.Value = 42      ' no member holds 42, so value mode
+        Assert.Equal(42, CType(en.DeepClone, StageData_EnumInt).Value)
+        Dim target As New StageData_EnumInt : target.SetData(en)
+        Assert.Equal(42, target.Value)
+
+        Dim map As New StageData_MapID : map.Value = 3
+        CType(map.DeepClone, StageData_MapID).Value = 8
+        Assert.Equal(3, map.Value)
+        Dim cp As New StageData_ConnectPoint : cp.MapInfo.MapID = 2
+        CType(cp.DeepClone, StageData_ConnectPoint).MapInfo = New Param_MapInfo With {.MapID = 9}
+        Assert.Equal(2, cp.MapInfo.MapID)
+    End Sub
+
+    <Fact>
     Public Sub SoundListSavedAndLoadedBack()
         Dim dir = IO.Path.GetTempPath(), file = TempFile()
         Dim sounds As New SoundData(dir)
