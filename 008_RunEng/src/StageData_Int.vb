@@ -146,7 +146,18 @@ Public Class StageData_Int
     End Property
 
     Public Overridable Function DeepClone() As IDataValue Implements IDataValue.DeepClone
-        Return CType(Me.MemberwiseClone, IDataValue)
+        Dim tmpClone As StageData_Int = CType(Me.MemberwiseClone, StageData_Int)
+
+        If (EnumDataBaseAddr IsNot Nothing) Then
+            tmpClone.EnumDataBaseAddr = New CounterList(Of Integer)
+
+            For I = 0 To EnumDataBaseAddr.Count - 1
+                tmpClone.EnumDataBaseAddr.add(EnumDataBaseAddr(I))
+            Next
+
+        End If
+
+        Return tmpClone
     End Function
 
     Public Overridable Function ThisType() As System.Type Implements IDataValue.ThisType
