@@ -94,7 +94,12 @@ Public Class StageData_MapID
     End Function
 
     Public Overrides Function DeepClone() As IDataValue
-        Return CType(Me.MemberwiseClone, IDataValue)
+        Dim ret As StageData_MapID = CType(Me.MemberwiseClone, StageData_MapID)
+        If lInfo IsNot Nothing Then
+            ret.lInfo = New Param_MapInfo
+            ret.lInfo.InputLoadStr(lInfo.OutputSaveStr)
+        End If
+        Return CType(ret, IDataValue)
     End Function
 
     Public Overloads Overrides Function MakeInstance() As IDataValue
