@@ -95,7 +95,9 @@ Public Class StageData_ObjKindID
 
 
     Public Overrides Function DeepClone() As IDataValue
-        Return CType(Me.MemberwiseClone, IDataValue)
+        Dim ret As StageData_ObjKindID = CType(Me.MemberwiseClone, StageData_ObjKindID)
+        If objInfo IsNot Nothing Then ret.objInfo = objInfo.Clone()
+        Return ret
     End Function
 
     Public Overloads Overrides Function MakeInstance() As IDataValue
