@@ -189,7 +189,7 @@ Public Class StageData_Reference_Int
                 If lReferenceItem.ReferenceDataItem IsNot Nothing Then
                     If CheckReferenceItemCorrect() Then
                         Dim tmpData As StageData_Int
-                        tmpData = lReferenceItem.ReferenceDataItem.Value
+                        tmpData = TryCast(lReferenceItem.ReferenceDataItem.Value, StageData_Int)
 
                         If tmpData IsNot Nothing Then
                             tmpData.Value = value
