@@ -51,9 +51,10 @@ Public Class StageData_Reference_ObjKind
     End Property
 
     Public Overrides Function DeepClone() As IDataValue
-        ' MemberwiseClone is shallow, so the clone shares the same lReferenceItem instance with
-        ' the original.
-        Return DirectCast(Me.MemberwiseClone, IDataValue)
+        ' MemberwiseClone is shallow, so the clone is given its own copy of lReferenceItem.
+        Dim clone As StageData_Reference_ObjKind = DirectCast(Me.MemberwiseClone, StageData_Reference_ObjKind)
+        If lReferenceItem IsNot Nothing Then clone.lReferenceItem = lReferenceItem.DeepClone()
+        Return clone
     End Function
     Public Overrides Property ID() As Integer
         Get
@@ -94,11 +95,14 @@ Public Class StageData_Reference_ObjKind
         Return Me.GetType
     End Function
     ''' <summary>
-    ''' Counts as correct when the two tags match or either tag is empty. Or evaluates all three
-    ''' tests, so ReferenceDataItem must not be Nothing when this is called.
+    ''' Counts as correct when the two tags match or either tag is empty. A missing ReferenceDataItem
+    ''' counts as incorrect.
     ''' </summary>
     Private Function CheckReferenceItemCorrect() As Boolean
         Dim CheckReference As Boolean = False
+        If lReferenceItem.ReferenceDataItem Is Nothing Then
+            Return False
+        End If
         If lReferenceItem.ReferenceDataItem.StringTag = lReferenceItem.DataItemStringTag _
             Or lReferenceItem.ReferenceDataItem.StringTag = "" Or lReferenceItem.DataItemStringTag = "" Then
             CheckReference = True

@@ -121,6 +121,35 @@ Public Class DataStoreTests
         Assert.Equal(before, src.OutputSaveStr(False))
     End Sub
 
+    ' A copy of a reference item or an object kind item loads or takes a value on its own.
+    <Fact>
+    Public Sub CopiesOfReferenceAndKindItemsLeaveTheirSourceAlone()
+        Dim db = MakeBase()
+        Dim refs As New List(Of StageEventParam_DataBase)
+        For n = 0 To 1
+            Dim r As New StageEventParam_DataBase
+            r.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
+            r.SetDataItem(db(n), db)
+            refs.Add(r)
+        Next
+        For Each make In New Func(Of IDataValue)() {Function() New StageData_Reference_ObjKind, Function() New StageData_Reference_PutObj}
+            Dim src = make(), other = make()
+            src.SetData(refs(0)) : other.SetData(refs(1))
+            Dim before = src.OutputSaveStr
+            Dim copy = src.DeepClone
+            copy.InputLoadStr(other.OutputSaveStr)
+            Assert.Equal(other.OutputSaveStr, copy.OutputSaveStr)
+            Assert.Equal(before, src.OutputSaveStr)
+        Next
+
+        Dim kind As New StageData_ObjKindID
+        kind.InputLoadStr("3,abc")
+        Dim kindCopy = CType(kind.DeepClone, StageData_ObjKindID)
+        kindCopy.Value = 5
+        Assert.Equal("3,abc", kind.OutputSaveStr)
+        Assert.Equal("5,[---]", kindCopy.OutputSaveStr)
+    End Sub
+
     <Fact>
     Public Sub ValueDeepCloneKeepsTheValueAndOwnsItsMapInfo()
         Dim en As New StageData_EnumInt : en.Value = 42      ' no member holds 42, so value mode
