@@ -63,8 +63,10 @@ Public Class StageData_Reference_PutObj
     End Property
 
     Public Overrides Function DeepClone() As IDataValue
-        ' Shallow copy, so the clone shares lReferenceItem with the original.
-        Return DirectCast(Me.MemberwiseClone, IDataValue)
+        ' Shallow copy, and the clone is given its own copy of lReferenceItem.
+        Dim clone As StageData_Reference_PutObj = DirectCast(Me.MemberwiseClone, StageData_Reference_PutObj)
+        If lReferenceItem IsNot Nothing Then clone.lReferenceItem = lReferenceItem.DeepClone()
+        Return clone
     End Function
     Public Overrides Property ID() As Integer
         Get
@@ -114,8 +116,8 @@ Public Class StageData_Reference_PutObj
     End Function
     Public Overrides Property Value() As Integer
         Get
-            ' On a mismatch, returns -1 and registers the error unless ThroughError is set.
-            If CheckReferenceItemCorrect() = False Then
+            ' On a mismatch or a missing entry, returns -1 and registers the error unless ThroughError is set.
+            If lReferenceItem.ReferenceDataItem Is Nothing OrElse CheckReferenceItemCorrect() = False Then
                 If lThroughError = False Then
                     RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。", -1, ""))
                 End If
