@@ -146,6 +146,10 @@
         ' References are resolved again on every run before any value is read.
         lObj.Reset()
 
+        If lObj.refItem Is Nothing OrElse lObj.SubstituteData Is Nothing Then
+            Return IStageEvent.RunInfo.Err_DataBaseActivateNothing
+        End If
+
         ' When the source holds an enumerated value and the target does too, the target takes
         ' the source's DataItemID, so the target now points at the same item rather than
         ' receiving a number. An enumerated source going into any other target gives its
@@ -428,7 +432,6 @@ End Class
                 End If
 
             Catch ex As Exception
-                Stop
             End Try
         End Sub
 
@@ -454,10 +457,10 @@ End Class
                                     lEditListItem.Insert(2, New EditEventItem("初期値", flgMakeDataType, EditEventItem.ParamEditMode.Text, -1))
                                     lEditListItem(2).setValue = initialValue
 
-                                    lEditListItem(3).DataSelectFilter = EditEventItem.FILTER_VALUE
                                     lEditListItem.RemoveAt(3)
                                     lEditListItem.Add(New EditEventItem("┗（データアイテムから設定）", flgMakeDataType, EditEventItem.ParamEditMode.DataBase, -1))
                                     lEditListItem(3).setValue = refInitialValue
+                                    lEditListItem(3).DataSelectFilter = EditEventItem.FILTER_VALUE
 
                                 Case DataType.PutObj
                                     lEditListItem.RemoveAt(2)
