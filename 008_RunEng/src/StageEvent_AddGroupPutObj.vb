@@ -33,6 +33,9 @@ Public Class StageEvent_AddGroupPutObj
 	Public ReadOnly Property ShowListString(setParam As EventParameter) As String Implements IStageEvent.ShowListString
 		Get
 			Dim lParam As Param_AddGroupPutObj = setParam
+			If lParam.SetMainObj.UsePutObjects(lParam).Count = 0 OrElse lParam.CtrlSubObjects.Count = 0 Then
+				Return Event_Name
+			End If
 			' Only the first child is named, even when several are selected.
 			Return "集団移動する配置オブジェクトを追加（親：" + lParam.CtrlMainObject.ObjectInformation.Name + _
 				"　子：" + lParam.CtrlSubObjects(0).ObjectInformation.Name + "）"
