@@ -247,6 +247,7 @@ Public Class StageEvent_Array
                 If flgEditMode = True Then
                     lEditListItem(0).setValue = inItem
                     lEditListItem(1).setValue = refChildDataBase
+                    lEditListItem(2).setValue = Index
                     lEditListItem(3).setValue = IndexItem
                 End If
 
