@@ -20,10 +20,14 @@ Public Class StageEvent_ArrayCounter
             ' tell the two apart.
             If .ReferenceBase Is Nothing Then Return IStageEvent.RunInfo.DataIDNothing
 
-            ' The target must hold a StageData_Int. Any other value type makes this cast
-            ' throw, and with no Try here the exception leaves Invoke. An empty folder writes
-            ' 0.
-            DirectCast(.InDataItem.Value, StageData_Int).Value = .ReferenceBase.Count
+            ' The target must hold a StageData_Int or a StageData_Double. Any other value type
+            ' makes this cast throw, and with no Try here the exception leaves Invoke. An empty
+            ' folder writes 0.
+            If .InDataItem.Value.DataTypeIs = StageDatabaseItem.DataType.Dbl Then
+                DirectCast(.InDataItem.Value, StageData_Double).Value = .ReferenceBase.Count
+            Else
+                DirectCast(.InDataItem.Value, StageData_Int).Value = .ReferenceBase.Count
+            End If
 
         End With
         Return IStageEvent.RunInfo.Done
