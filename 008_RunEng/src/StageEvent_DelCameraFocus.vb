@@ -25,9 +25,17 @@ Public Class StageEvent_DelCameraFocus
         Private flgEditMode As Boolean
 
         Public Overrides Function DeepClone() As EventParameter
-            ' MemberwiseClone copies lMapGroupInfo by reference, so the clone and the original
-            ' share one Param_MapGroup.
-            Return MemberwiseClone()
+            ' The clone gets its own Param_MapGroup and, in edit mode, its own edit list.
+            Dim c As Param_CameraWorkEvent = CType(MemberwiseClone(), Param_CameraWorkEvent)
+            c.lMapGroupInfo = New Param_MapGroup
+            c.lMapGroupInfo.InputLoadStr(lMapGroupInfo.OutputSaveStr)
+            If flgEditMode = True Then
+                c.lEditListItem = Nothing
+                c.MakeEditListItem()
+                c.lEditListItem.Add(New EditEventItem("マップグループの設定をする", c.lSetGroup, EditEventItem.ParamEditMode.YesNo))
+                c.lEditListItem.Add(New EditEventItem("実行対象マップグループ", c.lMapGroupInfo, EditEventItem.ParamEditMode.MapGroup))
+            End If
+            Return c
         End Function
 
         Public Sub New(ByVal setEditMode As Boolean)
