@@ -56,6 +56,7 @@ Public Class StageEvent_GetNumber
             Try
                 '文字列を取得
                 RetStr = refStr.Substring(inpData.cNum - 1, 1)
+                RetStr = CStr(CInt(RetStr))
             Catch
                 '取得失敗
                 RetStr = "0"
@@ -260,7 +261,7 @@ Public Class StageEvent_GetNumber
                 ' Edit item order is fixed: 0 is the reference item, 1 the target item, 2 the
                 ' digit position. ChangeEditValue and InputLoadStr use these indices.
                 lEditListItem.Add(New EditEventItem("参照データアイテム", refData, EventParameter.EditEventItem.ParamEditMode.DataBase, -1))
-                lEditListItem.Add(New EditEventItem("結果代入先データアイテム", refData, EventParameter.EditEventItem.ParamEditMode.DataBase, -1))
+                lEditListItem.Add(New EditEventItem("結果代入先データアイテム", setData, EventParameter.EditEventItem.ParamEditMode.DataBase, -1))
                 lEditListItem.Add(New EditEventItem("何桁目？", Num, EventParameter.EditEventItem.ParamEditMode.Text, -1))
 
                 ' The reference may be any numeric item, but the target only an integer item,
