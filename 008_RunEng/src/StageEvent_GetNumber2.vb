@@ -45,7 +45,7 @@ Public Class StageEvent_GetNumber2
         Dim refNum As Integer = inpData.refData.ToInteger()
         ' The Reset above makes this parameter the ParentEventParameter of all three holders,
         ' including numData, which cNum may read.
-        Dim refStr As String = CStr(refNum)
+        Dim refStr As String = CStr(refNum).TrimStart("-"c)
 
         ' Example: 4071 with cNum 1 gives "1", and with cNum 4 gives "4". cNum 5 skips this block
         ' and stores 0.
