@@ -91,7 +91,9 @@ Public Class StageEvent_GroupListClear : Implements IStageEvent
             Dim p As Param_GroupListClear = DirectCast(setParam, Param_GroupListClear)
             ' The list text names the first selected placed object, which is resolved each time it
             ' is shown and without a prior Reset.
-            Return "集団移動を解除する（親：" & p.CtrlMainObject.ObjectInformation.Name & "）"
+            Dim obj As MapPutObject = p.CtrlMainObject
+            If obj Is Nothing Then Return "集団移動を解除する（親：なし）"
+            Return "集団移動を解除する（親：" & obj.ObjectInformation.Name & "）"
         End Get
     End Property
 
