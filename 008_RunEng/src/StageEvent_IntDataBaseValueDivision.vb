@@ -31,7 +31,7 @@ Public Class StageEvent_IntDataBaseValueDivision
 
     ''' <summary>
     ''' The quotient is computed as a Double even for two Int operands, so 7 / 2 = 3.5 before it is
-    ''' stored. A zero divisor yields Infinity or NaN rather than an exception.
+    ''' stored. A zero divisor yields Infinity or NaN rather than an exception; an Int target then keeps its value.
     ''' </summary>
     Public Overrides Sub SetCalc(setParam As Param_IntDBValAddEvent)
         Dim lPara = setParam
@@ -40,7 +40,10 @@ Public Class StageEvent_IntDataBaseValueDivision
 
         ' Any target type other than Int is cast to StageData_Double.
         If lPara.refItem.DataTypeIs = StageDatabaseItem.DataType.Int Then
-            DirectCast(lPara.refItem.Value, StageData_Int).Value = val1 / val2
+            Dim lQuot As Double = val1 / val2
+            If Not Double.IsNaN(lQuot) AndAlso Not Double.IsInfinity(lQuot) Then
+                DirectCast(lPara.refItem.Value, StageData_Int).Value = lQuot
+            End If
         Else
             DirectCast(lPara.refItem.Value, StageData_Double).Value = val1 / val2
         End If

@@ -191,6 +191,39 @@ Public Class ProjectJobsTests
         End Try
     End Sub
 
+    ' The digit commands on a negative number and a division by zero into an integer item finish
+    ' with Done instead of throwing.
+    <Fact>
+    Public Sub DigitAndDivisionCommandsFinishOnSignAndZeroDivisor()
+        ClearSharedLists()
+        Dim p As New Projects(lPrj, True, True)
+        Try
+            Dim a = DbItem(p, "A", -52), r = DbItem(p, "R", 9)
+            Dim run = Function(id As Integer, setup As Action(Of EventParameter)) As Integer
+                          Dim ev = EventEngine.EventDB(id).RunEventObject
+                          Dim q = ev.CreateParamObject(True)
+                          setup(q)
+                          q.RunProject = p
+                          Assert.Equal(IStageEvent.RunInfo.Done, ev.Invoke(q))
+                          Return CType(r.Value, StageData_Int).Value
+                      End Function
+            ' R = A / 0 leaves R as it was.
+            Assert.Equal(9, run(67, Sub(q)
+                                        SetEdit(q, 0, DbRef(r)) : SetEdit(q, 2, DbRef(a)) : SetEdit(q, 3, 0)
+                                    End Sub))
+            ' Digits of -52 counted from the left (74) and from the right (75); the sign gives 0.
+            For Each e In {New With {.ID = 74, .Pos = 1, .Want = 0}, New With {.ID = 74, .Pos = 2, .Want = 5},
+                           New With {.ID = 75, .Pos = 3, .Want = 0}, New With {.ID = 75, .Pos = 1, .Want = 2}}
+                Dim pos As Integer = e.Pos
+                Assert.Equal(e.Want, run(e.ID, Sub(q)
+                                                   SetEdit(q, 0, DbRef(a)) : SetEdit(q, 1, DbRef(r)) : SetEdit(q, 2, pos)
+                                               End Sub))
+            Next
+        Finally
+            p.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FileOfNewerVersionIsRefused()
         MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
