@@ -15,14 +15,18 @@ Public Class StageEvent_MapDispose
         Dim flgEditMode As Boolean
 
         ''' <summary>
-        ''' Builds a new instance in non-edit mode and copies only lMapInfo. The copy has no edit
-        ''' items, ChangeEditValue on it always returns Err, and fields held by EventParameter are
-        ''' not carried over.
+        ''' Copies all fields, including those held by EventParameter and the edit mode, clones
+        ''' lMapInfo, and rebuilds the edit items in edit mode.
         ''' </summary>
         Public Overrides Function DeepClone() As EventParameter
             Dim demoCopy As Param_DisposeMapEvent
-            demoCopy = New Param_DisposeMapEvent(False)
+            demoCopy = CType(Me.MemberwiseClone(), Param_DisposeMapEvent)
             demoCopy.lMapInfo = lMapInfo.Clone()
+            If demoCopy.flgEditMode Then
+                demoCopy.MakeEditListItem()
+
+                demoCopy.lEditListItem.Add(New EditEventItem("削除するマップ", demoCopy.lMapInfo, EditEventItem.ParamEditMode.Map))
+            End If
             Return demoCopy
             'ふかいコピー終了
         End Function
