@@ -90,7 +90,7 @@ Public Class StageEvent_ObjectCreateV2
             ' The object has already been placed at this point. Only the data-item assignment
             ' is skipped while the reference is unresolved.
             If p.SetCreatePutObjDataItem Is Nothing Then
-                Return IStageEvent.RunInfo.Waiting_10_Fps
+                Return IStageEvent.RunInfo.Done
             End If
 
             ' Only a put-object data item receives the new object. A data item of any other
