@@ -213,7 +213,6 @@
             End With
 
             With SetObj
-                .Value = EventParam.CtrlObject.ID
                 Dim refPutObjData As StageData_PutObj = .ReferenceItem.ReferenceDataItem.Value
                 ' If the referenced item has no put-object data, the details are not stored.
                 If refPutObjData IsNot Nothing Then
@@ -230,6 +229,7 @@
                     End If
                     ' Stored on the referenced item, not on the reference item.
                     refPutObjData.PutObjInfo = putObjInfoCreate
+                    .Value = EventParam.CtrlObject.ID
                 Else
                     Return IStageEvent.RunInfo.Done
                 End If
