@@ -216,7 +216,7 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
                                                     EditEventItem.ParamEditMode.DataBase, -1))
                 lEditListItem.Add(New EditEventItem("Y座標についての設定", Nothing, _
                                                     EditEventItem.ParamEditMode.Title, -1))
-                lEditListItem.Add(New EditEventItem("Y座標を現在位置から引き継ぐ", lPutXInherit, _
+                lEditListItem.Add(New EditEventItem("Y座標を現在位置から引き継ぐ", lPutYInherit, _
                                                     EditEventItem.ParamEditMode.YesNo, -1))
                 lEditListItem.Add(New EditEventItem("配置位置Y座標", lPutY, EditEventItem.ParamEditMode.Text, -1))
                 lEditListItem.Add(New EditEventItem("    （Y値の参照データアイテム）", lRefDataBase2, _
@@ -395,13 +395,17 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
                     Select Case Index
                         Case 0
                             lMapInfo = Me.lEditListItem(Index).setValue
-                            ' Item 2 takes the chosen map ID as its reference map.
+                            ' Items 2 and 12 take the chosen map ID as their reference map.
                             Me(2).RefMapId = lMapInfo.MapID
+                            Me(12).RefMapId = lMapInfo.MapID
                         Case 1
                             lRefDataBaseMap = Me.lEditListItem(Index).setValue
 
-                            Dim tmpData As StageData_MapID = Me.lRefDataBaseMap.ReferenceDataItem.Value
-                            Me(2).RefMapId = tmpData.MapInfo.MapID
+                            If lRefDataBaseMap.UseDataBase <> EditEventItem.ParamDataBaseSelect.None Then
+                                Dim tmpData As StageData_MapID = Me.lRefDataBaseMap.ReferenceDataItem.Value
+                                Me(2).RefMapId = tmpData.MapInfo.MapID
+                                Me(12).RefMapId = tmpData.MapInfo.MapID
+                            End If
                         Case 2
                             SetObj = Me.lEditListItem(Index).setValue
                         Case 4
