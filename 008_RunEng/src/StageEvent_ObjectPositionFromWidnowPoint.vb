@@ -228,8 +228,9 @@ Public Class StageEvent_ObjectPositionFromWidnowPoint
             Else
                 ' Without screen locking, the screen coordinates become map coordinates by
                 ' adding the camera position. With PutX 100 and camera X 640, the object goes
-                ' to X 740. This branch never clears LockWindowPositionEnable, so an object
-                ' locked earlier stays locked.
+                ' to X 740. This branch clears LockWindowPositionEnable, so an object
+                ' locked earlier is no longer locked.
+                If ctrlObj.LockWindowPositionEnable Then ctrlObj.LockWindowPositionEnable = False
                 ctrlObj.X = cmdP.PutX + mapC.X
                 ctrlObj.Y = cmdP.PutY + mapC.Y
             End If
