@@ -37,7 +37,7 @@ Imports CommonWeb.StringCommand.Editor
                 ' Indexes are 0 = fixed margin, 1 = data item, 2 = object. The filter on index
                 ' 1 allows integer data items only.
                 Call lEditListItem.Add(New EditEventItem("行間", lMargin, EditEventItem.ParamEditMode.Text, -1))
-                Call lEditListItem.Add(New EditEventItem("    (データアイテムから設定）", lMargin, EditEventItem.ParamEditMode.DataBase, -1))
+                Call lEditListItem.Add(New EditEventItem("    (データアイテムから設定）", lRefDataItem, EditEventItem.ParamEditMode.DataBase, -1))
                 Call lEditListItem.Add(New EditEventItem("操作対象配置オブジェクト", SetObj, EditEventItem.ParamEditMode.CtrlPutObjSelect, -1))
                 lEditListItem(1).DataSelectFilter = EditEventItem.FILTER_INTVAL
             End If
