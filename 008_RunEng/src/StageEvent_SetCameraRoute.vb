@@ -49,7 +49,7 @@ Imports System.IO
 
         ' A False result means no route with CameraWorkId exists; it is reported as a debug
         ' message only.
-        If q.Map.Camera.SetReadyRouteForID(q.CameraWorkId) = False Then
+        If MapInfo.Camera.SetReadyRouteForID(q.CameraWorkId) = False Then
             q.RunProject.SetDebugMsg("設定されているカメラワークが存在しないので、カメラワークを設定することができませんでした。", _
                                      q.RunEventList)
             Return IStageEvent.RunInfo.Done
@@ -71,7 +71,9 @@ Imports System.IO
             Dim p As Param_CameraWorkEvent = DirectCast(setParam, Param_CameraWorkEvent)
             ' The list text names the target map by its file name in MapFileList, indexed by
             ' ControlMapId.
-            Return "カメラワークを設定する（実行マップ：" & p.RunProject.MapFileList(p.ControlMapId).FileName & "）"
+            Dim MapId As Integer = p.ControlMapId
+            If MapId = -1 Then Return Event_Name
+            Return "カメラワークを設定する（実行マップ：" & p.RunProject.MapFileList(MapId).FileName & "）"
         End Get
     End Property
 
