@@ -126,6 +126,8 @@ Public Class StageEvent_SetSpeedVector : Implements IStageEvent
             DirectCast(Re, Param_ObjectMove).lRefDataBaseX.ParentEventParameter = DirectCast(Re, Param_ObjectMove)
             DirectCast(Re, Param_ObjectMove).lRefDataBaseY = Me.lRefDataBaseY.DeepClone
             DirectCast(Re, Param_ObjectMove).lRefDataBaseY.ParentEventParameter = DirectCast(Re, Param_ObjectMove)
+            DirectCast(Re, Param_ObjectMove).SetObj = New StageEventParam_WhoObject(DirectCast(Re, Param_ObjectMove))
+            DirectCast(Re, Param_ObjectMove).SetObj.InputLoadStr(Me.SetObj.OutputSaveStr, 0)
             Return Re
         End Function
 
