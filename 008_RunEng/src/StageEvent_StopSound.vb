@@ -21,8 +21,7 @@ Imports System.IO
     Public Function Invoke(Param As EventParameter) As IStageEvent.RunInfo Implements IStageEvent.Invoke
         ' This is StageEvent_StopSound's own nested Param_PlaySoundEvent.
         Dim q As Param_PlaySoundEvent = DirectCast(Param, Param_PlaySoundEvent)
-        ' Re-points the data-item reference at this parameter before SoundID is read. This matters
-        ' because DeepClone below shares that reference.
+        ' Re-points the data-item reference at this parameter before SoundID is read.
         q.Reset()
         ' A missing sound returns LoadOtherItemError; nothing is stopped.
         If Projects.SoundDatas(q.SoundID) Is Nothing Then
@@ -177,9 +176,11 @@ Imports System.IO
         ''' <returns>複製されたイベントパラメータ</returns>
         ''' <remarks></remarks>
         Public Overrides Function DeepClone() As EventParameter
-            ' A shallow copy, so the original and the copy share lRefDataBase. Reset in Invoke
-            ' re-points its parent at whichever parameter runs.
-            Return DirectCast(MemberwiseClone, EventParameter)
+            ' A shallow copy that is given its own lRefDataBase, pointed at the copy.
+            Dim rtn As Param_PlaySoundEvent = DirectCast(MemberwiseClone, Param_PlaySoundEvent)
+            rtn.lRefDataBase = lRefDataBase.DeepClone
+            rtn.lRefDataBase.ParentEventParameter = rtn
+            Return rtn
         End Function
 
         ''' <summary>
