@@ -42,7 +42,7 @@ Public Class StageEvent_Wait
         If (p.lBufferTime = 0) Then
             p.lBufferTime = nowTimer
         Else
-            If (nowTimer - p.lBufferTime >= p.Interval) Then
+            If (((CLng(nowTimer) - p.lBufferTime) And &HFFFFFFFFL) >= p.Interval) Then
                 ' Cleared so that the next run of this command starts a new wait.
                 p.lBufferTime = 0
                 Return IStageEvent.RunInfo.Done
