@@ -25,6 +25,11 @@ Public Class StartPointRouteGuider
 
     Public Overrides Function DeepClone() As RouteStack
         Dim ret As StartPointRouteGuider = MyBase.MemberwiseClone
+        Dim fresh As New StartPointRouteGuider(0, 0, Nothing)
+        ret.lEndPositionVector = fresh.lEndPositionVector
+        ret.lEndPositionVector.X1 = lEndPositionVector.X1
+        ret.lEndPositionVector.Y1 = lEndPositionVector.Y1
+        ret.lEditListItem = fresh.lEditListItem
         Return ret
 
     End Function
@@ -141,7 +146,7 @@ Public Class StartPointRouteGuider
     End Function
 
     Public Overrides Function MakeReverseRoute(StartX As Integer, StartY As Integer) As RouteStack
-        ' Going back to a fixed point is the same point, so the reverse is a shallow copy.
+        ' Going back to a fixed point is the same point, so the reverse is a copy.
         Return Me.DeepClone
     End Function
 
