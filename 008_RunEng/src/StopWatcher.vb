@@ -31,9 +31,11 @@ Public Class StopWatcher
     'タイムリセット
     '------------------------------------------------------------------------------
     Public Sub Reset()
-        ' Only stops the running state. StartTime and StopTime are kept, and Time then returns
-        ' their difference.
+        ' Stops the running state and clears StartTime and StopTime, so Time then returns
+        ' zero.
         TrigStart = False
+        StartTime = 0
+        StopTime = 0
     End Sub
     '------------------------------------------------------------------------------
     'スタート
