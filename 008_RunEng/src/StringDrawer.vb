@@ -425,10 +425,12 @@ Public Class StringDrawer
                     Select Case OldCommandCursor
                         Case CommandState.ParamChange
                             '#V1.23b
-                            EventParam = EventParam.DeepClone
-                            EventParam.PutOneselfObject = EventParam.CalledPutOneselfObject
-                            EventParam.Map = EventParam.CalledMap
-                            EventParam.EventParamDB = EventParam.CalledEventParamDB
+                            If EventParam Is Nothing = False Then
+                                EventParam = EventParam.DeepClone
+                                EventParam.PutOneselfObject = EventParam.CalledPutOneselfObject
+                                EventParam.Map = EventParam.CalledMap
+                                EventParam.EventParamDB = EventParam.CalledEventParamDB
+                            End If
                         Case CommandState.FontColor
                             ' An empty or non-numeric argument, e.g. "[s]", makes CInt throw
                             ' and aborts the whole parse.
