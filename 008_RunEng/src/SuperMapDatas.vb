@@ -48,14 +48,15 @@ Public Class MapGroupDatas
         Dim Buffer As String = ""
 
         While True
-            ' This line should be the [gstr] marker, but it is only compared with [dend]; any
-            ' other text here is skipped unchecked.
+            ' This line should be the [gstr] marker, but it is only compared with [dend] and the
+            ' end of the text; any other text here is skipped unchecked.
             Buffer = sr.ReadLine
-            If Buffer = DATA_END Then Exit While
+            If Buffer Is Nothing OrElse Buffer = DATA_END Then Exit While
 
             Dim vLoad As String = ""
             While True
                 Buffer = sr.ReadLine
+                If Buffer Is Nothing Then Exit Sub
                 If Buffer = CMD_END Then Exit While
                 vLoad &= Buffer & vbCrLf
             End While
