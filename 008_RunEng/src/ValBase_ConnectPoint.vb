@@ -26,7 +26,9 @@ Public Class ValBase_ConnectPoint
 
     '複製
     Public Function DeepClone() As ValBase_ConnectPoint
-        Return MemberwiseClone()
+        Dim clone As ValBase_ConnectPoint = DirectCast(MemberwiseClone(), ValBase_ConnectPoint)
+        If lMapInfo IsNot Nothing Then clone.lMapInfo = lMapInfo.Clone()
+        Return clone
     End Function
 
     Public Sub InputLoadStr(setStr As String)
