@@ -78,10 +78,7 @@ Public Class Vector
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overloads Shared Operator -(ByVal vec As Vector) As Vector
-        vec.X1 = -vec.X1
-        vec.Y1 = -vec.Y1
-
-        Return vec
+        Return New Vector(-vec.X1, -vec.Y1)
 
 
     End Operator
