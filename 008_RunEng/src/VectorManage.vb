@@ -104,11 +104,16 @@ Public Class VectorManage
         End If
         '-------------------------
 
-        If Math.Abs(numKake) - 3 < Math.Abs(numKakeLen) And _
-            Math.Abs(numKakeLen) < Math.Abs(numKake) + 3 Then
-            ' When the two magnitudes are within 3 hundredths of each other, the result is forced
-            ' to 0. This keeps Acos away from ratios just past 1 after rounding.
+        If numKake - 3 < numKakeLen And _
+            numKakeLen < numKake + 3 Then
+            ' When the dot product is within 3 hundredths of the length product, the result is
+            ' forced to 0, and to pi when it is within 3 hundredths of its negative. This keeps
+            ' Acos away from ratios just past 1 or -1 after rounding.
             Return 0.0#
+        End If
+        If -numKake - 3 < numKakeLen And _
+            numKakeLen < -numKake + 3 Then
+            Return Math.PI
         End If
 
         Try
