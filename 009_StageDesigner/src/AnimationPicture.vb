@@ -133,7 +133,7 @@ Public Class AnimationPicture
                     Me.lShowPutObject.Render(False, False)
                     ClearPicture = False
                 Catch
-                    Debugger.Break()
+                    If Debugger.IsAttached Then Debugger.Break()
                 End Try
                 Me.lShowDevice.RenderEnd()
             End If
