@@ -23,6 +23,7 @@ Public Class CameraWorkList
             ' Cleared so that UpdateWorkList does not reselect an index carried over from the
             ' previous camera.
             lEditRoute = Nothing
+            lEditCamera = Nothing
 
             If Not value Is Nothing Then
                 Call UpdateWorkList()
@@ -164,13 +165,14 @@ Public Class CameraWorkList
         ' later items down onto i.
         Do While i <> lCamera.CameraRoutes.Count
             If lstRoutes.Items(i).Selected = True Then
-                lstRoutes.Items.RemoveAt(i)
                 lCamera.CameraRoutes.RemoveAt(i)
+                lstRoutes.Items.RemoveAt(i)
             Else
                 i = i + 1
             End If
         Loop
         lEditRoute = Nothing
+        lEditCamera = Nothing
         RaiseEvent DeleteRoute(Me, New EventArgs)
         Call UpdateWorkList()
     End Sub
