@@ -515,6 +515,7 @@ Public Class ChipView
 
                 'テクスチャ破棄
                 Dim count As Integer = DrawObj.Cleanup(True)
+                DrawObj.Dispose()
                 '開放処理の結果を取得
 
                 If count > 0 Then
@@ -552,8 +553,8 @@ Public Class ChipView
             If System.IO.File.Exists(ThroughMarkFileName) = True And MarkerTextureSetting = False Then
                 DrawObj.CreateTexture(MarkerTexture, ThroughMarkFileName, 0, 0, 0)
                 MarkerTextureSetting = True
-                SetupChipView()
             End If
+            SetupChipView()
             SetLogData("D9DObj作成(ChipView)")
         Catch
             SetLogData("D9DObj作成失敗(ChipView)")
@@ -610,8 +611,8 @@ Public Class ChipView
                 End If
                 If Not lTmInfo Is Nothing Then
                     'カーソルが初期化されていたら
-                    lTmInfo.StartX = (((e.X + ScrX.Value * lZoom) / lZoom) \ lEditWidth)
-                    lTmInfo.StartY = (((e.Y + ScrY.Value * lZoom) / lZoom) \ lEditHeight)
+                    lTmInfo.StartX = (Math.Floor((e.X + ScrX.Value * lZoom) / lZoom) \ lEditWidth)
+                    lTmInfo.StartY = (Math.Floor((e.Y + ScrY.Value * lZoom) / lZoom) \ lEditHeight)
                     lTmInfo.ChipInfo = dChip                                            '選択されたマップチップ情報をArrayに入れる
                     ' Both events are raised whichever button was pressed, so a handler cannot
                     ' tell from the event which cursor moved.
@@ -661,8 +662,8 @@ Public Class ChipView
             If chkTrafficSet.Checked = True Then
                 '通行可否設定モードの場合
 
-                Dim lNowTrfChip_X As Integer = ((e.X / lZoom + ScrX.Value) \ lEditWidth)
-                Dim lNowTrfChip_Y As Integer = ((e.Y / lZoom + ScrY.Value) \ lEditHeight)
+                Dim lNowTrfChip_X As Integer = (Math.Floor(e.X / lZoom + ScrX.Value) \ lEditWidth)
+                Dim lNowTrfChip_Y As Integer = (Math.Floor(e.Y / lZoom + ScrY.Value) \ lEditHeight)
                 '選択されているチップの座標を取得する
 
                 If e.Button = MainMouseButton Then
@@ -690,8 +691,8 @@ Public Class ChipView
                 If SelectedChip Is Nothing = False And lEditWidth > 0 And lEditHeight > 0 Then
                     '選択されているチップの情報が更新されていた場合
 
-                    Dim TmChip_NowX As Integer = ((e.X / lZoom + ScrX.Value) \ lEditWidth)
-                    Dim TmChip_NowY As Integer = ((e.Y / lZoom + ScrY.Value) \ lEditHeight)
+                    Dim TmChip_NowX As Integer = (Math.Floor(e.X / lZoom + ScrX.Value) \ lEditWidth)
+                    Dim TmChip_NowY As Integer = (Math.Floor(e.Y / lZoom + ScrY.Value) \ lEditHeight)
                     '現在のチップが存在する場所
 
                     SelectedChip.EndX = TmChip_NowX
@@ -760,7 +761,8 @@ Public Class ChipView
             ' Parsing follows the current culture. Invalid text resets the box to "1", which
             ' re-enters this handler and completes a setup at zoom 1 before this call goes on.
             ' lZoom must stay nonzero, because the mouse mapping divides by it.
-            lZoom = CType(cmbChipZoom.Text, Decimal)
+            Dim lNewZoom As Decimal = CType(cmbChipZoom.Text, Decimal)
+            If lNewZoom <> 0 Then lZoom = lNewZoom
         Catch ex As Exception
             cmbChipZoom.Text = CType(1, String)
         End Try
@@ -780,18 +782,18 @@ Public Class ChipView
         If lMainSelectedChip Is Nothing Then Exit Sub
         If lMainSelectedChip.ChipInfo Is Nothing Then Exit Sub
         With lMainSelectedChip
-            ' Any corner past EditCampusWidth or EditCampusHeight cancels the command without
+            ' Any corner at or past EditCampusWidth or EditCampusHeight cancels the command without
             ' opening the dialog.
-            If .StartX > .ChipInfo.EditCampusWidth Then
+            If .StartX >= .ChipInfo.EditCampusWidth Then
                 Exit Sub
             End If
-            If .StartY > .ChipInfo.EditCampusHeight Then
+            If .StartY >= .ChipInfo.EditCampusHeight Then
                 Exit Sub
             End If
-            If .EndX > .ChipInfo.EditCampusWidth Then
+            If .EndX >= .ChipInfo.EditCampusWidth Then
                 Exit Sub
             End If
-            If .EndY > .ChipInfo.EditCampusHeight Then
+            If .EndY >= .ChipInfo.EditCampusHeight Then
                 Exit Sub
             End If
         End With

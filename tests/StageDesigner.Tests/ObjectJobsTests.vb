@@ -309,6 +309,37 @@ Public Class ObjectJobsTests
     End Sub
 
     <Fact>
+    Public Sub MapChipAtZoomTwo_ClickOnTheRightEdgeOfATile_PicksThatTile()
+        Dim p = OpenProject("ChipZoom")
+        AddWalkPicture(p)
+        Dim ed = Host(New EditCommonChip)
+        ed.EditChipList = Projects.ChipPictures
+        ed.EditProject = p
+        ed.BeginEdit()
+        WhenShown(Of frmCreateChip)(Sub(f)
+                                        Ctl(Of TextBox)(f, "txtName").Text = "ground"
+                                        Ctl(Of TextBox)(f, "txtEditWidth").Text = "32"
+                                        Ctl(Of TextBox)(f, "txtEditHeight").Text = "32"
+                                        Ctl(Of PictureList)(f, "ChipPictures").SelectedIndex = 0
+                                        Click(f, "btnOK")
+                                    End Sub)
+        Click(ed, "btnNewChip")
+        Dim view = Ctl(Of ChipView)(ed, "viewChip")
+        Ctl(Of ToolStripComboBox)(view, "cmbChipZoom").Text = "2"
+        Dim down = Sub() GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Ctl(Of Control)(view, "DrawRect"), {New MouseEventArgs(MouseButtons.Left, 1, 63, 5, 0)})
+        ' 2 倍表示で x=63 は左のマス（0..63）の右端
+        down()
+        Assert.Equal(0, view.MainSelectedChip.StartX)
+        Click(view, "chkTrafficSet")
+        down()
+
+        p.SaveProject()
+        OpenProject("ChipZoom")
+        Dim chip = Projects.ChipPictures.Item(0)
+        Assert.Equal({"1", "0"}, {CStr(chip.SetThroughInfo(0, 0)), CStr(chip.SetThroughInfo(1, 0))})
+    End Sub
+
+    <Fact>
     Public Sub SoundRuleMade_WithAnItemNamingAnotherSound()
         OpenProject("Rule")
         Dim sounds = Projects.SoundDatas
