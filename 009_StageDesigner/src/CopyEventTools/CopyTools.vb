@@ -57,6 +57,7 @@ Namespace CopyEventTools
             destEvent = setdestEvent
             '名前に付加する日付を作成
             addName = "(" & Now.ToString("yyyyMMddHHmmss") & ")"
+            IsObjDataItemCopied = False
 
             '別のイベントのデータアイテムを参照している場合はアイテムや参照を複製する。
             If sourceEvent IsNot destEvent Then
@@ -153,12 +154,16 @@ Namespace CopyEventTools
                                 ' scanned.
                                 StringDrawer.ReadCommand(True, Nothing, before, Nothing, AddressOf SetDataItemText, Nothing, dmLine)
                                 Dim after As String = before
+                                Dim k As Integer
                                 '置き換え
-                                For Each tag As ReplaceStrTag In replaceStrs
+                                For k = 0 To replaceStrs.Count - 1
                                     ' Every recorded tag is applied, including ones found in
                                     ' earlier parameters, so a tag seen before is rewritten here
                                     ' too.
-                                    after = after.Replace(tag.FindDataItemTag, tag.NewDataItemTag)
+                                    after = after.Replace(replaceStrs(k).FindDataItemTag, ChrW(0) & k & ChrW(0))
+                                Next
+                                For k = 0 To replaceStrs.Count - 1
+                                    after = after.Replace(ChrW(0) & k & ChrW(0), replaceStrs(k).NewDataItemTag)
                                 Next
                                 param.setValue = after
                                 ' Writes the rewritten text back into the destination parameter.
@@ -436,10 +441,10 @@ Namespace CopyEventTools
 
                         End If
                     Next
-                    If output IsNot Nothing Then
-                        output.CleanEventParameter()
-                    End If
 
+                End If
+                If output IsNot Nothing Then
+                    output.CleanEventParameter()
                 End If
             Next
         End Sub
