@@ -110,8 +110,8 @@ Public Class StageDataBaseView
         End Get
         Set(ByVal value As StageDatabase)
             Me.lDataBase = value
+            UpdateList()
             If value IsNot Nothing Then
-                UpdateList()
                 ' Selects the root database node after each rebuild.
                 If Me.Nodes.Count > 0 Then Me.SelectedNode = Me.Nodes(0)
             End If
@@ -260,6 +260,8 @@ Public Class StageDataBaseView
             Me.SelectedNode.Parent.Nodes.Add(NewNode)
         Else
             UpdateList()
+            FindDataItem(AddItem)
+            Exit Sub
         End If
         Me.SelectedNode = NewNode
     End Sub
