@@ -162,7 +162,7 @@ Public Class DataItemViewer
                 ' Every running instance of the same list (same object information and list name)
                 ' gets the new breakpoint, so all live copies stop at this line.
                 For Each s As RunEng.EventList In RunEng.Projects.RunEventEngine.EventPool
-                    If s.PutObject.ObjectInformation Is lList.PutObject.ObjectInformation AndAlso s.ListName = lList.ListName Then
+                    If s.PutObject IsNot Nothing AndAlso s.PutObject.ObjectInformation Is lList.PutObject.ObjectInformation AndAlso s.ListName = lList.ListName Then
                         ' Pooled instances may have fewer lines than the shown list, so a missing
                         ' index is skipped.
                         If s.Item(e.Index) IsNot Nothing Then
@@ -235,6 +235,8 @@ Public Class DataItemViewer
         ' Stops the timer so Tick does not render a list that is being closed.
         Me.tmrDrawManage.Enabled = False
         Me.tmrDrawManage.Stop()
+        StartPositionBuffer = New Point(Me.Left, Me.Top)
+        SetStartPosition = True
     End Sub
 
     Private Sub DataItemViewer_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -305,6 +307,7 @@ Public Class DataItemViewer
         'イベントリスト
         Me.lstEvents.EditEventList = NewStartItem.Events
         Me.lstEvents.EditProject = MapEditInterface.EditProjects
+        Me.lShowEventList = Nothing
 
         For i As Integer = 0 To (Me.lstEvents.Item.Count - 1)
             Me.lstEventParameter.EditEventId = NewStartItem.Events.Item(i).EventID
