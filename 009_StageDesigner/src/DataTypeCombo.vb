@@ -114,7 +114,7 @@ Public Class StageDataTypeList
             newItem = New ListViewItem
             flgAdd = True
             For Each tName In lTypeNameFilter
-                If RefBase.DataItems.GetType.ToString = tName Then
+                If RefBase.DataItems(idx).GetType.ToString = tName Then
                     flgAdd = False
                     Exit For
                 End If
