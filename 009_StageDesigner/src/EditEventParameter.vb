@@ -1128,7 +1128,7 @@ Public Class EditEventParameter
                 Case EventParameter.EditEventItem.ParamObjectVal.Alpha
                     prmText = SETOBJVAL_ALPHA
                 Case EventParameter.EditEventItem.ParamObjectVal.Mass
-                    prmText = "質量"
+                    prmText = SETOBJVAL_MASS
                 Case EventParameter.EditEventItem.ParamObjectVal.StrHeight
                     prmText = SETOBJVAL_STRH
                 Case EventParameter.EditEventItem.ParamObjectVal.StrWidth
@@ -1468,7 +1468,15 @@ Public Class EditEventParameter
                 Case EventParameter.EditEventItem.ParamEditMode.EnumItemSelect
                     Dim setEnumItem As SetVal_EnumItem = setparam.setValue
                     ' Rebuilt on every selection from the item's parent data item and current
-                    ' value.
+                    ' value. The previous editor is disposed once its own event has returned.
+                    If setEnumValue IsNot Nothing Then
+                        Dim oldEnumValue As SetEnumVal = setEnumValue
+                        If IsHandleCreated Then
+                            BeginInvoke(New MethodInvoker(AddressOf oldEnumValue.Dispose))
+                        Else
+                            oldEnumValue.Dispose()
+                        End If
+                    End If
                     setEnumValue = New SetEnumVal(setEnumItem.ParentDataItem, setEnumItem.SetValue)
                     SetStandardControl(setEnumValue, False)
 
@@ -1616,14 +1624,16 @@ Public Class EditEventParameter
 
                     SetStandardControl(btnSetCameraWork, False)
 
-                    ' RefMap and EditAccept are set only when the referenced map loads. Failures
-                    ' are swallowed.
+                    ' RefMap is set when the referenced map loads. On failure RefMap is cleared,
+                    ' so SetCameraWork asks for a map first.
                     Try
                         Dim tmp As String = lEditProject.MapFileList.SearchIDItem(setparam.RefMapId).FullFileName
                         Dim setMap As New Maps(0, "", False, tmp, False, Nothing, lEditProject.ObjectFileList, lEditProject.MapFileList)
                         RefMap = setMap
                         EditAccept = AddressOf SetCameraWork
                     Catch ex As Exception
+                        RefMap = Nothing
+                        EditAccept = AddressOf SetCameraWork
                     End Try
 
                 Case EventParameter.EditEventItem.ParamEditMode.SelectObjValue
@@ -2408,7 +2418,10 @@ Public Class EditEventParameter
                 Case "データベースから参照"
 
                     Dim rownum As Integer = lstParameter.SelectedItems.Count
-                    If rownum = 0 Then Exit Sub
+                    If rownum = 0 Then
+                        diag.Dispose()
+                        Exit Sub
+                    End If
 
                     Dim setDataBaseDiag As New frmSelectDataItem(lEditProject, lEditEventList, lEditObject, Nothing, False)
 
