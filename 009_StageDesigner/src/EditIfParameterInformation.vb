@@ -156,6 +156,9 @@ Public Class EditIfParameterInformation
         If (btnSetDataBaseButton IsNot Nothing) Then
             RemoveHandler btnSetDataBaseButton.Click, AddressOf setDataBaseButton_Click
         End If
+        If (btnSetDblDataItemButton IsNot Nothing) Then
+            RemoveHandler btnSetDblDataItemButton.Click, AddressOf setDoubleDataItemBtn_Click
+        End If
         If (btnSetRandomButton IsNot Nothing) Then
             RemoveHandler btnSetRandomButton.Click, AddressOf setRandomButton_Click
         End If
@@ -199,6 +202,9 @@ Public Class EditIfParameterInformation
         If (btnSetDataBaseButton IsNot Nothing) Then
             btnSetDataBaseButton.Dispose()
         End If
+        If (btnSetDblDataItemButton IsNot Nothing) Then
+            btnSetDblDataItemButton.Dispose()
+        End If
         If (btnSetRandomButton IsNot Nothing) Then
             btnSetRandomButton.Dispose()
         End If
@@ -237,6 +243,7 @@ Public Class EditIfParameterInformation
         ' Assigning Nothing to these WithEvents fields also detaches the Handles-clause handlers.
         btnSetKeyButton = Nothing
         btnSetDataBaseButton = Nothing
+        btnSetDblDataItemButton = Nothing
         btnSetRandomButton = Nothing
         btnSetObject = Nothing
         txtSetText = Nothing
@@ -796,6 +803,9 @@ Public Class EditIfParameterInformation
                 ' Param_If_IntFromDataBase whose data item holds a StageData_EnumInt. This entry
                 ' is only added by the upper pair's SetDataBase when that holds.
                 Dim enumData As StageData_EnumInt = CType(CType(UpperPairEditParamInfo.lsetCompVal, Param_If_IntFromDataBase).ReferenceDataParam.ReferenceDataItem.Value, StageData_EnumInt)
+                If (setEnumValue IsNot Nothing) Then
+                    setEnumValue.Dispose()
+                End If
                 setEnumValue = New SetEnumVal(enumData, 1)
                 setEnumValue.EditEnable = False
                 With CType(lsetCompVal, Param_If_EnumValue)
