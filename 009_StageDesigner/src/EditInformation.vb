@@ -320,11 +320,12 @@ Public Class EditInformation
             Do
                 dataStr = ""
                 loadStr = sr.ReadLine
-                If loadStr = CMD_SHORTKEYLIST_EOF Then
+                If loadStr Is Nothing OrElse loadStr = CMD_SHORTKEYLIST_EOF Then
                     Exit Do
                 End If
                 Do
                     loadStr = sr.ReadLine
+                    If loadStr Is Nothing Then Exit Do
                     If loadStr = CMD_SHORTKEYLIST_END Then
                         'load開始
                         Dim wB As New ShortcutKeyInfo
