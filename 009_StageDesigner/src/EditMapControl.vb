@@ -1259,12 +1259,14 @@ Public Class EditMapControl
             Me.lI_FMapEdit.EditCameraRoute = Nothing
         End If
 
-        ' The mode below is restored through the field, not MapEditMode, so SetGrid, SetupEdit and
-        ' Flip do not run and bufEditMode keeps its value.
+        ' The mode below is restored through the field, not MapEditMode, so bufEditMode keeps its
+        ' value; the grid and context menu are then reapplied directly.
         Me.RouteEditNow = False
 
         'モードを変更
         Me.lMapEditMode = Me.bufEditMode
+        SetGrid()
+        SetupEdit()
         RaiseEvent EndRouteEdit(Me, New System.EventArgs)
     End Sub
 
@@ -1408,6 +1410,7 @@ Public Class EditMapControl
         If Projects.DisplaySizeWidth = 0 _
          Or Projects.DisplaySizeHeight = 0 Then
             MessageBox.Show(MSG_NONE_CAMERASIZE, "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+            Me.flgSetEditSizeChangeEn = True
             Exit Sub
         End If
 
@@ -1718,12 +1721,12 @@ Public Class EditMapControl
                         ' In route mode the sub button selects or moves objects. The mode is
                         ' switched to ObjectMoveOnly so EditObjectPut uses MoveOnly, the call is
                         ' made as a main-button press, and then route mode is restored. Both
-                        ' assignments go through MapEditMode, so each one runs SetGrid, SetupEdit
-                        ' and Flip, and bufEditMode is left as ObjectMoveOnly.
+                        ' assignments go through the field, so SetGrid, SetupEdit and Flip do
+                        ' not run and bufEditMode keeps its value.
                         If e.Button = Me.SubMouseButton Then
-                            Me.MapEditMode = EditMode.ObjectMoveOnly
+                            Me.lMapEditMode = EditMode.ObjectMoveOnly
                             Call Me.EditObjectPut(Me.MainMouseButton, e.X, e.Y, False)
-                            Me.MapEditMode = EditMode.ObjectRoute
+                            Me.lMapEditMode = EditMode.ObjectRoute
                         Else
                             Call Me.EditObjectRoute(e.Button, e.X, e.Y)
                         End If
