@@ -30,7 +30,7 @@ Public Class EditMapGroup
         Set(ByVal value As MapGroupDataItem)
             ' Nothing is ignored. Items are matched by reference, and an item not in the group
             ' leaves the selection unchanged.
-            If value Is Nothing Then
+            If value Is Nothing OrElse lEditMapGroup Is Nothing Then
                 Exit Property
             Else
                 ' The loop does not stop on a match, so a duplicated item selects its last index.
