@@ -158,6 +158,8 @@ Public Class EditMapGroupRank
 
         Try
             Me.lEditMapGroup.Reverse(NewID, 2)
+            Me.lstMapGroups.Items(NewID + 1).Selected = False
+            Me.lstMapGroups.Items(NewID).Selected = True
         Catch
         End Try
         Call UpdateList()
@@ -172,6 +174,8 @@ Public Class EditMapGroupRank
             ' Swaps the selected group with the one below it; on the last row the range runs past
             ' the end.
             Me.lEditMapGroup.Reverse(currID, 2)
+            Me.lstMapGroups.Items(currID).Selected = False
+            Me.lstMapGroups.Items(currID + 1).Selected = True
         Catch
         End Try
         Call UpdateList()

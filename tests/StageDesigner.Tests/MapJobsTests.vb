@@ -311,6 +311,31 @@ Public Class MapJobsTests
     End Sub
 
     <Fact>
+    Public Sub MapGroups_RankPressedTwice_MovesTheSameGroupTwoRows_AndIsSaved()
+        OpenNewMap()
+        Dim p As Projects = MapEditInterface.EditProjects
+        p.MapGroups.Add(New MapGroupDataItem With {.Name = "洞窟"})
+        p.MapGroups.Add(New MapGroupDataItem With {.Name = "城"})
+        Dim ui As New EditMapGroupRank With {.EditMapGroup = p.MapGroups, .EditProject = p}
+        lForm.Controls.Add(ui)
+        Dim rows As ListView = Find(Of ListView)(ui, "lstMapGroups")
+        Dim press = Sub(name As String) CType(Find(Of ToolStrip)(ui, "tolEditTools").Items(name), ToolStripButton).PerformClick()
+        Dim names = Function() rows.Items.Cast(Of ListViewItem).Select(Function(r) r.Text).ToArray()
+        rows.SelectedItems.Clear() : rows.Items(2).Selected = True
+        press("btnRankUp") : press("btnRankUp")
+        Assert.Equal({"城", "ステージ", "洞窟"}, names())
+        press("btnRankDown") : press("btnRankDown")
+        Assert.Equal({"ステージ", "洞窟", "城"}, names())
+        rows.SelectedItems.Clear() : rows.Items(0).Selected = True
+        press("btnRankDown") : press("btnRankDown")
+        Assert.Equal({"洞窟", "城", "ステージ"}, names())
+        p.SaveProject()
+        Dim again As New MapGroupDatas
+        again.Load(p.ProjectPath & "\Resources\MapGroup.mgr")
+        Assert.Equal({"洞窟", "城", "ステージ"}, {again.Item(0).Name, again.Item(1).Name, again.Item(2).Name})
+    End Sub
+
+    <Fact>
     Public Sub CameraWork_NewSelectDragStartAndName()
         Dim eIF = OpenNewMap()
         Dim works As New CameraWorkList With {.EditCamera = eIF.EditMap.Camera}
