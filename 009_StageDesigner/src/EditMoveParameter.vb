@@ -50,6 +50,7 @@ Public Class EditMoveParameter
     End Sub
 
     Private Sub SetupForm()
+        beforeSelIndex = -1
         Call UpdateList()
     End Sub
     Private beforeSelIndex As Integer = -1
@@ -103,6 +104,7 @@ Public Class EditMoveParameter
                 txtInput.Text = mp.setValue
             Case RunEng.MoveParam.MoveItemEditMode.YesNo
                 Call cmbYesNo_Setup()
+                If CBool(mp.setValue) Then cmbYesNo.SelectedIndex = 0 Else cmbYesNo.SelectedIndex = 1
         End Select
 
         beforeSelIndex = lstEditParam.SelectedItems(0).Index
