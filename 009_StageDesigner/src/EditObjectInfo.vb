@@ -434,14 +434,14 @@ SKIPED:
 
         For positionIndex As Integer = 0 To txtKindTag.Text.Length - 1
             Dim checkChar As String
-            If positionIndex <= txtKindTag.Text.Length Then
+            If positionIndex >= txtKindTag.Text.Length Then
                 Exit For
 
             End If
             checkChar = txtKindTag.Text.Substring(positionIndex, 1)
-            If checkChar = vbCrLf Or checkChar = vbCr Then
+            If checkChar = vbLf Or checkChar = vbCr Then
                 MessageBox.Show("改行文字を入れることはできません。", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                txtKindTag.Text.Remove(positionIndex, 1)
+                txtKindTag.Text = txtKindTag.Text.Remove(positionIndex, 1)
                 positionIndex -= 1
             End If
         Next
