@@ -73,7 +73,7 @@ Public Class EventBlockCompareInfo
             ' Reading stops at the first line equal to CMD_END, and anything after it is ignored.
             ' Every line before it must be a four-field record.
             lineStr = strReader.ReadLine
-            If lineStr = CMD_END Then
+            If lineStr Is Nothing OrElse lineStr = CMD_END Then
                 Exit Do
             End If
 
@@ -98,9 +98,12 @@ Public Class EventBlockCompareInfo
         ' A missing file leaves the items unchanged and raises no error.
         If IO.File.Exists(FileName) = True Then
             tmpSR = New IO.StreamReader(FileName)
-            tmpStr = tmpSR.ReadToEnd
-            InputLoadStr(tmpStr)
-            tmpSR.Close()
+            Try
+                tmpStr = tmpSR.ReadToEnd
+                InputLoadStr(tmpStr)
+            Finally
+                tmpSR.Close()
+            End Try
         End If
     End Sub
 
