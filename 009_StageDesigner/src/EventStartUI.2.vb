@@ -186,6 +186,7 @@ Public Class frmSelectEventStartItem
                                     "エラー",
                                     MessageBoxButtons.OK, _
                                     MessageBoxIcon.Error)
+                    lFrmSetDataItem.Dispose()
                     Exit Sub
                 End If
             End If
@@ -240,6 +241,7 @@ Public Class frmSelectEventStartItem
                 MessageBox.Show("指定されたデータアイテムにオブジェクト種類の情報がありません。" & vbCrLf & _
                                 "オブジェクト種類の情報をデータアイテムに付加したあとに処理を実行してください。", _
                                 "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error) '/* CHANGE */
+                lFrmSetDataItem.Dispose()
                 Exit Sub
             End If
 
