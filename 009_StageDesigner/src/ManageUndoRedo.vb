@@ -103,16 +103,16 @@ Public Class ManageUndoRedo : Implements IDisposable
     End Property
 
     Public Sub Undo(ByVal Index As Integer)
-        ' Undoes every step from Index to the newest. The end is fixed on entry, and each pass
-        ' takes Index again because removal shifts later steps down: with 5 steps and Index 2,
-        ' three passes each take item 2.
-        For j As Integer = Index To lGroups.Count - 1
-            Dim lGroup As HistoryGroup = Me.Groups.Item(Index)
+        ' Undoes every step from Index to the newest, newest first. The end is fixed on entry,
+        ' and each pass takes the last remaining step: with 5 steps and Index 2, the passes take
+        ' items 4, 3 and 2.
+        For j As Integer = lGroups.Count - 1 To Index Step -1
+            Dim lGroup As HistoryGroup = Me.Groups.Item(j)
             lRedo.Add(lGroup.Clone)
             lCtrlKind = CtrlIs.Undo
             lGroup.InvokeUndoGroup()
             lCtrlKind = CtrlIs.None
-            Me.Groups.RemoveAt(Index)
+            Me.Groups.RemoveAt(j)
         Next j
 
         If lRedo.Count = 0 Then
@@ -128,13 +128,13 @@ Public Class ManageUndoRedo : Implements IDisposable
     Public Sub Redo(ByVal Index As Integer)
         ' Same pattern as Undo: steps from Index to the newest redo step move back onto the
         ' undo list.
-        For j As Integer = Index To lRedo.Count - 1
-            Dim lGroup As HistoryGroup = Me.lRedo.Item(Index)
+        For j As Integer = lRedo.Count - 1 To Index Step -1
+            Dim lGroup As HistoryGroup = Me.lRedo.Item(j)
             lGroups.Add(lGroup.Clone)
             lCtrlKind = CtrlIs.Redo
             lGroup.InvokeRedoGroup()
             lCtrlKind = CtrlIs.None
-            Me.lRedo.RemoveAt(Index)
+            Me.lRedo.RemoveAt(j)
         Next j
         If Me.lRedo.Count = 0 Then
             RaiseEvent RedoItemNone(Me, New EventArgs)
