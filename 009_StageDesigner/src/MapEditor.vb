@@ -81,11 +81,13 @@ Public Class ChipPictureBox
             ' A placeholder is drawn when there is no chip info, no layer or no chip picture.
             If flgNotDraw Then
                 RenderBackScreen(g)
-                g.DrawString("空" & vbNewLine & "ﾁｯﾌﾟ", New Font("FixedSys", 9), Brushes.Black, New PointF(0, 0))
+                Using fnt As New Font("FixedSys", 9)
+                    g.DrawString("空" & vbNewLine & "ﾁｯﾌﾟ", fnt, Brushes.Black, New PointF(0, 0))
+                End Using
             End If
 
         Catch vE As Exception
-            Debugger.Break()
+            If Debugger.IsAttached Then Debugger.Break()
         Finally
             If g IsNot Nothing Then
                 g.Dispose()
