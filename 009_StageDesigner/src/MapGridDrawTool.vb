@@ -161,16 +161,16 @@ Public Class MapGridDrawTool
         Dim StartX, StartY, EndX, EndY As Integer
         Dim cnt As Integer
 
-        StartX = CInt(Math.Floor(setCamera.X / Me.ShowMapLayer.EditWidth))
-        StartY = CInt(Math.Floor(setCamera.Y / Me.ShowMapLayer.EditHeight))
-        EndX = CInt((setCamera.X + setCamera.RenderWidth) / Me.ShowMapLayer.EditWidth)
-        EndY = CInt((setCamera.Y + setCamera.RenderHeight) / Me.ShowMapLayer.EditHeight)
+        StartX = CInt(Math.Floor(setCamera.X / Me.lGridWidth))
+        StartY = CInt(Math.Floor(setCamera.Y / Me.lGridHeight))
+        EndX = CInt((setCamera.X + setCamera.RenderWidth) / Me.lGridWidth)
+        EndY = CInt((setCamera.Y + setCamera.RenderHeight) / Me.lGridHeight)
 
-        If EndX > Me.ShowMapLayer.EditCanvasWidth Then
-            EndX = Me.ShowMapLayer.EditCanvasWidth
+        If EndX > Me.GridLinesX.Length - 1 Then
+            EndX = Me.GridLinesX.Length - 1
         End If
-        If EndY > Me.ShowMapLayer.EditCanvasHeight Then
-            EndY = Me.ShowMapLayer.EditCanvasHeight
+        If EndY > Me.GridLinesY.Length - 1 Then
+            EndY = Me.GridLinesY.Length - 1
         End If
 
         ' Runs before drawing so a zoom change rebuilds the lines with the new thickness in this
@@ -202,10 +202,10 @@ Public Class MapGridDrawTool
         ' An end equal to the length is not clamped, but the loops below stop at End-1, so the
         ' upper index stays in range.
         If EndX > Me.GridPoint.GetLength(0) Then
-            EndX = Me.GridPoint.GetLength(0) - 1
+            EndX = Me.GridPoint.GetLength(0)
         End If
         If EndY > Me.GridPoint.GetLength(1) Then
-            EndY = Me.GridPoint.GetLength(1) - 1
+            EndY = Me.GridPoint.GetLength(1)
         End If
 
         Me.SetupLineWidth(setCamera)
