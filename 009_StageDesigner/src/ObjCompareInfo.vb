@@ -59,6 +59,8 @@ Public Class ObjCompareInfo
         Do
             Dim lineStr As String = io.ReadLine()
 
+            If lineStr Is Nothing Then Exit Do
+
             ' Lines after the terminator are ignored.
             If lineStr = CMD_END Then Exit Do
 
@@ -76,11 +78,13 @@ Public Class ObjCompareInfo
         ' A missing file leaves the items unchanged and raises no error.
         If IO.File.Exists(FileName) Then
             Dim Reader As New IO.StreamReader(FileName)
-            Dim readStr As String = Reader.ReadToEnd()
+            Try
+                Dim readStr As String = Reader.ReadToEnd()
 
-            Call InputLoadStr(readStr)
-
-            Reader.Close()
+                Call InputLoadStr(readStr)
+            Finally
+                Reader.Close()
+            End Try
         End If
     End Sub
 
