@@ -58,6 +58,7 @@ Public Class ObjectIO
         '2:ファイルへの書き込み
         Dim wFile As New System.IO.FileStream(FileName, IO.FileMode.Create)
         Dim wBin As New System.IO.BinaryWriter(wFile)
+        Try
 
         'イベントブロックの出力
         Dim expEventItem As New EventBlockIO(lEditProject, True, flgConflictMode, flgSameNameMode)
@@ -104,6 +105,10 @@ Public Class ObjectIO
         End If
 
         Return ExportItem
+        Finally
+            wBin.Close()
+            wFile.Close()
+        End Try
     End Function
 
     ''' <summary>共通データベース内の参照している列挙項目をチェックし、出力対象データに追加する</summary>
@@ -342,6 +347,7 @@ Public Class ObjectIO
                         AddItemFlag = False
                         setPicts.Add(p)
 
+                        chkBmp.Dispose()
                         Exit For
                     End If
                     chkBmp.Dispose()
@@ -358,7 +364,7 @@ Public Class ObjectIO
                     Else
                         setEx = "bmp"
                     End If
-                    Dim ofName As String = lEditProject.PictureRootPath & setObj.Name & "(Num_" & i & ")." & setEx
+                    Dim ofName As String = lEditProject.PictureRootPath & IO.Path.GetFileName(setObj.Name) & "(Num_" & i & ")." & setEx
                     Using fs As New System.IO.FileStream(ofName, IO.FileMode.Create)
                         setBmp.Save(fs, setBmp.RawFormat)
                     End Using
@@ -845,6 +851,8 @@ Public Class ObjectIO
 
                     makedObjInfo.Obj.EditSaved = False 'DBとイベント設定を行った後のステータスなので、強制的にfalseにする
                 End If
+                rReadBinary.Close()
+                rFile.Close()
             Next
 
             '読み込みに失敗した画像がある場合は、ここで再度画像IDの設定を行う
@@ -992,7 +1000,7 @@ Public Class ObjectIO
                 ReplaceObjId(mobj.Obj.ObjectDataBase, MadeObjInfos)
             End If
             For Each tevst In mobj.Obj.EventStartInformation
-                If tevst.Events IsNot Nothing Then
+                If tevst.Events IsNot Nothing AndAlso tevst.Events.Datas IsNot Nothing Then
                     ReplaceObjId(tevst.Events.Datas, MadeObjInfos)
                 End If
             Next
