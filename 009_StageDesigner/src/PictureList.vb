@@ -56,6 +56,7 @@ Public Class PictureList
         For index = 0 To Me.Items.Count - 1
             Me.Items(index).Selected = False
         Next index
+        Me.ClearSelected()
     End Sub
 
     Public Sub UpdateList()
