@@ -40,6 +40,8 @@ Public Class PlaySound
 
     Public Sub New()
         InitializeComponent()
+        ' Make the full 0..Maximum range reachable by dragging the bar.
+        scrVolume.LargeChange = 1
         ' The control starts disabled until a sound item is set.
         Me.Enabled = False
     End Sub
