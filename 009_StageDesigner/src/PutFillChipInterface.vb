@@ -49,6 +49,7 @@ Public Class PutFillChipInterface
         Static bMouseReleased As Boolean = False
         If Not MouseButton = Windows.Forms.MouseButtons.None Then
             Dim lps As PutChips = Nothing
+            Dim bGroupStarted As Boolean = False
             Try
                 If PutChip Is Nothing Then
                     If lI_FMapEdit.EditLayer.MapData(StartX, StartY) Is Nothing Then
@@ -67,6 +68,7 @@ Public Class PutFillChipInterface
                 End If
                 ' The whole fill is one history group, so a single undo reverts it.
                 Call lI_FMapEdit.MapEditHistory.GroupStart("ペンでチップ配置")
+                bGroupStarted = True
                 ' Cloned before anything is placed, because the first FillChip overwrites the
                 ' start cell. Every cell is compared against this copy.
                 lps = lI_FMapEdit.EditLayer.MapData(StartX, StartY).Clone
@@ -76,20 +78,27 @@ Public Class PutFillChipInterface
                 Dim lList As CounterList(Of FillInfo) = FillChip(StartX, StartY, PutChip, lps, SetTraffic)
 
                 ' Breadth-first queue: take the first entry, append its matching neighbours,
-                ' remove it. A cell queued twice is only placed again; its neighbours no longer
-                ' match by then, so it adds nothing.
+                ' remove it. A cell queued twice is skipped once it no longer matches, so it adds
+                ' nothing.
                 If lList.Count > 0 Then
                     Do
-                        Dim lList2 As CounterList(Of FillInfo) = FillChip(lList(0).PutX, lList(0).PutY, lList(0).putChip, lList(0).ChangeChip, lList(0).setTraffic)
-                        lList.AddRange(lList2)
+                        If lI_FMapEdit.EditLayer.MapData(lList(0).PutX, lList(0).PutY).EqualsChip(lList(0).ChangeChip) Then
+                            Dim lList2 As CounterList(Of FillInfo) = FillChip(lList(0).PutX, lList(0).PutY, lList(0).putChip, lList(0).ChangeChip, lList(0).setTraffic)
+                            lList.AddRange(lList2)
+                        End If
                         lList.RemoveAt(0)
                     Loop Until lList.Count = 0
                 End If
                 lI_FMapEdit.DrawEnable = True
 
+                bGroupStarted = False
                 Call lI_FMapEdit.MapEditHistory.GroupEnd()
                 lList = Nothing
             Catch
+                lI_FMapEdit.DrawEnable = True
+                If bGroupStarted Then
+                    Call lI_FMapEdit.MapEditHistory.GroupEnd()
+                End If
             End Try
         End If
     End Sub
