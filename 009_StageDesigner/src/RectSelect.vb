@@ -159,6 +159,10 @@ Public Class RectSelect : Implements IDisposable
                     lI_FMapEdit.SelectRect.Initialize()
                     moX = OFFSET_NONE '初期化モードに
                     moY = OFFSET_NONE '初期化モードに
+                ElseIf PushedButton = MouseButtons.None Then
+                    ' Releasing the button ends the move. The next grab captures a fresh offset.
+                    moX = OFFSET_NONE '初期化モードに
+                    moY = OFFSET_NONE '初期化モードに
                 End If
             Else
                 RaiseEvent ChangeDefaultCursor(Me, New System.EventArgs())

@@ -157,6 +157,18 @@ Public Class MapJobsTests
     End Sub
 
     <Fact>
+    Public Sub Move_ClickOutsideAfterTheDrop_LeavesTheSelectionWhereItWasDropped()
+        OpenNewMap()
+        Use(EditMapControl.EditMode.ChipPut_Rect, 1, 0)
+        Drag(5, 5, 60, 5)                    ' (0,0)-(1,0)
+        Use(EditMapControl.EditMode.ChipPut_Move)
+        Drag(5, 5, 60, 5)
+        Drag(10, 10, 106, 10)                ' 3 マス右へ
+        Click(200, 200)                      ' 外を左クリックすると選択は取り消され、落とした所に置かれる
+        Assert.Equal({"-", "-", "1,0", "1,0", "-"}, {Cell(0, 0), Cell(1, 0), Cell(3, 0), Cell(4, 0), Cell(6, 6)})
+    End Sub
+
+    <Fact>
     Public Sub TrafficMarks_LeftPutsOne_RightPutsZero()
         Dim eIF = OpenNewMap()
         Use(EditMapControl.EditMode.TrafficInfoPut)
