@@ -49,6 +49,7 @@ Public Class ReleaseGame
                 Exit Sub
             End If
             Dim frm As New frmWaitRelease
+            Try
             frm.TopMost = True
             frm.Show()
             ' Lets the wait form paint before the blocking copies start.
@@ -71,7 +72,6 @@ Public Class ReleaseGame
                 End While
             End If
 
-            Try
                 My.Computer.FileSystem.CopyDirectory(setProj.ProjectPath, savedir)
                 ' The project folder must hold a file named exactly like the project. This fails
                 ' if that file is missing or RunGame.prj already exists.
