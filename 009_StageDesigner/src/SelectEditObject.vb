@@ -166,29 +166,29 @@ Partial Public Class SelectEditObject
                             Case 1
                                 'マウスの移動分を足す
                                 wW += (-(MapPointX - lEditPutObject.X))
-                                lEditPutObject.X = MapPointX
+                                If wW > 10 Then lEditPutObject.X = MapPointX
                                 wH += (-(MapPointY - lEditPutObject.Y))
-                                lEditPutObject.Y = MapPointY
+                                If wH > 10 Then lEditPutObject.Y = MapPointY
                             Case 2
                                 wH += (-(MapPointY - lEditPutObject.Y))
-                                lEditPutObject.Y = MapPointY
+                                If wH > 10 Then lEditPutObject.Y = MapPointY
                             Case 3
                                 wH += (-(MapPointY - lEditPutObject.Y))
-                                lEditPutObject.Y = MapPointY
+                                If wH > 10 Then lEditPutObject.Y = MapPointY
                                 wW += (MapPointX - (lEditPutObject.X + lEditPutObject.Width))
                             Case 4
                                 ' The left edge moves while the right edge stays fixed: X =
                                 ' 100, Width = 50 and the pointer at 90 give width 60 and X =
                                 ' 90.
                                 wW += (-(MapPointX - lEditPutObject.X))
-                                lEditPutObject.X = MapPointX
+                                If wW > 10 Then lEditPutObject.X = MapPointX
                             Case 6
                                 ' The right edge moves while X stays fixed: X = 100, Width =
                                 ' 50 and the pointer at 170 give width 70.
                                 wW += (MapPointX - (lEditPutObject.X + lEditPutObject.Width))
                             Case 7
                                 wW += (-(MapPointX - lEditPutObject.X))
-                                lEditPutObject.X = MapPointX
+                                If wW > 10 Then lEditPutObject.X = MapPointX
                                 wH += (MapPointY - (lEditPutObject.Y + lEditPutObject.Height))
                             Case 8
                                 wH += (MapPointY - (lEditPutObject.Y + lEditPutObject.Height))
