@@ -51,7 +51,7 @@ Public Class SetEnumVal
             End If
         Next
         If Not isSeled Then
-            cmbEnumItems.Text = "値：" & lEditItem.Value
+            cmbEnumItems.SelectedIndex = cmbEnumItems.Items.Add("値：" & lEditItem.Value)
         End If
     End Sub
 
@@ -66,7 +66,7 @@ Public Class SetEnumVal
 
     Public ReadOnly Property SelectedEnumItem As RunEng.StageDataEnumItem
         Get
-            If cmbEnumItems.SelectedIndex >= 0 Then
+            If cmbEnumItems.SelectedIndex >= 0 AndAlso cmbEnumItems.SelectedIndex < lEditItem.EnumItem.Count Then
                 ' Combo indexes equal EnumItem indexes because UpdateList adds the names in list
                 ' order.
                 Return lEditItem.EnumItem.Item(cmbEnumItems.SelectedIndex)
@@ -94,6 +94,8 @@ Public Class SetEnumVal
     End Sub
 
     Private Sub cmbEnumItems_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEnumItems.SelectedIndexChanged
+        ' The raw value line added by Initialize is no enum item, so picking it sends nothing.
+        If SelectedEnumItem Is Nothing Then Exit Sub
         RaiseEvent SelectedEnumItemChanged(Me, New EventArgs)
     End Sub
 
