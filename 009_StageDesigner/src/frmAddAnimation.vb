@@ -71,6 +71,7 @@ Public Class frmAddAnimation
     End Sub
 
     Private Sub frmAddAnimation_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        flgStop = True
     End Sub
 
     Private Sub frmAddAnimation_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -215,7 +216,6 @@ Public Class frmAddAnimation
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Stops the preview loop in btnPlay even if validation below keeps the dialog open.
         flgStop = True
-        PushedButton = Buttons.OK
 
         ' At least one frame and a non-empty name are required. Exit Sub leaves the dialog open.
         If Me.EditAnimation Is Nothing OrElse Me.EditAnimation.AnimationRects.Count = 0 Then
@@ -228,6 +228,7 @@ Public Class frmAddAnimation
         End If
         Me.EditAnimation.Name = Me.txtName.Text
         'ダイアログを非表示にする()
+        PushedButton = Buttons.OK
         Me.Close()
     End Sub
     '-----------------------------------------------------------------------------------------------------------------------------------------
@@ -428,7 +429,8 @@ Public Class frmAddAnimation
 
         '----------アニメーションに追加　　---------'
         Dim possiblePush As Boolean = True   '追加できる状態かどうかを表すフラグ
-        If bufPicture.Width < e.X Or bufPicture.Width < e.Y Then Exit Sub
+        If bufPicture.Width < e.X Or bufPicture.Height < e.Y Then Exit Sub
+        If FrameSizeX = 0 Or FrameSizeY = 0 Then Exit Sub
         '実際のマップ座標を求める
         Dim DrawMapPos_X As Integer = ((e.X + ScrX.Value - OffsetX) \ FrameSizeX) * FrameSizeX + OffsetX
         Dim DrawMapPos_Y As Integer = ((e.Y + ScrY.Value - OffsetY) \ FrameSizeY) * FrameSizeY + OffsetY
@@ -439,7 +441,13 @@ Public Class frmAddAnimation
         If possiblePush = True Then
             ' Each new frame takes the milliseconds in txtFramePerSec at the time of the click.
             ' Frames already added keep their own time; btnSetWait changes those.
-            Me.EditAnimation.AnimationRects.Add(DrawMapPos_X, DrawMapPos_Y, FrameSizeX, FrameSizeY, CInt(txtFramePerSec.Text), -1)
+            Dim frameWait As Integer
+            Try
+                frameWait = CInt(txtFramePerSec.Text)
+            Catch
+                Exit Sub
+            End Try
+            Me.EditAnimation.AnimationRects.Add(DrawMapPos_X, DrawMapPos_Y, FrameSizeX, FrameSizeY, frameWait, -1)
 
             '描画を更新
             PutMarker()
@@ -653,7 +661,9 @@ Public Class frmAddAnimation
         UpdateFrameList()
         ' Only newSelectedIndex is selected again after the rebuild, so repeated clicks keep
         ' moving the same frame. It stays 0 when nothing moved.
-        lstFrame.Items.Item(newSelectedIndex).Selected = True
+        If newSelectedIndex < lstFrame.Items.Count Then
+            lstFrame.Items.Item(newSelectedIndex).Selected = True
+        End If
     End Sub
     Private Sub btnFrameUnder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFrameUnder.Click
         FrameChange(1)
