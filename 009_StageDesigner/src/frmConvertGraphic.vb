@@ -47,21 +47,25 @@ Public Class frmConvertGraphic
     ''' </summary>
     Private Sub Convert()
         Dim orgImage As Bitmap = New Bitmap(Me.convFileName)
-        Dim newImage As Bitmap
-        Dim Grap As Graphics
+        Dim newImage As Bitmap = Nothing
+        Dim Grap As Graphics = Nothing
 
-        Dim newSizeX As Integer = CInt(Math.Pow(2, Math.Ceiling(Math.Log(orgImage.Width, 2))))
-        Dim newSizeY As Integer = CInt(Math.Pow(2, Math.Ceiling(Math.Log(orgImage.Height, 2))))
-        newImage = New Bitmap(newSizeX, newSizeY)
-        Grap = Graphics.FromImage(newImage)
-        Grap.FillRectangle(Brushes.Black, 0, 0, newSizeX, newSizeY)
-        Grap.DrawImage(orgImage, 0, 0, orgImage.Width, orgImage.Height)
+        Try
+            Dim newSizeX As Integer = CInt(Math.Pow(2, Math.Ceiling(Math.Log(orgImage.Width, 2))))
+            Dim newSizeY As Integer = CInt(Math.Pow(2, Math.Ceiling(Math.Log(orgImage.Height, 2))))
+            newImage = New Bitmap(newSizeX, newSizeY)
+            Grap = Graphics.FromImage(newImage)
+            Grap.FillRectangle(Brushes.Black, 0, 0, newSizeX, newSizeY)
+            Grap.DrawImage(orgImage, 0, 0, orgImage.Width, orgImage.Height)
 
-        ' Saves beside the source, e.g. "a.png" gives "a.png_conv.bmp". The source file is never
-        ' written.
-        Me.lSaveFileName = Me.convFileName & "_conv.bmp"
-        newImage.Save(Me.lSaveFileName)
-        orgImage.Dispose()
-        Grap.Dispose()
+            ' Saves beside the source, e.g. "a.png" gives "a.png_conv.bmp". The source file is never
+            ' written.
+            Me.lSaveFileName = Me.convFileName & "_conv.bmp"
+            newImage.Save(Me.lSaveFileName)
+        Finally
+            If Grap IsNot Nothing Then Grap.Dispose()
+            If newImage IsNot Nothing Then newImage.Dispose()
+            orgImage.Dispose()
+        End Try
     End Sub
 End Class
