@@ -69,8 +69,8 @@ Public Class frmCreateBackPict
 
         Dim newBackPict As New MapChips(ChipPictures.SelectedPictureItem.ID, -2, True, modSizeX, modSizeY)
         newBackPict.Name = "(背景エディタ自動生成)" & lEditControl.EditMap.FileName & "の背景用マップチップ"
-        Projects.ChipPictures.Add(newBackPict, -1)
 
+        Dim vElayer As MapLayer = lEditControl.EditLayer
         Dim vIsAdded As Boolean = False
         'キャンバスのサイズを設定 (2行分余分に取る)
         vPictWidth = CInt(Projects.DisplaySizeWidth / modSizeX + 2)
@@ -120,10 +120,10 @@ Public Class frmCreateBackPict
             End If
             Exit Sub
         End Try
+        Projects.ChipPictures.Add(newBackPict, -1)
 
         'レイヤーの追加のロジックの中でエディットレイヤーを変えているので、ここで元に戻す
         '勝手にレイヤーが選択されてしまうとペースト設定等で面倒な事になる
-        Dim vElayer As MapLayer = lEditControl.EditLayer
         Dim isLastLayer As Boolean = False
         lEditControl.EditLayer = vLastLayer
         For vLyrCnt = 0 To vPictHeight - 1
@@ -143,6 +143,11 @@ Public Class frmCreateBackPict
         ' OK tells the caller that the layer was created.
         Me.DialogResult = DialogResult.OK
         Me.Close()
+    End Sub
+
+    Private Sub frmCreateBackPict_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If picPreview.Image IsNot Nothing Then picPreview.Image.Dispose()
+        picPreview.Image = Nothing
     End Sub
 
     Private Sub frmCreateBackPict_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
