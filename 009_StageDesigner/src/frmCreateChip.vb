@@ -129,6 +129,14 @@ Public Class frmCreateChip
     End Sub
 
     ''' <summary>
+    ''' フォーム破棄時、最後のプレビュー画像を解放する.
+    ''' </summary>
+    Private Sub frmCreateChip_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If picPreview.Image IsNot Nothing Then picPreview.Image.Dispose()
+        picPreview.Image = Nothing
+    End Sub
+
+    ''' <summary>
     ''' プレビュー画像クリック処理
     ''' </summary>
     Private Sub picPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picPreview.Click
