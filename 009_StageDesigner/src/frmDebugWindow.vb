@@ -113,6 +113,8 @@ Public Class frmDebugWindow
 
     Private Sub frmDebugWindow_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         GetInfoTimer.Enabled = False
+        ' The break callback is a delegate, so it is detached here by hand.
+        If lCtrlProject IsNot Nothing Then lCtrlProject.SendBreakPoint = Nothing
         ' Setting a WithEvents field to Nothing detaches its SendDebugMsg handler.
         lCtrlProject = Nothing
     End Sub
