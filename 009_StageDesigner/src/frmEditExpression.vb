@@ -268,8 +268,8 @@ Public Class frmEditExpression
                         Dim srcStr As String = setStr.Substring(iNext, 1)
 
                         ' A ")" at depth 0 also ends the term, so the new ")" lands inside the
-                        ' enclosing bracket.
-                        If (srcStr = OPERATOR_ADD Or srcStr = OPERATOR_SUBSTRUCT Or srcStr = CMD_BLOCKEND) And bCnt = 0 Then
+                        ' enclosing bracket. A sign right after *, /, ^ or % belongs to the term.
+                        If ((srcStr = OPERATOR_ADD Or srcStr = OPERATOR_SUBSTRUCT) And InStr(OPERATOR_MULTIPLICATION & OPERATOR_DIVISION & OPERATOR_POW & OPERATOR_MOD, GetBackStr(setStr, iNext)) = 0 Or srcStr = CMD_BLOCKEND) And bCnt = 0 Then
                             setStr = setStr.Insert(iNext, CMD_BLOCKEND)
                             ' The "(" was inserted before position i, so i moves one right to stay
                             ' on the same operator.
@@ -492,7 +492,9 @@ Public Class frmEditExpression
             Call ErrDiag.ClearErr()
 
             Dim cnt As Integer
-            Dim pCalcList As ProgCalcList = Me.lOutputEventParam.ProgramCalcList
+            ' The formula is built in a scratch list and copied over only when it is accepted.
+            Dim pCalcRoot As ProgCalc = New ProgCalc
+            Dim pCalcList As ProgCalcList = pCalcRoot.ChildCalcList
             Dim pCalcListStack As CounterList(Of ProgCalcList)
 
 
@@ -502,9 +504,6 @@ Public Class frmEditExpression
             pCalcListStack = New CounterList(Of ProgCalcList)
             cnt = 0
 
-            If Me.lOutputEventParam.ProgramCalcList.Count > 0 Then
-                Me.lOutputEventParam.ProgramCalcList.Clear()
-            End If
             pCalcListStack.Add(pCalcList)
 
             ' The rewritten string is parsed, but only the typed text is stored in CalcCommand.
@@ -725,6 +724,12 @@ Public Class frmEditExpression
             Else
                 '計算式のコマンドの中に参照するデータアイテムはリストに格納されているので、フォームを閉じる
                 ret = True
+                If Me.lOutputEventParam.ProgramCalcList.Count > 0 Then
+                    Me.lOutputEventParam.ProgramCalcList.Clear()
+                End If
+                For j As Integer = 0 To pCalcRoot.ChildCalcList.Count - 1
+                    Me.lOutputEventParam.ProgramCalcList.Add(pCalcRoot.ChildCalcList(j))
+                Next
                 ' On reopening, this text is renumbered by ResetDataItemTagIndex.
                 Me.lOutputEventParam.CalcCommand = txtInput.Text
             End If

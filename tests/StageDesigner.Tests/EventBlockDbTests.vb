@@ -235,6 +235,41 @@ Public Class EventBlockDbTests
         Assert.Equal(attack.StringTag, CType(attack.Events.Item(0).Parameter.lEditListItem(0).setValue, StageEventParam_EventStartItem).EventStartItemStringTag)
     End Sub
 
+    ''' <summary>計算リストを式の形（子リストは括弧）に戻します。</summary>
+    Private Shared Function CalcText(lst As CounterList(Of ProgCalc)) As String
+        Return String.Concat(lst.Select(Function(c) If(c.CalcDataKind = ProgCalc.DataKind.Child, "(" & CalcText(c.ChildCalcList) & ")",
+                                                    If(c.CalcDataKind = ProgCalc.DataKind.OperatorItem, "+-*/^%".Substring(c.CalcOperator, 1), CStr(c.Value)))))
+    End Function
+
+    <Fact>
+    Public Sub Expression_SignedNumberAfterMultiply_StaysInTheProductsBracket_AndInvalidEditLeavesTheOldList()
+        Dim p = OpenProject("E")
+        Dim hp = AddSharedItem(p, "HP")
+        Dim ed = NewObjectEditor(p, "hero")
+        Dim list = Events(p, "hero")
+        WhenShown(Of frmEditExpression)(Sub(f)
+                                            PickDataItem(hp)
+                                            Click(f, "btnSetInDataItem")
+                                            Ctl(Of TextBox)(f, "txtInput").Text = "1+2*-3"
+                                            Click(f, "btnAccept")
+                                        End Sub)
+        Click(ed, "btnAddCalc")
+        Dim calc = CType(list.Item(list.Count - 1).Parameter, StageEvent_IntDataBaseProgramCalc.Param_ProgramCalc)
+        Assert.Equal("1+(2*-3)", CalcText(calc.ProgramCalcList))
+
+        ' 直した式が誤りで受け付けられず、キャンセルしたときは元の計算のまま
+        Using dlg As New frmEditExpression(p, list, p.ObjectFileList.SearchObjFromName("hero"), calc)
+            WhenShown(Of frmEditExpression)(Sub(f)
+                                                Ctl(Of TextBox)(f, "txtInput").Text = "1+(2"
+                                                WhenShown(Of frmEditErrDiag)(Sub(d) d.Close())
+                                                Click(f, "btnAccept")
+                                                Click(f, "btnCancel")
+                                            End Sub)
+            dlg.ShowDialog()
+        End Using
+        Assert.Equal("1+(2*-3)", CalcText(calc.ProgramCalcList))
+    End Sub
+
     <Fact>
     Public Sub SharedDatabase_ItemsAndChildBase_AddMoveRetypeDelete_SavedAndReopened()
         Dim p = OpenProject("D")
