@@ -74,7 +74,7 @@ Public Class EditKey
         End Using
     End Sub
 
-    ''' <summary>frmEditKeyInfo は渡したキー情報をキャンセルでも書き換えるので、写しを渡して OK のときだけ書き戻す</summary>
+    ''' <summary>写しを渡して OK のときだけ書き戻す</summary>
     Private Sub EditSelectedKey()
         Dim ki As KeyDataBaseItem = SelectedKey
         If ki Is Nothing Then Exit Sub

@@ -11,7 +11,7 @@ Public Class frmEditKeyInfo
     End Enum
 
     Private lsetKeyInfo As KeyDataBaseItem
-    Private lPushedButton As Buttons
+    Private lPushedButton As Buttons = Buttons.Cancel
 
 #Region "キー入力関連の定数/静的変数定義"
     ''' <summary>
@@ -43,6 +43,16 @@ Public Class frmEditKeyInfo
     ''' キー設定ボタンが押されたかどうか。
     ''' </summary>
     Private flgSetKey As Boolean = False
+
+    ''' <summary>
+    ''' キー設定で押されたキーです。OK 時に反映します。
+    ''' </summary>
+    Private capturedKeyCode As System.Windows.Forms.Keys
+
+    ''' <summary>
+    ''' キー設定でキーが押されたかどうか。
+    ''' </summary>
+    Private flgKeyCaptured As Boolean = False
 #End Region
 
 
@@ -99,6 +109,12 @@ Public Class frmEditKeyInfo
     End Sub
 
     Private Sub SetInfo()
+        If lPushedButton <> Buttons.OK Then
+            Exit Sub
+        End If
+        If flgKeyCaptured Then
+            lsetKeyInfo.KeyCode = capturedKeyCode
+        End If
         lsetKeyInfo.KeyInformation = txtComment.Text
         lsetKeyInfo.Name = txtKeyName.Text
     End Sub
@@ -128,7 +144,8 @@ Public Class frmEditKeyInfo
             btnSetKey.Text = MSG_KEY_ACCEPT & e.KeyCode.ToString
             btnSetKey.BackColor = setKeyAcceptColor
             ' KeyCode carries no modifier flags, so Ctrl+A is stored as A.
-            lsetKeyInfo.KeyCode = e.KeyCode
+            capturedKeyCode = e.KeyCode
+            flgKeyCaptured = True
             flgSetKey = False
         End If
     End Sub
