@@ -402,7 +402,7 @@ Public Class frmEditRichText
                     lEditObject.CharSpeed = pspeed
                 End If
             Catch ex As Exception
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
             End Try
         End If
 
@@ -543,8 +543,9 @@ Public Class frmEditRichText
                 ' The new item's index is Count - 1 after the Add, which matches the number
                 ' printed in the placeholder.
                 DataItemList.Add(selectDialog.EditParameter)
-                rtbEditText.Text = rtbEditText.Text.Insert(rtbEditText.SelectionStart, CMD_DATAITEM_START & DataItemList.Count - 1 & CMD_DATAITEM_ADDREND & _
-                                                       selectDialog.SelectedDataItem.Name & CMD_DATAITEM_END)
+                rtbEditText.SelectionLength = 0
+                rtbEditText.SelectedText = CMD_DATAITEM_START & DataItemList.Count - 1 & CMD_DATAITEM_ADDREND & _
+                                                       selectDialog.SelectedDataItem.Name & CMD_DATAITEM_END
             End If
         End Using
     End Sub
@@ -569,7 +570,7 @@ Public Class frmEditRichText
     Private Sub btnAccept_Click(sender As System.Object, e As System.EventArgs) Handles btnAccept.Click
         ' The dialog stays open when conversion fails on a forbidden character.
         If UpdateText(False) Then
-            If flgInitializing = True Then
+            If Not lEditObject Is Nothing Then
                 If flgAccept = False Then
                     lEditObject.ShowString(False, Nothing) = oldString
                 End If
@@ -580,7 +581,7 @@ Public Class frmEditRichText
     End Sub
 
     Private Sub btnCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnCancel.Click
-        If flgInitializing = True Then
+        If Not lEditObject Is Nothing Then
             '-- 実行前の状態に戻す
             lEditObject.ShowString(False, Nothing) = oldString
         End If
@@ -593,6 +594,8 @@ Public Class frmEditRichText
     Private Sub txtOffsetX_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtOffsetX.TextChanged
         If flgInitializing = False And flgClose = False Then
             Try
+                Dim buf As Integer
+                If txtOffsetX.Text <> "" Then buf = CInt(txtOffsetX.Text)
                 txtOffsetX.BackColor = Color.White
             Catch ex As Exception
                 txtOffsetX.BackColor = Color.Orange
@@ -603,6 +606,8 @@ Public Class frmEditRichText
     Private Sub txtOffsetY_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtOffsetY.TextChanged
         If flgInitializing = False And flgClose = False Then
             Try
+                Dim buf As Integer
+                If txtOffsetY.Text <> "" Then buf = CInt(txtOffsetY.Text)
                 txtOffsetY.BackColor = Color.White
             Catch ex As Exception
                 txtOffsetY.BackColor = Color.Orange
