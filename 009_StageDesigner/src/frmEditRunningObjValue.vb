@@ -180,7 +180,7 @@ Public Class frmEditRunningObjValue
         Select Case e.ColumnIndex
             Case 1
                 lRunRect.Name = e.InputText
-                lEditRect.Name = e.InputText
+                If lEditRect IsNot Nothing Then lEditRect.Name = e.InputText
             Case 2
                 ' The text is converted on assignment. Text that won't convert throws before the
                 ' running value changes, and the error is swallowed, so the cell is not rejected
