@@ -8,7 +8,7 @@ Public Class frmGameSystemSettings
     End Enum
 
     Private lEditProject As Projects
-    Private lPushedButton As Buttons
+    Private lPushedButton As Buttons = Buttons.Cancel
 
     Public Property EditProject() As Projects
         Set(value As Projects)
@@ -65,7 +65,7 @@ Public Class frmGameSystemSettings
 
     ''' <summary>
     ''' Writes each setting as it goes. Returns False only when the custom size fails to parse; the
-    ''' width may already be stored by then, and zoom, start map and gravity are left as they were.
+    ''' size is then not stored, and zoom, start map and gravity are left as they were.
     ''' </summary>
     Private Function SetValue() As Boolean
         '表示領域設定
@@ -78,8 +78,10 @@ Public Class frmGameSystemSettings
         Else
             '任意の値を設定
             Try
-                Projects.DisplaySizeWidth = CInt(Me.txtDisplaySizeX.Text)
-                Projects.DisplaySizeHeight = CInt(Me.txtDisplaySizeY.Text)
+                Dim w As Integer = CInt(Me.txtDisplaySizeX.Text)
+                Dim h As Integer = CInt(Me.txtDisplaySizeY.Text)
+                Projects.DisplaySizeWidth = w
+                Projects.DisplaySizeHeight = h
             Catch ex As Exception
                 MessageBox.Show("画面サイズを半角数字で正しく入力してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
@@ -130,10 +132,13 @@ Public Class frmGameSystemSettings
     End Function
 
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
+        If Not SetValue() Then
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Return
+        End If
         Me.lPushedButton = Buttons.OK
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        ' DialogResult is already OK here, so the dialog closes as OK whatever SetValue returns.
-        SetValue()
+        ' The dialog closes as OK only when SetValue succeeds.
         Me.Close()
     End Sub
 

@@ -230,6 +230,32 @@ Public Class ProjectJobsTests
         p.Dispose()
     End Sub
 
+    ''' <summary>任意の画面サイズに数字でない値を入れて OK を押すと、エラーのあとも設定画面は開いたままで、直して OK を押すと全部が入ります。</summary>
+    <Fact>
+    Public Sub GameSystemSettings_BadCustomSize_StaysOpenUntilFixed()
+        Dim p As New Projects(IO.Path.Combine(lDir, "Bad", "Bad.prj"), True, True)
+        Projects.DisplaySizeWidth = 0 : Projects.DisplaySizeHeight = 0 : Projects.GravityAcceleration = 0
+        Answer("frmGameSystemSettings", Sub(f)
+                                            DirectCast(Item(f, "rdoScreenSizeSet"), RadioButton).Checked = True
+                                            Item(f, "txtDisplaySizeX").Text = "400"
+                                            Item(f, "txtDisplaySizeY").Text = "abc"
+                                            Item(f, "txtGravityAcceleration").Text = "0.5"
+                                            Click(f, "btnOK")
+                                        End Sub)
+        Answer("MessageBoxForm", Sub(f) Click(f, "OK"))
+        Answer("frmGameSystemSettings", Sub(f)
+                                            Item(f, "txtDisplaySizeY").Text = "300"
+                                            Click(f, "btnOK")
+                                        End Sub)
+        Using diag As New frmGameSystemSettings With {.EditProject = p}
+            diag.ShowDialog()
+            Assert.Equal(frmGameSystemSettings.Buttons.OK, diag.PushedButton)
+        End Using
+        Assert.Equal({400, 300}, {Projects.DisplaySizeWidth, Projects.DisplaySizeHeight})
+        Assert.Equal(0.5, Projects.GravityAcceleration)
+        p.Dispose()
+    End Sub
+
     ''' <summary>エディタ設定は Settings\ に書かれ、次の起動（Load）で読み戻されます。</summary>
     <Fact>
     Public Sub EditSettings_WrittenUnderSettings_ReadBackAtNextStart()
