@@ -134,7 +134,7 @@ Partial Class frmLayerPropertyDialog
         'btnSetLayerSizeFromMap
         '
         Me.btnSetLayerSizeFromMap.BackColor = System.Drawing.Color.Khaki
-        Me.btnSetLayerSizeFromMap.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnSetLayerSizeFromMap.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnSetLayerSizeFromMap.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnSetLayerSizeFromMap.Font = New System.Drawing.Font("MS UI Gothic", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.btnSetLayerSizeFromMap.Location = New System.Drawing.Point(132, 64)
