@@ -88,7 +88,7 @@ Public Class frmLayerPropertyDialog
             ' or NaN result, which CInt rejects by throwing.
             setEditVerticalCount = CInt(Math.Ceiling(setCampusHeight / EditHeight))
 
-            If setEditHorizontalCount + 2 > setCampusWidth Or setEditVerticalCount + 2 > setCampusHeight And chkInfinityMap.Checked Then
+            If (setEditHorizontalCount + 2 > setCampusWidth Or setEditVerticalCount + 2 > setCampusHeight) And chkInfinityMap.Checked Then
                 MessageBox.Show("レイヤーの大きさが不足しています。" & vbCrLf & _
                     "縦：" & (setEditVerticalCount + 2) & "　横：" & (setEditHorizontalCount + 2) & "以上に設定してください。" & vbCrLf & _
                     "-------------------------------------------------------------" & vbCrLf & _
@@ -209,8 +209,12 @@ Public Class frmLayerPropertyDialog
 
     Private Sub btnSetLayerSizeFromMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetLayerSizeFromMap.Click
         ' Map size divided by the edit unit, rounded down, for example 650 / 32 = 20.3 becomes 20.
-        txtCampusWidth.Text = CStr(Math.Floor(EditLayer.ParentMap.CampusWidth / CInt(txtEditWidth.Text)))
-        txtCampusHeight.Text = CStr(Math.Floor(EditLayer.ParentMap.CampusHeight / CInt(txtEditHeight.Text)))
+        Try
+            txtCampusWidth.Text = CStr(Math.Floor(EditLayer.ParentMap.CampusWidth / CInt(txtEditWidth.Text)))
+            txtCampusHeight.Text = CStr(Math.Floor(EditLayer.ParentMap.CampusHeight / CInt(txtEditHeight.Text)))
+        Catch
+            MessageBox.Show("入力内容に不備があります。確認してください。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub txtScrollWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtScrollWeight.TextChanged
