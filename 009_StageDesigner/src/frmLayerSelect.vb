@@ -84,6 +84,7 @@ Public Class frmLayerSelect
             lEditMap = value
             ' Selection is not kept because row indices from the previous map do not apply to the
             ' new one.
+            SelMapLayer = Nothing
             UpdateLayerList(False)
         End Set
     End Property
@@ -493,8 +494,12 @@ Public Class frmLayerSelect
         If SelMapLayer Is Nothing Then Exit Sub
         If lEditControl Is Nothing Then Exit Sub
 
-        ' A new dialog is created on each call and shown modeless, so this window stays usable.
+        ' A new dialog is created when none is open and shown modeless, so this window stays usable.
         ' The dialog is disposed in the SettingComplete handler.
+        If frmLayerPropDiag IsNot Nothing AndAlso Not frmLayerPropDiag.IsDisposed Then
+            frmLayerPropDiag.Activate()
+            Exit Sub
+        End If
         frmLayerPropDiag = New frmLayerPropertyDialog(SelMapLayer, lEditControl)
 
         'ロックの設定（ダイアログ表示中）
