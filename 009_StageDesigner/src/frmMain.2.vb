@@ -114,6 +114,7 @@ Partial Public Class frmMain
             End Select
             ' Reached only when the loop goes round again. Every Exit While skips this line, so
             ' opnproj still holds the last dialog for the NewProjectButton check below.
+            opnproj.Dispose()
             opnproj = Nothing
         End While
 
