@@ -75,6 +75,7 @@ Partial Public Class frmMain
     End Sub
     'オブジェクトセット部分のタブ切り替え（補正処理）
     Private Sub tbcObjectSet_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbcObjectSet.SelectedIndexChanged
+        ChangeEditObjectTab()
         If tbcObjectSet.SelectedTab Is tbpObjectInfo Then EditObjectInformation.Render()
     End Sub
 
@@ -83,8 +84,6 @@ Partial Public Class frmMain
         ' the object tab fixed during that edit.
         If tabObjectSet_ChangeProhibit Then
             e.Cancel = True
-        Else
-            ChangeEditObjectTab()
         End If
 
 
@@ -211,7 +210,11 @@ Partial Public Class frmMain
 
     Private Sub EditHitLineUI_FindHitLineRequest(ByVal sender As System.Object, ByVal e As FindHitLineEventArgs) Handles EditHitLineUI.FindHitLineRequest
         Dim StartPoint As New Point
-        StartPoint.X = e.findLine.StartPosX
+        If e.findLine.StartPosX < e.findLine.EndPosX Then
+            StartPoint.X = e.findLine.StartPosX
+        Else
+            StartPoint.X = e.findLine.EndPosX
+        End If
 
         If e.findLine.StartPosY < e.findLine.EndPosY Then
             StartPoint.Y = e.findLine.StartPosY
@@ -222,8 +225,8 @@ Partial Public Class frmMain
         Dim width As Integer = Math.Abs(e.findLine.EndPosX - e.findLine.StartPosX)
         Dim height As Integer = Math.Abs(e.findLine.EndPosY - e.findLine.StartPosY)
 
-        ' The Y start is the smaller of the two endpoints, so adding half the height lands on the
-        ' midpoint. Example: start (10,50), end (30,20) gives StartPoint (10,20), width 20, height
+        ' The X and Y starts are the smaller of the two endpoints, so adding half the width and
+        ' height lands on the midpoint. Example: start (10,50), end (30,20) gives StartPoint (10,20), width 20, height
         ' 30, centre (20,35).
         SelectedMapTool.SeePoint(StartPoint.X + (width / 2), StartPoint.Y + (height / 2))
     End Sub
