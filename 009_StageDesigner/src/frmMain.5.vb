@@ -47,12 +47,12 @@ Partial Public Class frmMain
 
     Private Sub mnuNewChk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim up_client As New WebClient
+            Using up_client As New WebClient
 
-            '最新版情報ダウンロード
-            up_client.DownloadFile("http://updates.example/StgUpInfo.txt", "UpChk")
+                '最新版情報ダウンロード
+                up_client.DownloadFile("http://updates.example/StgUpInfo.txt", "UpChk")
 
-            up_client.Dispose()
+            End Using
             '取得に成功していた場合
             If System.IO.File.Exists("UpChk") Then
 
@@ -74,7 +74,7 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             '何らかの理由でエラー
-            Stop
+            MessageBox.Show("最新版情報の取得に失敗しました" & vbCrLf & ex.Message)
         End Try
     End Sub
 
