@@ -41,16 +41,18 @@ Public Class frmMapProperty
     'データをコントロールから反映
     Private Sub AcceptEditInfo()
         Try
-            ' Any exception here skips the group and camera assignments and shows the error
-            ' message instead.
+            ' Any exception here skips the remaining assignments, shows the error
+            ' message and keeps the dialog open.
+            Dim selGroupId = Me.MapGroupUI.SelectedGroupItem.ID
             lEditMap.ChangeMapSize(txtEditMapWidth.Text, Me.txtEditMapHeight.Text)
             ' Group IDs below 1 leave the map's current group unchanged.
-            If Me.MapGroupUI.SelectedGroupItem.ID >= 1 Then
-                lEditMap.GroupId = MapGroupUI.SelectedGroupItem.ID
+            If selGroupId >= 1 Then
+                lEditMap.GroupId = selGroupId
             End If
 
             '操作系
             Me.EditMap.LockCameraEnable = Me.chkLockCamera.Checked
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MessageBox.Show("設定項目に不備がありました。設定をしなおしてください。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -58,10 +60,11 @@ Public Class frmMapProperty
 
     'OKを押した場合、情報を編集マップに反映
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Me.DialogResult = Windows.Forms.DialogResult.OK
         'データの反映
         AcceptEditInfo()
-        Me.Close()
+        If Me.DialogResult = Windows.Forms.DialogResult.OK Then
+            Me.Close()
+        End If
     End Sub
 
     'キャンセルの場合、閉じる（変更しない)

@@ -305,6 +305,30 @@ Public Class MapJobsTests
         Assert.Equal({12, 8, 12 * 32, cave.ID}, {eIF.EditMap.EditCampusWidth, eIF.EditMap.EditCampusHeight, eIF.EditMap.CampusWidth, eIF.EditMap.GroupId})
     End Sub
 
+    ''' <summary>マップの大きさに数字でない値を入れて OK を押すと、エラーのあともダイアログは開いたままで、直して OK を押すと入ります。</summary>
+    <Fact>
+    Public Sub MapProperty_NonNumericSize_StaysOpenUntilFixed()
+        Dim eIF = OpenNewMap()
+        Dim p As Projects = MapEditInterface.EditProjects
+        Dim cave As New MapGroupDataItem With {.Name = "洞窟"}
+        p.MapGroups.Add(cave)
+        Using f As New frmMapProperty(eIF.EditMap, p)
+            AddHandler f.Shown, Sub()
+                                    Find(Of EditMapGroup)(f, "MapGroupUI").SelectedGroupItem = cave
+                                    Find(Of TextBox)(f, "txtEditMapWidth").Text = "abc"
+                                    AnswerMessage()
+                                    Find(Of Button)(f, "btnOK").PerformClick()
+                                    WhenShown(Of frmMapProperty)(Sub(g)
+                                                                     Find(Of TextBox)(g, "txtEditMapWidth").Text = "12"
+                                                                     Find(Of Button)(g, "btnOK").PerformClick()
+                                                                 End Sub)
+                                End Sub
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+        End Using
+        StopWaiting()
+        Assert.Equal({12, cave.ID}, {eIF.EditMap.EditCampusWidth, eIF.EditMap.GroupId})
+    End Sub
+
     <Fact>
     Public Sub MapGroups_RankUpSwapsOrder_AndIsSavedWithProject()
         OpenNewMap()
