@@ -89,7 +89,7 @@ Partial Class frmNewMap
         'btnCancel
         '
         Me.btnCancel.BackColor = System.Drawing.Color.Gold
-        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnCancel.Location = New System.Drawing.Point(328, 8)
         Me.btnCancel.Name = "btnCancel"

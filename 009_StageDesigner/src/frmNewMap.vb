@@ -33,7 +33,7 @@ Public Class frmNewMap
     Dim NowPage As Integer = 1
 
     '入力情報破棄フラグ
-    Dim flgClosing As Boolean = True
+    Dim flgClosing As Boolean = False
     Dim flgCanceling As Boolean = False
 
     '=============================================
@@ -106,7 +106,6 @@ Public Class frmNewMap
         ' The page number is advanced first. Each branch below then checks the input of the page
         ' just left, and steps back by one when that input is rejected.
         NowPage = NowPage + 1  'ページ番号を１進める
-        If NowPage = 4 Then btnNext.Text = "決定" Else btnNext.Text = "進む"
         If NowPage = 2 Then '入力値範囲チェック
 
             If txtMapName.Text = "" Then
@@ -198,6 +197,7 @@ Public Class frmNewMap
         If NowPage >= 4 Then
             NowPage = 4
         End If
+        If NowPage = 4 Then btnNext.Text = "決定" Else btnNext.Text = "進む"
 
         Call PageChange()
     End Sub
