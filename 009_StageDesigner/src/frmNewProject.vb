@@ -35,8 +35,9 @@ Public Class frmNewProject
     '参照ボタンクリック時
     Private Sub btnRef_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRef.Click
         Using ff As New FolderBrowserDialog
-            ff.ShowDialog()
-            txtProjectPath.Text = ff.SelectedPath
+            If ff.ShowDialog() = DialogResult.OK Then
+                txtProjectPath.Text = ff.SelectedPath
+            End If
         End Using
     End Sub
 
