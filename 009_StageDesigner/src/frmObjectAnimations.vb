@@ -4,7 +4,7 @@
 Public Class frmObjectAnimations
     Private lEditObject As RunEng.MapObjects                            'この手続きで編集されるオブジェクト
     Private lSelectedAnimation As RunEng.ObjectAnimationInfo            'ダイアログ終了後に選択されたアニメーションを格納する変数
-    Private lPushedButton As Buttons                                    'ダイアログ終了時に押されたボタン
+    Private lPushedButton As Buttons = Buttons.Cancel                   'ダイアログ終了時に押されたボタン
 
     ''' <summary>
     ''' 選択された項目
