@@ -200,9 +200,19 @@ Partial Public Class frmRunGame
 
             GC.Collect()
 
+            ' Reset only by the instance that created a thread, so a new test play can start.
+            flgRun = False
+        Else
+            If frmDebugTool Is Nothing = False Then
+                frmDebugTool.Dispose()
+            End If
+
+            ' Disposing runs ExitGame, which clears Shared running state, so it is skipped while
+            ' another test play runs.
+            If playGameProject Is Nothing = False AndAlso flgRun = False Then
+                playGameProject.Dispose()
+            End If
         End If
-        ' Reset on every disposal, so a new test play can start.
-        flgRun = False
     End Sub
 
 
