@@ -176,12 +176,15 @@ Public Class frmRunningErrorInformation
 
     Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click
 
+        Dim myClient As System.Net.WebClient = Nothing
+        Dim sha256 As System.Security.Cryptography.SHA256CryptoServiceProvider = Nothing
+
         Try
 
             ' 送信先のアドレス（設定 BugReportURL）
             Dim strURL As String = My.Settings.BugReportURL
 
-            Dim myClient As New System.Net.WebClient()
+            myClient = New System.Net.WebClient()
 
             ' クエリを追加
             Dim myQuery As New System.Collections.Specialized.NameValueCollection()
@@ -190,10 +193,10 @@ Public Class frmRunningErrorInformation
             Dim encyptstr As String
             Dim bytes As Byte()
             Dim encbytes As Byte()
-            Dim sha256 As New System.Security.Cryptography.SHA256CryptoServiceProvider()
-            ' The key changes each local day. The "/" in the format becomes the current culture's
-            ' date separator, so the server must build the same string from the same date.
-            encyptstr = Microsoft.VisualBasic.Now().ToString("yyyy/MM/dd") + "YOUR_SHARED_SECRET"
+            sha256 = New System.Security.Cryptography.SHA256CryptoServiceProvider()
+            ' The key changes each local day. The format uses the invariant culture, so "/" stays a
+            ' slash, and the server must build the same string from the same date.
+            encyptstr = Microsoft.VisualBasic.Now().ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture) + "YOUR_SHARED_SECRET"
             bytes = System.Text.Encoding.UTF8.GetBytes(encyptstr)
             encbytes = sha256.ComputeHash(bytes)
             Dim sbEncyptKey As New System.Text.StringBuilder()
@@ -234,6 +237,9 @@ Public Class frmRunningErrorInformation
         Catch
             ' Any exception, such as a network error or an HTTP error status, ends up here.
             MessageBox.Show("申し訳ありません。送信に失敗しました。" + vbCrLf + "一時的にサーバーに接続できていない可能性があります。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If myClient IsNot Nothing Then myClient.Dispose()
+            If sha256 IsNot Nothing Then CType(sha256, System.IDisposable).Dispose()
         End Try
 
         ' The form closes whether or not the send succeeded.
