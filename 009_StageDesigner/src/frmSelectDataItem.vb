@@ -240,6 +240,7 @@ Public Class frmSelectDataItem
         treSelectDataItem.Enabled = True
         Me.lEditParam.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
         treSelectDataItem.EditDataBase = refBase
+        cmbUseDataBase_SelectedIndexChanged(cmbUseDataBase, EventArgs.Empty)
 
     End Sub
 
@@ -294,8 +295,10 @@ Public Class frmSelectDataItem
     ''<summary>OKボタンを押した場合の動作</summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         lSelectedDataItem = treSelectDataItem.SelectedDataItem
-        DialogResult = System.Windows.Forms.DialogResult.OK
-        If Me.SetDataAccept Then Me.Close()
+        If Me.SetDataAccept Then
+            DialogResult = System.Windows.Forms.DialogResult.OK
+            Me.Close()
+        End If
 
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -306,12 +309,14 @@ Public Class frmSelectDataItem
 
     ''' <summary>
     ''' Writes the current selection into lEditParam. With nothing selected, the item already in
-    ''' lEditParam stays as it was. Returns True in every path shown.
+    ''' lEditParam stays as it was. Returns False, keeping the dialog open, when array mode has no
+    ''' database selected; otherwise returns True.
     ''' </summary>
     Private Function SetDataAccept() As Boolean
         Dim AllowToClose As Boolean = True
         If flgDataBaseOnly = False Then
             If chkUseArray.Checked Then
+                If treSelectDataItem.SelectedDataBase Is Nothing Then Return False
                 lEditParam.ArrayMode = True
 
                 Try
@@ -377,18 +382,18 @@ Public Class frmSelectDataItem
             Using lSelect As New frmSelectDataItem(lEditProject, lEditEventList, lEditObject, Nothing, False)
                 lSelect.SetFilter(StageDatabaseItem.DataType.None, EventParameter.EditEventItem.FILTER_VALUE)
                 lSelect.IndexSelectEnable = False
-                If lSelect.ShowDialog() = Windows.Forms.DialogResult.OK And lSelect.DataItemUsing Then
+                If lSelect.ShowDialog() = Windows.Forms.DialogResult.OK And lSelect.DataItemUsing AndAlso lSelect.EditParameter.ReferenceDataItem IsNot Nothing Then
                     'データアイテムが選択されている場合はインデックスを設定する
                     bufDataIndexFromDataItem = lSelect.EditParameter
                     ' The label shows the name of the data item chosen in the nested dialog.
                     lblIndexDataItemInfo.Text = "データアイテム：" & lSelect.EditParameter.ReferenceDataItem.Name & "を使用"
+                    ' txtDataIndex.Enabled doubles as the state flag: disabled means the index comes from
+                    ' a data item, and the next click takes the Else branch and clears it.
+                    btnSetIndexFromDataItem.Text = "データアイテムの使用を解除"
+                    txtDataIndex.Text = ""
+                    txtDataIndex.Enabled = False
                 End If
             End Using
-            ' txtDataIndex.Enabled doubles as the state flag: disabled means the index comes from
-            ' a data item, and the next click takes the Else branch and clears it.
-            btnSetIndexFromDataItem.Text = "データアイテムの使用を解除"
-            txtDataIndex.Text = ""
-            txtDataIndex.Enabled = False
         Else
             bufDataIndexFromDataItem = Nothing
             btnSetIndexFromDataItem.Text = "データアイテムから設定"

@@ -357,6 +357,28 @@ Public Class EventBlockDbTests
         Assert.Equal("Count", Ctl(Of StageDataBaseViewEx)(local, "treDataBaseView").SelectedDataItem?.Name)
     End Sub
 
+    ''' <summary>配列として使う設定でデータベースを選ばずに OK を押しても閉じず、パラメータも配列にはなりません。</summary>
+    <Fact>
+    Public Sub SelectDataItem_ArrayModeWithoutDatabase_StaysOpen()
+        Dim p = OpenProject("Arr")
+        Dim stillOpen As Boolean = False
+        Using f As New frmSelectDataItem(p)
+            AddHandler f.Shown, Sub()
+                                    Ctl(Of CheckBox)(f, "chkUseArray").Checked = True
+                                    Ctl(Of StageDataBaseView)(f, "treSelectDataItem").SelectedNode = Nothing
+                                    Click(f, "btnOK")
+                                    WhenShown(Of frmSelectDataItem)(Sub(g)
+                                                                        stillOpen = True
+                                                                        Click(g, "btnCancel")
+                                                                    End Sub)
+                                End Sub
+            Assert.Equal(DialogResult.Cancel, f.ShowDialog())
+            Assert.True(stillOpen)
+            Assert.False(f.EditParameter.ArrayMode)
+        End Using
+        StopWaiting()
+    End Sub
+
     <Fact>
     Public Sub ObjectDatabaseItem_CopiedIntoTheEventDatabase_WhenPastedToAnotherObject()
         Dim p = OpenProject("C")
