@@ -8,6 +8,9 @@ Public Class frmSetConflictMode_ObjIO
     Private setSameNameMode As SameNameMode
     Private setConnectMode As Boolean
 
+    ' Whether the caller allows the skip choice to be changed.
+    Private skipSettingAllowed As Boolean
+
 
     Public Sub New(ByVal inputName As String, ByVal flgSkipSettingMode As Boolean)
 
@@ -16,6 +19,7 @@ Public Class frmSetConflictMode_ObjIO
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         grpSameName.Text = "同一名称の" & inputName & "が取り込まれようとしたとき"
+        skipSettingAllowed = flgSkipSettingMode
         grpSkip.Enabled = flgSkipSettingMode
 
     End Sub
@@ -139,6 +143,6 @@ Public Class frmSetConflictMode_ObjIO
     Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         ' Importing everything skips nothing, so the skip choice is greyed out while it is
         ' selected.
-        grpSkip.Enabled = Not (RadioButton1.Checked)
+        grpSkip.Enabled = skipSettingAllowed AndAlso Not (RadioButton1.Checked)
     End Sub
 End Class
