@@ -35,11 +35,12 @@ Public Class frmSetPutObject
     Private Sub lstMap_AfterSelect(sender As System.Object, e As System.Windows.Forms.TreeViewEventArgs) Handles lstMap.AfterSelect
         ' The previous map is disposed before it is replaced, so the dialog holds only one open
         ' map.
-        If lRefMap IsNot Nothing Then
-            lRefMap.Dispose()
-        End If
-        lRefMap = Me.lstMap.SelectedMap
-        If lRefMap IsNot Nothing Then
+        Dim lNewMap As RunEng.Maps = Me.lstMap.SelectedMap
+        If lNewMap IsNot Nothing Then
+            If lRefMap IsNot Nothing Then
+                lRefMap.Dispose()
+            End If
+            lRefMap = lNewMap
             Me.lstPutObjects.ReferenceMap = lRefMap
         End If
     End Sub
