@@ -50,7 +50,7 @@ Public Class frmVerDiffDiag
             My.Computer.FileSystem.CopyDirectory(lProjectDirPath, CreatePath)
 
             '作り終ったら、移動する
-            IO.Directory.Move(CreatePath, GoalPath)
+            My.Computer.FileSystem.MoveDirectory(CreatePath, GoalPath)
 
             MessageBox.Show("コピーが完了しました。バックアップしたプロジェクトフォルダは、" & vbCrLf &
                             "元のプロジェクトフォルダ内の" & lDirName & "フォルダに" & vbCrLf &
@@ -66,7 +66,7 @@ Public Class frmVerDiffDiag
                     ' Cleanup removes only the staging copy under the startup folder.
                     IO.Directory.Delete(CreatePath, True)
                 Catch ex2 As Exception
-                    Debugger.Break()
+                    If Debugger.IsAttached Then Debugger.Break()
                 End Try
             End If
         End Try
