@@ -113,9 +113,16 @@ Public Class lstPutObjs
                 Next
                 lSelectedPutObjEnable = True
             Catch
-                ' The rebuild reselects by row index, so lSelectedPutObject can end up as another
-                ' object than value.
-                Me.UpdateObjectList()
+                ' The rows are rebuilt without a selection, then the row holding value is selected.
+                Me.UpdateObjectList(True)
+                lSelectedPutObjEnable = False
+                For i As Integer = 0 To Me.Items.Count - 1
+                    If Me.Items(i).Tag Is lSelectedPutObject Then
+                        Me.Items(i).Selected = True
+                        Me.Items(i).BackColor = lSelectColor
+                    End If
+                Next
+                lSelectedPutObjEnable = True
             End Try
         End Set
     End Property
@@ -276,6 +283,7 @@ Public Class lstPutObjs
     Private Sub lstPut_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.SelectedIndexChanged
         If lSelectedPutObjEnable = False Then Exit Sub
 
+        Dim notifyChanged As Boolean = False
         Try
             For idx As Integer = 0 To Me.Items.Count - 1
                 Me.Items(idx).BackColor = Color.White
@@ -287,7 +295,7 @@ Public Class lstPutObjs
             Next
 
             '選択地形変更通知
-            RaiseEvent SelectedObjChanged(Me, New EventArgs)
+            notifyChanged = True
         Catch
             ' With refMap Nothing nothing is done here.
             If refMap IsNot Nothing Then
@@ -308,6 +316,8 @@ Public Class lstPutObjs
                 End If
             End If
         End Try
+
+        If notifyChanged Then RaiseEvent SelectedObjChanged(Me, New EventArgs)
 
     End Sub
 
