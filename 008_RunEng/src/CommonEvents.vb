@@ -48,7 +48,7 @@ Public Class CommonEvents
         Static keyCnt As Integer = 0
         PushingKeyID.Clear()
         For i = 0 To Projects.StageKey.Count - 1
-            If (GetAsyncKeyState(CType(Projects.StageKey.Item(i).KeyCode, Keys)) And &H8000) <> 0 Then
+            If (GetAsyncKeyState(Projects.StageKey.Item(i).KeyCode) And &H8000) <> 0 Then
                 PushingKeyID.Add(CType(Projects.StageKey.Item(i), IManageListItem).ID)
 
                 flgPush = True

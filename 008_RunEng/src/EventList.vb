@@ -84,7 +84,7 @@ Public Class EventList
         n.OutCameraEnable = flgOutCameraEn
         n.ListID = ListID
         For i As Integer = 0 To Count - 1
-            n.Add(CType(Me.Item(i).DeepClone, EventList.EventListItem), True)
+            n.Add(Me.Item(i).DeepClone, True)
         Next
         Return n
     End Function

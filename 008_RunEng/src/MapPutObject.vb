@@ -3581,7 +3581,7 @@ Partial Public Class MapPutObject
                 exmObjRect.X += X
                 exmObjRect.Y += Y
 
-                Dim myObj As RectInfo = CType(Me.lHitRects.Item(i), RectInfo)
+                Dim myObj As RectInfo = Me.lHitRects.Item(i)
                 flgObjR = False
 
                 ' Example: rect X 40, Right 71, xOffset 3, EditWidth 16. StartX = Floor(43 / 16) =

@@ -642,7 +642,7 @@ Public Class Param_EventBlockDBChange
                     ' are tested before the numeric types.
                     If TypeOf BaseItemAddr.Value Is StageData_ObjKindID Then
                         Dim refData As StageData_ObjKindID
-                        refData = DirectCast(DirectCast(SetValue.Item(i).refData.ReferenceDataItem.Value, StageData_ObjKindID), StageData_ObjKindID)
+                        refData = DirectCast(SetValue.Item(i).refData.ReferenceDataItem.Value, StageData_ObjKindID)
                         DirectCast(BaseItemAddr.Value, StageData_ObjKindID).ObjectInfo = refData.ObjectInfo
 
                     ElseIf TypeOf BaseItemAddr.Value Is StageData_ConnectPoint Then

@@ -99,7 +99,7 @@ Public Class StageData_MapID
             ret.lInfo = New Param_MapInfo
             ret.lInfo.InputLoadStr(lInfo.OutputSaveStr)
         End If
-        Return CType(ret, IDataValue)
+        Return ret
     End Function
 
     Public Overloads Overrides Function MakeInstance() As IDataValue
