@@ -239,7 +239,7 @@ Public Class frmRunningErrorInformation
             MessageBox.Show("申し訳ありません。送信に失敗しました。" + vbCrLf + "一時的にサーバーに接続できていない可能性があります。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If myClient IsNot Nothing Then myClient.Dispose()
-            If sha256 IsNot Nothing Then CType(sha256, System.IDisposable).Dispose()
+            If sha256 IsNot Nothing Then sha256.Dispose()
         End Try
 
         ' The form closes whether or not the send succeeded.
