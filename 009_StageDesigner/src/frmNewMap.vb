@@ -194,10 +194,10 @@ Public Class frmNewMap
 
         ' Page 4 is the last page reached through Next. Pressing Next there only serves to finish
         ' the dialog.
-        If NowPage >= 4 Then
-            NowPage = 4
+        If NowPage >= MAX_PAGE Then
+            NowPage = MAX_PAGE
         End If
-        If NowPage = 4 Then btnNext.Text = "決定" Else btnNext.Text = "進む"
+        If NowPage = MAX_PAGE Then btnNext.Text = "決定" Else btnNext.Text = "進む"
 
         Call PageChange()
     End Sub
@@ -207,8 +207,8 @@ Public Class frmNewMap
         NowPage = NowPage - 1 'ページ番号を１戻す
         ' Page 4 is the highest page, so stepping back always lands on a page whose button reads
         ' "進む".
-        If NowPage <= 1 Then  'ページ番号が〜以下なら 〜にする。
-            NowPage = 1
+        If NowPage <= MIN_PAGE Then  'ページ番号が〜以下なら 〜にする。
+            NowPage = MIN_PAGE
         End If
         btnNext.Text = "進む"
         Call PageChange() 'ページ変更処理を実行
