@@ -66,7 +66,7 @@ Public Class ProjectJobsTests
 
     ' item = item * mul + add, as two data item events.
     Private Shared Sub AddCalc(ev As EventList, item As StageDatabaseItem, mul As Integer, add As Integer)
-        For Each e In {New With {.ID = 66, .V = mul}, New With {.ID = 65, .V = add}}
+        For Each e In {New With {.ID = StageEvent_IntDataBaseValueMultiplication.Event_ID, .V = mul}, New With {.ID = StageEvent_IntDataBaseValueAdd.Event_ID, .V = add}}
             Dim v As Integer = e.V
             AddEvent(ev, e.ID, Sub(q)
                                    SetEdit(q, 0, DbRef(item)) : SetEdit(q, 2, DbRef(item)) : SetEdit(q, 3, v)
@@ -163,7 +163,7 @@ Public Class ProjectJobsTests
 
     <Fact>
     Public Sub CreatedProjectSavesAndOpensAgainUnchanged()
-        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
         Dim copy As String = lDir & "-copy"
         My.Computer.FileSystem.CopyDirectory(lDir, copy)
         Try
@@ -208,12 +208,12 @@ Public Class ProjectJobsTests
                           Return CType(r.Value, StageData_Int).Value
                       End Function
             ' R = A / 0 leaves R as it was.
-            Assert.Equal(9, run(67, Sub(q)
+            Assert.Equal(9, run(StageEvent_IntDataBaseValueDivision.Event_ID, Sub(q)
                                         SetEdit(q, 0, DbRef(r)) : SetEdit(q, 2, DbRef(a)) : SetEdit(q, 3, 0)
                                     End Sub))
-            ' Digits of -52 counted from the left (74) and from the right (75); the sign gives 0.
-            For Each e In {New With {.ID = 74, .Pos = 1, .Want = 0}, New With {.ID = 74, .Pos = 2, .Want = 5},
-                           New With {.ID = 75, .Pos = 3, .Want = 0}, New With {.ID = 75, .Pos = 1, .Want = 2}}
+            ' Digits of -52 counted from the left (GetNumber) and from the right (GetNumber2); the sign gives 0.
+            For Each e In {New With {.ID = StageEvent_GetNumber.Event_ID, .Pos = 1, .Want = 0}, New With {.ID = StageEvent_GetNumber.Event_ID, .Pos = 2, .Want = 5},
+                           New With {.ID = StageEvent_GetNumber2.Event_ID, .Pos = 3, .Want = 0}, New With {.ID = StageEvent_GetNumber2.Event_ID, .Pos = 1, .Want = 2}}
                 Dim pos As Integer = e.Pos
                 Assert.Equal(e.Want, run(e.ID, Sub(q)
                                                    SetEdit(q, 0, DbRef(a)) : SetEdit(q, 1, DbRef(r)) : SetEdit(q, 2, pos)
@@ -226,7 +226,7 @@ Public Class ProjectJobsTests
 
     <Fact>
     Public Sub FileOfNewerVersionIsRefused()
-        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
         Dim lines = IO.File.ReadAllLines(lPrj)
         lines(0) = "StageDesigner/ProjectFile/" & (CLng(Define.AppVersion) + 1)
         IO.File.WriteAllLines(lPrj, lines)
@@ -239,7 +239,7 @@ Public Class ProjectJobsTests
 
     <Fact>
     Public Sub FileOfAnotherKindIsRefusedWhateverItsVersion()
-        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
         Dim lines = IO.File.ReadAllLines(lPrj)
         lines(0) = "OtherTool/ProjectFile/1"
         IO.File.WriteAllLines(lPrj, lines)
@@ -251,7 +251,7 @@ Public Class ProjectJobsTests
 
     <Fact>
     Public Sub OlderFileLoadsAndBrokenFileLeavesNothingLoaded()
-        MakeProject(Sub(ev, ob) AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 500)))
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
         Dim lines = IO.File.ReadAllLines(lPrj)
         lines(0) = "StageDesigner/ProjectFile/1"
         IO.File.WriteAllLines(lPrj, lines)
@@ -272,7 +272,7 @@ Public Class ProjectJobsTests
 
     <Fact>
     Public Sub FramesMoveObjectBySpeedAndGravityAndStopItOnSolidChip()
-        MakeProject(Sub(ev, ob) AddEvent(ev, 57, Sub(q) SetEdit(q, 2, 2)))
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_SetSpeedVector.Event_ID, Sub(q) SetEdit(q, 2, 2)))
         Dim inAir As New List(Of Vector)
         Dim landed As Func(Of Projects, Boolean) =
             Function(g)
@@ -291,16 +291,16 @@ Public Class ProjectJobsTests
     <Fact>
     Public Sub EventListRunsIfElseWhileAndWaitInOrder()
         MakeProject(Sub(ev, ob)
-                        AddEvent(ev, 1, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
+                        AddEvent(ev, StageEvent_If.Event_ID, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
                         AddCalc(ev, lTrace, 10, 1)
-                        AddEvent(ev, 3)
+                        AddEvent(ev, StageEvent_Else.Event_ID)
                         AddCalc(ev, lTrace, 10, 2)
-                        AddEvent(ev, 2)
-                        AddEvent(ev, 5, Sub(q) SetCondition(q, lCount, Param_If.CompareParam.Below, 3))
+                        AddEvent(ev, StageEvent_EndIf.Event_ID)
+                        AddEvent(ev, StageEvent_While.Event_ID, Sub(q) SetCondition(q, lCount, Param_If.CompareParam.Below, 3))
                         AddCalc(ev, lCount, 1, 1)
                         AddCalc(ev, lTrace, 10, 3)
-                        AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 100))
-                        AddEvent(ev, 6)
+                        AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 100))
+                        AddEvent(ev, StageEvent_EndWhile.Event_ID)
                         AddCalc(ev, lTrace, 10, 4)
                     End Sub)
         Dim took As Integer
@@ -315,7 +315,7 @@ Public Class ProjectJobsTests
 
     <Fact>
     Public Sub MapChangeLoadsTheOtherMap()
-        MakeProject(Sub(ev, ob) AddEvent(ev, 39, Sub(q) SetEdit(q, 0, New Param_MapInfo With {.MapID = lMap2ID})))
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_MapChange.Event_ID, Sub(q) SetEdit(q, 0, New Param_MapInfo With {.MapID = lMap2ID})))
         Play(Function(g) RunningMap(g).FileName = "stage2")
         Dim running = lGame.RunMaps.Where(Function(m) m IsNot Nothing).ToList
         Assert.Equal({"stage2"}, running.Select(Function(m) m.FileName))
@@ -325,8 +325,8 @@ Public Class ProjectJobsTests
     <Fact>
     Public Sub GameEndStopsRunLoop()
         MakeProject(Sub(ev, ob)
-                        AddEvent(ev, 11, Sub(q) SetEdit(q, 0, 200))
-                        AddEvent(ev, 25)
+                        AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 200))
+                        AddEvent(ev, StageEvent_GameEnd.Event_ID)
                     End Sub)
         Assert.True(Play(Function(g) False))
         Assert.True(lGame.IsEndGameReserved)
@@ -337,7 +337,7 @@ Public Class ProjectJobsTests
         MakeProject(Sub(ev, ob)
                         ob.Routes.Add("right")
                         ob.Routes.Item(0).Add(New LineRouteGuider_v2(2, 1, 2, False, 64, 0, Nothing, RouteStack.PositionUnitMode.Relativity))
-                        AddEvent(ev, 14, Sub(q) SetEdit(q, 0, New Param_Motion With {.MotionID = ob.Routes.Item(0).ID}))
+                        AddEvent(ev, StageEvent_SetMotion.Event_ID, Sub(q) SetEdit(q, 0, New Param_Motion With {.MotionID = ob.Routes.Item(0).ID}))
                     End Sub)
         Dim xs As New List(Of Integer)
         Play(Function(g)
@@ -353,16 +353,16 @@ Public Class ProjectJobsTests
     <Fact>
     Public Sub ElseOfTakenInnerIfLeavesTheOuterIfOpen()
         MakeProject(Sub(ev, ob)
-                        AddEvent(ev, 1, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
-                        AddEvent(ev, 1, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
+                        AddEvent(ev, StageEvent_If.Event_ID, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
+                        AddEvent(ev, StageEvent_If.Event_ID, Sub(q) SetCondition(q, lFlag, Param_If.CompareParam.Equal, 1))
                         AddCalc(ev, lTrace, 10, 1)
-                        AddEvent(ev, 3)
+                        AddEvent(ev, StageEvent_Else.Event_ID)
                         AddCalc(ev, lTrace, 10, 9)
-                        AddEvent(ev, 2)
+                        AddEvent(ev, StageEvent_EndIf.Event_ID)
                         AddCalc(ev, lTrace, 10, 2)
-                        AddEvent(ev, 3)
+                        AddEvent(ev, StageEvent_Else.Event_ID)
                         AddCalc(ev, lTrace, 10, 3)
-                        AddEvent(ev, 2)
+                        AddEvent(ev, StageEvent_EndIf.Event_ID)
                         AddCalc(ev, lTrace, 10, 4)
                     End Sub)
         Play(Function(g) DataValue(g, "Trace") >= 124)

@@ -80,13 +80,13 @@ Public Class PlayReleaseTests
 
     <Fact>
     Public Sub TestPlay_RunsSavedProject_UntilGameEndEvent_ThenCallsEditorBack()
-        MakeGame(11, 25)   ' 100ms 待って、ゲーム終了
+        MakeGame(StageEvent_Wait.Event_ID, StageEvent_GameEnd.Event_ID)   ' 100ms 待って、ゲーム終了
         Assert.True(PlayUntilEnd(lPrj, False, 5000))
     End Sub
 
     <Fact>
     Public Sub Breakpoint_StopsEventAtItsLine_AndNextStepsLineByLine()
-        Dim p = MakeGame(11, 57, 57, 25)
+        Dim p = MakeGame(StageEvent_Wait.Event_ID, StageEvent_SetSpeedVector.Event_ID, StageEvent_SetSpeedVector.Event_ID, StageEvent_GameEnd.Event_ID)
         p.ObjectFileList.Item(0).EventStart_CreatePutObject.Events.Item(1).BreakPoint = True
         p.ObjectFileList.Item(0).AllSaveReserve()
         p.SaveProject()
@@ -118,7 +118,7 @@ Public Class PlayReleaseTests
 
     <Fact>
     Public Sub Release_WritesFolderWithRuntime_ThatTheEngineOpensAndPlays()
-        Dim p = MakeGame(11, 25)
+        Dim p = MakeGame(StageEvent_Wait.Event_ID, StageEvent_GameEnd.Event_ID)
         Dim out As String = IO.Path.Combine(lDir, "out")
         IO.Directory.CreateDirectory(out)
         ' 発行は起動フォルダー（テストではランナーのフォルダー）から写すので、写す名前のうちそこにないものを、その間だけ置きます。
