@@ -637,7 +637,7 @@ Public Class ProgramListUI
         End Try
     End Sub
 
-    Private Sub scrX_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles scrY.Scroll
+    Private Sub scrY_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles scrY.Scroll
         Render()
     End Sub
 
