@@ -151,12 +151,11 @@ namespace TableEditor
 					{
 						Rectangle itemRect = base.GetItemRect(this.selItemLineNum);
 						int left = 0;
-						int firstColumn = 0;
 						int lastColumn = this.selItemColunmNum - 1;
 						// Adds the widths of the columns to the left. With widths 80 and 120 and
 						// column 2 selected, left is 200 plus itemRect.X, which goes negative when
 						// scrolled horizontally.
-						for (int i = firstColumn; i <= lastColumn; i++)
+						for (int i = 0; i <= lastColumn; i++)
 						{
 							left += base.Columns[i].Width;
 						}
@@ -218,8 +217,7 @@ namespace TableEditor
 
 		private void lInputBox_KeyDown(object sender, KeyEventArgs e)
 		{
-			Keys keyCode = e.KeyCode;
-			if (keyCode == Keys.Return)
+			if (e.KeyCode == Keys.Return)
 			{
 				this.lInputBox.Hide();
 				this.EndInput();
