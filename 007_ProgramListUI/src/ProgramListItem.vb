@@ -8,7 +8,7 @@ Public Class ProgramListItem
     ''' </summary>
     Private lText As String
     ''' <summary>
-    ''' Colours start as white on black, and the setters accept any value without checking.
+    ''' Colours start as black on white, and the setters accept any value without checking.
     ''' </summary>
     Private lBackColor As Color = Color.White
     Private lForeColor As Color = Color.Black
