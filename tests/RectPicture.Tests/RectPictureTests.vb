@@ -54,8 +54,7 @@ Public Class RectPictureTests
         p.Down(70, 65)
         p.Down(60, 60)
         p.DragTo(55, 58)
-        Dim r = p.Items(1)
-        Assert.Equal(New Rectangle(5, 8, 35, 22), r.lRect)
+        Assert.Equal(New Rectangle(5, 8, 35, 22), p.Items(1).lRect)
     End Sub
 
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Both tests set the current directory, so they stay in one class (run one after the other).
+''' The tests set the current directory, so they stay in one class (run one after the other).
 ''' </summary>
 Public Class StgDesignerRunTestTests
     Private Shared Function NewDir(ByVal name As String) As String
