@@ -133,7 +133,12 @@ Public Class ProjectJobsTests
     End Function
 
     Private Shared Function RunningMap(p As Projects) As Maps
-        Return p.RunMaps.FirstOrDefault(Function(m) m IsNot Nothing)
+        ' The game thread may be adding a map meanwhile; then none counts as running yet.
+        Try
+            Return p.RunMaps.FirstOrDefault(Function(m) m IsNot Nothing)
+        Catch ex As InvalidOperationException
+            Return Nothing
+        End Try
     End Function
 #End Region
 
