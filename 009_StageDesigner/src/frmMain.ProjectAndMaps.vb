@@ -55,8 +55,10 @@ Partial Public Class frmMain
                         ' A version difference is not a load failure; it is handled in the next
                         ' branch.
                         If Not EditProjects.LoadError = Projects.LOADERR_NONE And Not EditProjects.LoadError = Projects.LOADERR_FILEVER_OLD Then
-                            ' Closes the wait dialog before the message box is shown.
+                            ' Closes the wait dialog, and waits until its thread has disposed it, before the
+                            ' message box is shown.
                             WaitDiagClose = True
+                            newThread.Join()
                             'プロジェクトファイルの読み込みに失敗した場合
                             Select Case EditProjects.LoadError
                                 Case Projects.LOADERR_SOMETHING
@@ -69,6 +71,7 @@ Partial Public Class frmMain
                             Return OpenProjResult.None
                         ElseIf EditProjects.LoadError = Projects.LOADERR_FILEVER_OLD Then
                             WaitDiagClose = True
+                            newThread.Join()
                             Dim VerDiff As New frmVerDiffDiag(IO.Path.GetDirectoryName(InputStr))
                             ' OK asks the caller to close the app. Any other answer falls through
                             ' and opens the project as it was loaded.
