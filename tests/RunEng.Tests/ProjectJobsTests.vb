@@ -230,7 +230,7 @@ Public Class ProjectJobsTests
     End Sub
 
     <Fact>
-    Public Sub FileOfNewerVersionIsRefused()
+    Public Sub FileOfNewerVersionOrAnotherKindIsRefused()
         MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
         Dim lines = IO.File.ReadAllLines(lPrj)
         lines(0) = "StageDesigner/ProjectFile/" & (CLng(Define.AppVersion) + 1)
@@ -240,16 +240,12 @@ Public Class ProjectJobsTests
         Assert.Equal(Projects.LOADERR_FILEVER, p.LoadError)
         Assert.Equal(0, p.ObjectFileList.Count)
         Assert.Equal(0, p.MapFileList.Count)
-    End Sub
 
-    <Fact>
-    Public Sub FileOfAnotherKindIsRefusedWhateverItsVersion()
-        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
-        Dim lines = IO.File.ReadAllLines(lPrj)
+        ' A file of another kind is refused whatever its version.
         lines(0) = "OtherTool/ProjectFile/1"
         IO.File.WriteAllLines(lPrj, lines)
         ClearSharedLists()
-        Dim p As New Projects(lPrj, True, True)
+        p = New Projects(lPrj, True, True)
         Assert.Equal(Projects.LOADERR_SOMETHING, p.LoadError)
         Assert.Equal(0, p.MapFileList.Count)
     End Sub

@@ -291,9 +291,8 @@ Public Class ObjectJobsTests
         Assert.Equal({"Jump", CStr(CInt(Keys.Space))}, {Projects.StageKey.Item(0).Name, CStr(Projects.StageKey.Item(0).KeyCode)})
     End Sub
 
-    <Fact>
-    Public Sub MapChipMade_FromPicture_WithPassability_SavedAndReopened()
-        Dim p = OpenProject("Chip")
+    ''' <summary>歩く絵から 32×32 のチップ「ground」を作り、そのチップの表示を返します。</summary>
+    Private Function NewGroundChip(p As Projects) As ChipView
         AddWalkPicture(p)
         Dim ed = Host(New EditCommonChip)
         ed.EditChipList = Projects.ChipPictures
@@ -307,7 +306,13 @@ Public Class ObjectJobsTests
                                         Click(f, "btnOK")
                                     End Sub)
         Click(ed, "btnNewChip")
-        Dim view = Ctl(Of ChipView)(ed, "viewChip")
+        Return Ctl(Of ChipView)(ed, "viewChip")
+    End Function
+
+    <Fact>
+    Public Sub MapChipMade_FromPicture_WithPassability_SavedAndReopened()
+        Dim p = OpenProject("Chip")
+        Dim view = NewGroundChip(p)
         Click(view, "chkTrafficSet")
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Ctl(Of Control)(view, "DrawRect"), {New MouseEventArgs(MouseButtons.Left, 1, 40, 5, 0)})
 
@@ -320,20 +325,7 @@ Public Class ObjectJobsTests
     <Fact>
     Public Sub MapChipAtZoomTwo_ClickOnTheRightEdgeOfATile_PicksThatTile()
         Dim p = OpenProject("ChipZoom")
-        AddWalkPicture(p)
-        Dim ed = Host(New EditCommonChip)
-        ed.EditChipList = Projects.ChipPictures
-        ed.EditProject = p
-        ed.BeginEdit()
-        WhenShown(Of frmCreateChip)(Sub(f)
-                                        Ctl(Of TextBox)(f, "txtName").Text = "ground"
-                                        Ctl(Of TextBox)(f, "txtEditWidth").Text = "32"
-                                        Ctl(Of TextBox)(f, "txtEditHeight").Text = "32"
-                                        Ctl(Of PictureList)(f, "ChipPictures").SelectedIndex = 0
-                                        Click(f, "btnOK")
-                                    End Sub)
-        Click(ed, "btnNewChip")
-        Dim view = Ctl(Of ChipView)(ed, "viewChip")
+        Dim view = NewGroundChip(p)
         Ctl(Of ToolStripComboBox)(view, "cmbChipZoom").Text = "2"
         Dim down = Sub() GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Ctl(Of Control)(view, "DrawRect"), {New MouseEventArgs(MouseButtons.Left, 1, 63, 5, 0)})
         ' 2 倍表示で x=63 は左のマス（0..63）の右端
