@@ -810,8 +810,7 @@ Public Class StageEvent_ObjectPositionFromConnectPoint
             ' The cloned data item setting is re-parented to the copy, because it was created with
             ' the source as its parent.
             dstObj.lRefDataBaseConnectPoint.ParentEventParameter = dstObj
-            dstObj.lConnectPoint = New ValBase_ConnectPoint
-            dstObj.lConnectPoint.InputLoadStr(lConnectPoint.OutputSaveStr & vbNewLine)
+            dstObj.lConnectPoint = lConnectPoint.DeepClone
             dstObj.SetObj = SetObj.DeepClone
             Return dstObj
         End Function

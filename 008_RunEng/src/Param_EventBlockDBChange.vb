@@ -766,12 +766,11 @@ End Class
         Return New SetVal_ConnectPoint
     End Function
     ''' <summary>
-    ''' The clone gets its own lValue and lrefData, copied through their save text.
+    ''' The clone gets its own lValue, and its own lrefData copied through its save text.
     ''' </summary>
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
         Dim v As SetVal_ConnectPoint = DirectCast(MyBase.MemberwiseClone, SetVal_ConnectPoint)
-        v.lValue = New ValBase_ConnectPoint
-        v.lValue.InputLoadStr(lValue.OutputSaveStr)
+        v.lValue = lValue.DeepClone
         v.lrefData = New StageEventParam_DataBase(Nothing)
         v.lrefData.InputLoadStr(lrefData.OutputSaveStr, 0)
         Return v

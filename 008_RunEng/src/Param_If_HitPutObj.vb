@@ -126,10 +126,9 @@ Public Class Param_If_HitPutObj
     End Function
 
     Function DeepClone() As IParam_If_Param Implements IParam_If_Param.DeepClone
-        ' The copy gets its own setRectInfo, rebuilt from the original's save text.
+        ' The copy gets its own setRectInfo.
         Dim ret As Param_If_HitPutObj = CType(MemberwiseClone(), Param_If_HitPutObj)
-        ret.setRectInfo = New Param_HitRectInfo()
-        ret.setRectInfo.InputLoadStr(setRectInfo.OutputSaveStr)
+        ret.setRectInfo = setRectInfo.DeepClone()
         Return ret
     End Function
     Public Sub Reset() Implements IParam_If_Param.Reset

@@ -90,11 +90,9 @@
 
     Public Function DeepClone() As IParam_If_Param Implements IParam_If_Param.DeepClone
         ' MemberwiseClone copies the reference to setRectInfo, so the clone is given its own
-        ' rectangle setting built from the original's saved text and ObjID.
+        ' copy of the rectangle setting.
         Dim cloned As Param_If_HitRect = DirectCast(Me.MemberwiseClone, Param_If_HitRect)
-        cloned.setRectInfo = New Param_HitRectInfo
-        cloned.InputLoadStr(setRectInfo.OutputSaveStr)
-        cloned.setRectInfo.ObjID = setRectInfo.ObjID
+        cloned.setRectInfo = setRectInfo.DeepClone()
         Return cloned
     End Function
 

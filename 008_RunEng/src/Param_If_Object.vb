@@ -63,9 +63,7 @@
     Public Function DeepClone() As IParam_If_Param Implements IParam_If_Param.DeepClone
         ' The clone gets its own lobjInfo, so ObjID or ObjStrTag set on a clone leaves the original as it is.
         Dim cloneParam As Param_If_Object = DirectCast(Me.MemberwiseClone, Param_If_Object)
-        cloneParam.lobjInfo = New Param_ObjectInfo
-        cloneParam.lobjInfo.ObjectID = lobjInfo.ObjectID
-        cloneParam.lobjInfo.StringTag = lobjInfo.StringTag
+        cloneParam.lobjInfo = lobjInfo.Clone()
         Return cloneParam
     End Function
 

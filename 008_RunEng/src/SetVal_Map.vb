@@ -91,13 +91,10 @@ Public Class Setval_Map : Implements ISetVal, IManageListItem
     End Function
 
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
-        ' The clone gets its own Param_MapInfo, rebuilt from the saved string of the original,
-        ' so changing the map on a clone leaves the original as it was.
+        ' The clone gets its own Param_MapInfo, so changing the map on a clone leaves the
+        ' original as it was.
         Dim c As Setval_Map = CType(MemberwiseClone(), Setval_Map)
-        If lMapInfo IsNot Nothing Then
-            c.lMapInfo = New Param_MapInfo
-            c.lMapInfo.InputLoadStr(lMapInfo.OutputSaveStr)
-        End If
+        If lMapInfo IsNot Nothing Then c.lMapInfo = lMapInfo.Clone()
         Return c
     End Function
 

@@ -77,8 +77,7 @@
     Public Function DeepClone() As ISetVal Implements ISetVal.DeepClone
         ' The clone shares lrefData with the original; lObjInfo is copied.
         Dim ans As SetVal_Obj = CType(MemberwiseClone(), SetVal_Obj)
-        ans.lObjInfo = New Param_ObjectInfo
-        ans.lObjInfo.InputLoadStr(lObjInfo.OutputSaveStr)
+        ans.lObjInfo = lObjInfo.Clone()
         Return ans
     End Function
 

@@ -19,13 +19,9 @@ Public Class StageData_ConnectPoint
     Private CMD_CONNECTNONE As String = "[connectnone]" '接続点無し指定
 
     Public Function DeepClone() As IDataValue Implements IDataValue.DeepClone
-        ' The held ValBase_ConnectPoint is copied through its save string, so the copy and
-        ' this instance do not share one.
+        ' The held ValBase_ConnectPoint is copied, so the copy and this instance do not share one.
         Dim setData As StageData_ConnectPoint = CType(MemberwiseClone(), IDataValue)
-        If setConnectPointInfo IsNot Nothing Then
-            setData.setConnectPointInfo = New ValBase_ConnectPoint()
-            setData.setConnectPointInfo.InputLoadStr(setConnectPointInfo.OutputSaveStr)
-        End If
+        If setConnectPointInfo IsNot Nothing Then setData.setConnectPointInfo = setConnectPointInfo.DeepClone()
         Return setData
     End Function
 

@@ -95,10 +95,7 @@ Public Class StageData_MapID
 
     Public Overrides Function DeepClone() As IDataValue
         Dim ret As StageData_MapID = CType(Me.MemberwiseClone, StageData_MapID)
-        If lInfo IsNot Nothing Then
-            ret.lInfo = New Param_MapInfo
-            ret.lInfo.InputLoadStr(lInfo.OutputSaveStr)
-        End If
+        If lInfo IsNot Nothing Then ret.lInfo = lInfo.Clone()
         Return ret
     End Function
 

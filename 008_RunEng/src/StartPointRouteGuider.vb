@@ -25,11 +25,8 @@ Public Class StartPointRouteGuider
 
     Public Overrides Function DeepClone() As RouteStack
         Dim ret As StartPointRouteGuider = MyBase.MemberwiseClone
-        Dim fresh As New StartPointRouteGuider(0, 0, Nothing)
-        ret.lEndPositionVector = fresh.lEndPositionVector
-        ret.lEndPositionVector.X1 = lEndPositionVector.X1
-        ret.lEndPositionVector.Y1 = lEndPositionVector.Y1
-        ret.lEditListItem = fresh.lEditListItem
+        ret.lEndPositionVector = lEndPositionVector.DeepClone
+        ret.lEditListItem = New CounterList(Of MoveParam)
         Return ret
 
     End Function
