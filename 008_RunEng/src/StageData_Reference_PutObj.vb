@@ -108,6 +108,9 @@ Public Class StageData_Reference_PutObj
     ''' </summary>
     Private Function CheckReferenceItemCorrect() As Boolean
         Dim CheckReference As Boolean = False
+        If lReferenceItem.ReferenceDataItem Is Nothing Then
+            Return False
+        End If
         If lReferenceItem.ReferenceDataItem.StringTag = lReferenceItem.DataItemStringTag _
             Or lReferenceItem.ReferenceDataItem.StringTag = "" Or lReferenceItem.DataItemStringTag = "" Then
             CheckReference = True
@@ -117,7 +120,7 @@ Public Class StageData_Reference_PutObj
     Public Overrides Property Value() As Integer
         Get
             ' On a mismatch or a missing entry, returns -1 and registers the error unless ThroughError is set.
-            If lReferenceItem.ReferenceDataItem Is Nothing OrElse CheckReferenceItemCorrect() = False Then
+            If CheckReferenceItemCorrect() = False Then
                 If lThroughError = False Then
                     RunningProject.SetError(New ErrBaseItem("参照エラー", "参照データアイテムの参照先が見つかりません。", -1, ""))
                 End If
