@@ -174,10 +174,7 @@ Public Class ProgramListUI
             lFont = value
             If Not value Is Nothing Then
                 lItemFontSize = value.Size : setItemHeight()
-                If lImageBuffer IsNot Nothing Then lImageBuffer.Dispose()
-                lImageBuffer = Nothing
-                BGAllowItemCount = Math.Floor(Me.Height / lItemHeight)
-                CheckScrollBar()
+                ResetBuffer()
             End If
             DrawBuffer()
         End Set
@@ -509,7 +506,16 @@ Public Class ProgramListUI
 
     Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
         MyBase.OnSizeChanged(e)
+        ResetBuffer()
+        DrawBuffer()
+        Render()
+    End Sub
 
+    ''' <summary>
+    ''' Drops the buffer and recounts the rows and the scroll range for the current height and row
+    ''' height, after a resize or a font change.
+    ''' </summary>
+    Private Sub ResetBuffer()
         'Clear Image Buffer for repaint
         If lImageBuffer IsNot Nothing Then lImageBuffer.Dispose()
         ' Discarded so that DrawBuffer allocates one for the new size.
@@ -521,9 +527,6 @@ Public Class ProgramListUI
 
         'Checking scrollbar
         CheckScrollBar()
-
-        DrawBuffer()
-        Render()
     End Sub
 
     Private lDrawLineCount As Integer = 0
