@@ -254,7 +254,7 @@ Public Class Maps
         End If
 
         'オブジェクト初期化
-        Layer = New MapLayerList(flgDrawEnable, lShowDevice, flgEdit, Me)
+        Layer = New MapLayerList(getDrawEn, lShowDevice, flgEdit, Me)
 
         '指定どおり初期化
         flgDrawEnable = getDrawEn
@@ -1564,11 +1564,11 @@ Public Class Maps
         If tLayerList Is Nothing Then Return
 
         'thisListの後方から比較
-        For i As Integer = tLayerList.Count - 1 To 0 Step -1
+        For i As Integer = tLayerList.Count - 1 To -1 Step -1
             ' Scans from the end and inserts right after the last entry whose RenderRank is not
             ' above putObj's. For example, with ranks [1, 3, 3, 5], a rank 3 object goes to index
-            ' 3, after the existing 3s.
-            If tLayerList(i).RenderRank <= putObj.RenderRank Then
+            ' 3, after the existing 3s. With no such entry (or an empty list) it goes to index 0.
+            If i < 0 OrElse tLayerList(i).RenderRank <= putObj.RenderRank Then
                 '挿入
                 Try
                     tLayerList.Insert(i + 1, putObj)

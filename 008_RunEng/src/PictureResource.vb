@@ -212,7 +212,7 @@ Public Class PictureResource
             System.Runtime.InteropServices.Marshal.Copy(lData.Scan0, ImgArray, 0, ImgArray.Length)
             setTexture.lDevice.CreateTextureFromImg(setTexture.ltexPicture, ImgArray, lLoadBmp.Width, lLoadBmp.Height, 0)
             lLoadBmp.UnlockBits(lData)
-            lLoadBmp.Dispose()
+            setTexture.lIsOpened = True
         End If
 
         Me.flgDraw = True
@@ -273,6 +273,8 @@ Public Class PictureResource
         If Not Me.disposedValue Then
             If disposing Then
                 Me.AllDisposePicture()
+                ' The bitmap of a packed picture is kept for other devices and reloads until now.
+                If Me.lLoadBmp IsNot Nothing Then Me.lLoadBmp.Dispose()
             End If
         End If
         Me.disposedValue = True

@@ -448,24 +448,25 @@ Public Class RectInfo
 
             End If
 
-            If lAnchorBottom = True Then
-                If lAnchorTop = True Then
-                    lHeight = setHeight - (setBaseHeight - lHeight)
+        End If
 
-                Else
-                    If flgSetBufferY = False Then
-                        bufY = CInt(lY)
-                        flgSetBufferY = True
+        If lAnchorBottom = True Then
+            If lAnchorTop = True Then
+                lHeight = setHeight - (setBaseHeight - lHeight)
 
-                    End If
-                    lY = bufY + (setHeight - setBaseHeight)
-
+            Else
+                If flgSetBufferY = False Then
+                    bufY = CInt(lY)
+                    flgSetBufferY = True
 
                 End If
+                lY = bufY + (setHeight - setBaseHeight)
+
 
             End If
 
         End If
+        Call setCenterPoint()
 
     End Sub
     ''' <summary>

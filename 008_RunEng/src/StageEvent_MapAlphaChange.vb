@@ -139,7 +139,7 @@ Public Class StageEvent_MapAlphaChange
 
         demoObjects.SetAlphaForAll(TargetParam.Alpha)
 
-        Return IStageEvent.RunInfo.Doing
+        Return IStageEvent.RunInfo.Done
     End Function
 
     ReadOnly Property ShowListString(ByVal setParam As EventParameter) As String Implements IStageEvent.ShowListString

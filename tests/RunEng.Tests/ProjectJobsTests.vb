@@ -370,6 +370,51 @@ Public Class ProjectJobsTests
         Assert.Equal(124, DataValue(lGame, "Trace"))   ' both If branches, never the outer Else
     End Sub
 
+    ' After the first frame: the map alpha command moves on to the next line, and an object given a
+    ' new draw rank stays in its layer's draw list though it is the only object there.
+    <Fact>
+    Public Sub MapAlphaAndDrawRankCommandsFinishAndKeepTheObjectDrawn()
+        MakeProject(Sub(ev, ob)
+                        AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 100))
+                        AddEvent(ev, StageEvent_MapAlphaChange.Event_ID, Sub(q) SetEdit(q, 0, 128))
+                        AddEvent(ev, StageEvent_ChangeRenderRank.Event_ID, Sub(q) SetEdit(q, 0, 5))
+                        AddCalc(ev, lTrace, 10, 1)
+                    End Sub)
+        Play(Function(g) DataValue(g, "Trace") = 1)
+        Assert.Equal(1, DataValue(lGame, "Trace"))
+        Dim m As Maps = RunningMap(lGame), obj As MapPutObject = m.PutObjects.Item(0)
+        Assert.Equal({128, 5}, {obj.Alpha, obj.RenderRank})
+        Assert.Contains(obj, m.ObjectSortList(0))
+    End Sub
+
+    ' A rectangle anchored to the bottom (not the right) moves down with the object's height, one
+    ' anchored to the right moves right, and the centre follows both.
+    <Fact>
+    Public Sub AnchoredRectFollowsResizeAndItsCentreMoves()
+        Dim bottom As New RectInfo(10, 20, 30, 40, 0) With {.AnchorTop = False, .AnchorBottom = True}
+        bottom.ConvertAnchorSize(100, 100, 100, 150)
+        Assert.Equal({10.0, 70.0, 30, 40}, {bottom.X, bottom.Y, bottom.Width, bottom.Height})
+        Assert.Equal({25.0, 90.0}, {bottom.CenterPointX, bottom.CenterPointY})
+        Dim right As New RectInfo(10, 20, 30, 40, 0) With {.AnchorLeft = False, .AnchorRight = True}
+        right.ConvertAnchorSize(100, 100, 150, 100)
+        Assert.Equal({75.0, 40.0}, {right.CenterPointX, right.CenterPointY})
+    End Sub
+
+    ' A picture read from a picture pack makes one texture for each device that draws it, and makes
+    ' it again on a reload.
+    <Fact>
+    Public Sub PackedPictureMakesTexturesForEveryDeviceAndReload()
+        Dim pic As New PictureResource(New Bitmap(4, 2), "packed.png", 1)
+        Dim d1 As New DxLib.DxTest(IntPtr.Zero), d2 As New DxLib.DxTest(IntPtr.Zero)
+        For Each d In {d1, d1, d2}
+            Assert.Equal(4, pic(d).ltexPicture.Image.Width)
+            Assert.True(pic(d).lIsOpened)              ' made once, not again on each request
+        Next
+        pic.Reload()
+        Assert.Equal(2, pic(d2).ltexPicture.Image.Height)
+        pic.Dispose()
+    End Sub
+
     <Fact>
     Public Sub HitLineMissesRectsOffTheSegmentAndHitsOnesOverItsEnd()
         Dim rising As New HitLine, floor As New HitLine
