@@ -269,13 +269,16 @@ Public Class ItemManageList(Of T)
         CreateMapId()
     End Sub
     ''' <summary>
-    ''' The list and the ID map are emptied, so an old ID finds nothing even after new items are added.
+    ''' The list, the ID map and the used-ID state are emptied, so an old ID finds nothing even after
+    ''' new items are added, and SetID hands out the freed IDs again from 1.
     ''' </summary>
     Public Overloads Sub Clear()
         MyBase.Clear()
         For cnt As Integer = 0 To IdMap.Length - 1
             IdMap(cnt) = IDMAP_INIT
+            IdInfo(cnt) = False
         Next
+        CountID = 1
     End Sub
     Public Overloads Sub Insert(ByVal index As Integer, ByVal setItem As T)
         ' Insert shifts the indices of later items, hence the full rebuild.

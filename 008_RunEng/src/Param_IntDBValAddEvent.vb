@@ -292,7 +292,7 @@
         End Get
     End Property
 
-    Public ReadOnly Property ChangeValue1ToDbl As Integer
+    Public ReadOnly Property ChangeValue1ToDbl As Double
         Get
             If lRefValDataBase1.UseDataBase = EditEventItem.ParamDataBaseSelect.None Then
                 Return lValue1_Dbl
@@ -312,7 +312,7 @@
         End Get
     End Property
 
-    Public ReadOnly Property ChangeValue2ToDbl As Integer
+    Public ReadOnly Property ChangeValue2ToDbl As Double
         Get
             If lRefValDataBase2.UseDataBase = EditEventItem.ParamDataBaseSelect.None Then
                 Return lValue2_Dbl

@@ -396,9 +396,9 @@ Public Class StageEventParam_DataBase
                 '参照配列が定数参照か変数参照か調べるべし
                 If lDataIndexDataItem Is Nothing Then
                     '定数参照の場合
-                    If lDataIndex >= 0 And lDataIndex < lBase.Count And lBase.Count > 0 Then
-                        ' An index outside 0 to lBase.Count - 1 leaves refItem unchanged; with
-                        ' four items, index 4 keeps the previous item.
+                    If refBase IsNot Nothing AndAlso lDataIndex >= 0 AndAlso lDataIndex < refBase.Count AndAlso refBase.Count > 0 Then
+                        ' An index outside 0 to refBase.Count - 1, or no database found, leaves
+                        ' refItem unchanged; with four items, index 4 keeps the previous item.
                         refItem = Me.refBase(lDataIndex)
                     End If
                 Else
@@ -408,7 +408,7 @@ Public Class StageEventParam_DataBase
                     ' The index source gets this parameter and a full reset, so its value is read
                     ' fresh on every resolution.
                     lDataIndexDataItem.Reset()
-                    refItem = Me.refBase(lDataIndexDataItem.ToInteger)
+                    If refBase IsNot Nothing Then refItem = Me.refBase(lDataIndexDataItem.ToInteger)
                 End If
             Else
                 ' With no address nothing can be looked up, and the reset flags stay on.

@@ -581,10 +581,10 @@ Public Class StageEvent_IntDataBaseProgramCalc
                 Return lsetDataItem
             End Get
             Set(value As StageEventParam_DataBase)
-                ' In edit mode, entry 0 of the edit list is also updated.
+                ' In edit mode, the target entry at the end of the edit list is also updated.
                 lsetDataItem = value
                 If flgEditMode Then
-                    Me(0).setValue = value
+                    Me(lEditListItem.Count - 1).setValue = value
                 End If
             End Set
         End Property

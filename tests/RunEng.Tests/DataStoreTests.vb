@@ -103,6 +103,45 @@ Public Class DataStoreTests
         Assert.Equal(1, player.ChildItem.Count)
     End Sub
 
+    ' An array reference (a database and an index) indexes that database, not the base it was
+    ' picked from, and finds nothing once that database is deleted.
+    <Fact>
+    Public Sub ArrayReferenceIndexesItsOwnDatabase()
+        Dim db = MakeBase()
+        Dim player = db.ChildItem.Item(0)
+        For n = 1 To 6
+            player.Add(NewItem("P" & n, New StageData_Int), True)   ' Player: 7 items, the base: 6
+        Next
+        Dim make = Function(at As Integer, indexFrom As StageDatabaseItem) As StageEventParam_DataBase
+                       Dim r As New StageEventParam_DataBase With {.ArrayMode = True}
+                       r.SetDataItem(player, at, db)
+                       If indexFrom IsNot Nothing Then
+                           r.ArrayDataIndexFromDataItem = New StageEventParam_DataBase
+                           r.ArrayDataIndexFromDataItem.SetDataItem(indexFrom, db)
+                       End If
+                       Return r
+                   End Function
+        Dim index = NewItem("Index", New StageData_Int With {.Value = 2})
+        db.Add(index, True)
+        Assert.Equal("P6", make(6, Nothing).ReferenceDataItem.Name)
+        Assert.Equal("P2", make(-1, index).ReferenceDataItem.Name)
+        db.ChildItem.Remove(player)
+        Assert.Null(make(2, Nothing).ReferenceDataItem)
+        Assert.Null(make(-1, index).ReferenceDataItem)
+    End Sub
+
+    ' A cleared list gives out its IDs again from 1.
+    <Fact>
+    Public Sub ClearedListHandsOutItsIDsAgain()
+        Dim db = MakeBase()
+        db.MakeIDStateMap()
+        db.Clear()
+        Dim item = NewItem("New", New StageData_Int)
+        db.Add(item, True)
+        Assert.Equal(1, item.ID)
+        Assert.Same(item, db.SearchIDItem(1))
+    End Sub
+
     <Fact>
     Public Sub DeepCloneSharesNothingWithItsSource()
         Dim src = MakeBase()

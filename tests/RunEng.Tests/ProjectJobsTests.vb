@@ -229,6 +229,35 @@ Public Class ProjectJobsTests
         End Try
     End Sub
 
+    ' Add keeps the fraction of decimal amounts, typed or read from a decimal item; a program
+    ' calculation whose edit list also lists its operands takes a new target into its target row.
+    <Fact>
+    Public Sub CalcCommandsKeepDecimalAmountsAndTheirTarget()
+        ClearSharedLists()
+        Dim p As New Projects(lPrj, True, True)
+        Try
+            Dim d As New StageDatabaseItem With {.Name = "D", .StringTag = StageDatabaseItem.MakeStringTag()}
+            d.Value = New StageData_Double With {.Value = 2.5}
+            p.StageDatas.Add(d, True)
+            Dim add = EventEngine.EventDB(StageEvent_IntDataBaseValueAdd.Event_ID).RunEventObject
+            Dim q = add.CreateParamObject(True)
+            SetEdit(q, 0, DbRef(d)) : SetEdit(q, 1, "1.25") : SetEdit(q, 4, DbRef(d))
+            q.RunProject = p
+            Assert.Equal(IStageEvent.RunInfo.Done, add.Invoke(q))
+            Assert.Equal(3.75, CType(d.Value, StageData_Double).Value)
+
+            Dim calc As New StageEvent_IntDataBaseProgramCalc.Param_ProgramCalc(True)
+            Dim operand = DbRef(DbItem(p, "A", 1)), target = DbRef(d)
+            calc.ProgramCalcList.Add(New ProgCalc With {.CalcDataKind = ProgCalc.DataKind.DataItem, .DataItem = operand})
+            calc.OutObjItem()                   ' rows: the operand, then the target
+            calc.SetDataItem = target
+            Assert.Same(operand, calc(0).setValue)
+            Assert.Same(target, calc(1).setValue)
+        Finally
+            p.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FileOfNewerVersionOrAnotherKindIsRefused()
         MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
