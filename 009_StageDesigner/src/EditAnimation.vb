@@ -79,9 +79,11 @@ Public Class EditAnimation
         Set(ByVal value As RunEng.MapObjects)
             Me.lEditObject = value
             ' Setting Nothing skips SetupForm, so the list keeps the previous object and the
-            ' control stays enabled.
+            ' control stays enabled. It stops the preview, whose tick draws the object.
             If value IsNot Nothing Then
                 Me.SetupForm()
+            Else
+                Me.StopAnimation()
             End If
         End Set
     End Property

@@ -352,6 +352,7 @@ Public Class EditPicture
                                     MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If MsgRet = Windows.Forms.DialogResult.Yes Then
                 If picPictureView.Image IsNot Nothing Then picPictureView.Image.Dispose()
+                picPictureView.Image = Nothing
 
                 Dim strFileFullName As String = PictureListUI.SelectedPictureItem.FullFileName
                 ' File existence is read before the entry is removed from PictureResourceList. If
@@ -361,8 +362,6 @@ Public Class EditPicture
 
                 Try
                     If FileExists Then
-                        picPictureView.Image.Dispose()
-                        picPictureView.Image = Nothing
                         ' If the file cannot be deleted, the entry stays removed from the project
                         ' and SaveRequest is still raised. Only a message is shown.
                         System.IO.File.Delete(strFileFullName)
@@ -491,7 +490,7 @@ Public Class EditPicture
     ''' <summary>
     ''' The old find results are cleared on every selection change so they never show against
     ''' another picture. For an item with ErrorFlag set, the previous preview stays on screen. Load
-    ''' errors are ignored.
+    ''' errors are ignored and leave the preview empty.
     ''' </summary>
     Private Sub UpdatePicture()
         If PictureListUI.SelectedPictureItem Is Nothing Then Exit Sub
@@ -501,6 +500,7 @@ Public Class EditPicture
             If PictureListUI.SelectedPictureItem.ErrorFlag = False Then
 
                 If picPictureView.Image IsNot Nothing Then picPictureView.Image.Dispose()
+                picPictureView.Image = Nothing
                 picPictureView.Image = ImageLoad.LoadBitmap(PictureListUI.SelectedPictureItem.FullFileName)
                 DebugTools.SetLogData("画像プレビュー表示（EditPicture）")
 

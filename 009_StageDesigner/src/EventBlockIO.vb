@@ -473,6 +473,9 @@ Public Class EventBlockIO
     ''' <summary>ベース情報を変更するかしないかの確認を設定する変数</summary>
     Private flgEditMode As Boolean
 
+    ''' <summary>ImportBlockで、ブロック読み込み後に読む外部参照リンク情報の位置（無い場合は-1）</summary>
+    Private bufRefDataPos As Long = -1
+
     ''' <summary>インポート処理を開始する際に呼び出す関数</summary>
     Public Sub StartImport()
         ' Both buffers are cleared together so their indices stay paired. Bases made by
@@ -508,15 +511,24 @@ Public Class EventBlockIO
             Do While True
                 Dim BaseList As New CounterList(Of String)
 
+                Dim ReadComPos As Long = setBin.BaseStream.Position
                 ReadComStr = setBin.ReadString
                 If ReadComStr = CMD_DBLISTEND Then Exit Do
 
                 'データベースの以外の外部参照用の情報であった場合。
                 If ReadComStr = CMD_REFDATASTART Then
-                    ImportRefDataItemLinker(setBlock.Events.Datas, setBin)
-                    setBin.ReadString() '読み出しの為にだけ使用する文字列
-                    ' Once reference link blocks are reached, no further item records are
-                    ' read.
+                    ' The linker reads the start marker itself and ends after CMD_DBLISTEND, so
+                    ' the reader steps back to the marker. With no block (ImportBlock, whose block
+                    ' text comes later in the file) the link blocks are skipped here and read by
+                    ' ImportBlock from bufRefDataPos. Once reference link blocks are reached, no
+                    ' further item records are read.
+                    setBin.BaseStream.Position = ReadComPos
+                    If setBlock Is Nothing Then
+                        bufRefDataPos = ReadComPos
+                        Do : Loop Until setBin.ReadString = CMD_DBLISTEND
+                    Else
+                        ImportRefDataItemLinker(setBlock.Events.Datas, setBin)
+                    End If
                     Exit Do
                 End If
 
@@ -816,8 +828,10 @@ Public Class EventBlockIO
         Dim fRead As Boolean = True
         Dim bufReserveItemList As New CounterList(Of EventBlockIO_ReserveDataItem)
         ' Data items come first in the file, so they are read and added to the database before
-        ' the version and the block text.
-        ImportDataItemFromEvents(setBlock, br, bufReserveItemList)
+        ' the version and the block text. The block is not loaded yet, so Nothing is passed and
+        ' the reference links are read once it is.
+        bufRefDataPos = -1
+        ImportDataItemFromEvents(Nothing, br, bufReserveItemList)
 
         Dim verStr As String = br.ReadString
         If verStr = CMD_VER Then
@@ -848,6 +862,12 @@ Public Class EventBlockIO
 
         'イベントブロックの終了コマンドを読み込む
         br.ReadString()
+
+        ' The reference link blocks skipped above are read into the block just loaded.
+        If bufRefDataPos >= 0 Then
+            fs.Position = bufRefDataPos
+            ImportRefDataItemLinker(setImportEvent.Events.Datas, br)
+        End If
 
         br.Close()
         fs.Close()

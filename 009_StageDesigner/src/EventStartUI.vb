@@ -107,14 +107,13 @@ Public Class EventStartUI
     End Sub
 
     ''' <summary>
-    ''' Matches by reference and uses the position in the start list as the box index. These
-    ''' line up only while every entry was added, that is while IsHideDefaultEventStartItem is
-    ''' False. When nothing matches, the selection stays unchanged.
+    ''' Matches the box entries by reference, so entries hidden by IsHideDefaultEventStartItem
+    ''' are not counted. When nothing matches, the selection stays unchanged.
     ''' </summary>
     Private Sub SetSelectedItem(ByVal findItem As RunEng.EventStartList.EventStartListItem)
 
-        For Cnt As Integer = 0 To lShowEventStartList.Count - 1
-            If lShowEventStartList.Item(Cnt) Is findItem Then
+        For Cnt As Integer = 0 To Me.Items.Count - 1
+            If DirectCast(Me.Items(Cnt), EventStartComboItem).Item Is findItem Then
                 Me.SelectedIndex = Cnt
                 Exit For
 

@@ -34,8 +34,13 @@ Public Class MapComboBox
         Public Sub New(ByVal index As Integer, ByVal editProject As RunEng.Projects)
             MyBase.New()
 
-            ' Only the index is stored; editProject is not kept.
+            ' editProject is not kept. The map at index in its map list is loaded without a draw
+            ' device; with no selection (-1) Map stays Nothing.
             lIndex = index
+            If index >= 0 Then
+                Dim item As RunEng.MapListItem = editProject.MapFileList.Item(index)
+                lMap = New RunEng.Maps(item.ID, item.StringTag, False, item.FullFileName, False, Nothing, editProject.ObjectFileList, editProject.MapFileList)
+            End If
         End Sub
 
         ''' <summary>選択されたマップ</summary>
@@ -98,6 +103,7 @@ Public Class MapComboBox
         If lsetProject Is Nothing = False Then
             ' SelectedIndex is passed unchanged, so it is -1 when no item is selected.
             Dim selectArgs As New SelectedMapEventArgs(Me.SelectedIndex, lsetProject)
+            lSelectedMap = selectArgs.Map
 
             RaiseEvent SelectedMapChanged(Me, selectArgs)
         End If

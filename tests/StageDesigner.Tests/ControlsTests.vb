@@ -174,6 +174,19 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub EventStartUI_WithTheDefaultEntriesHidden_SelectsTheAssignedEntry()
+        Dim obj = NewObject()
+        obj.EventStartInformation.Add("Attack")
+        obj.EventStartInformation.Add("Guard")
+        Dim cmb = Host(New EventStartUI)
+        cmb.IsHideDefaultEventStartItem = True  ' frmSelectEventStartItem と同じ
+        cmb.ShowEventStartList = obj.EventStartInformation
+        Dim guard = obj.EventStartInformation.SearchItemFromName("Guard")
+        cmb.SelectedStartItem = guard
+        Assert.Same(guard, cmb.SelectedStartItem)
+    End Sub
+
+    <Fact>
     Public Sub EditSounds_ListsSounds_AndSetsPlayRule()
         Dim sounds As New SoundData(Dir)
         Dim bgm As New SoundDataItem_Wave(Dir, sounds) With {.Name = "Bgm"}

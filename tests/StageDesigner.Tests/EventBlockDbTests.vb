@@ -489,4 +489,33 @@ Public Class EventBlockDbTests
         Assert.Equal("Boss", b.EventBlocks.Item(0).Name)
         Assert.Matches("^Boss\(\d{4}-\d\d-\d\d \d\d-\d\d-\d\d\)$", b.EventBlocks.Item(1).Name)
     End Sub
+
+    ''' <summary>ブロックのデータベースにある参照データアイテムは、取り込んだブロックの中で、取り込み先の同名の共有データアイテムを指す。</summary>
+    <Fact>
+    Public Sub BlockImport_ReferenceItemInTheBlockDatabase_PointsAtTheSameNamedSharedItem()
+        Dim a = OpenProject("RA")
+        Dim score = AddSharedItem(a, "Score")
+        Dim frm = Show(New frmEditEventBlock(a))
+        AnswerName("Boss")
+        Click(frm, "btnNew")
+        AnswerName("Link")
+        Click(Ctl(Of EditFlag)(Ctl(Of EditEvent)(frm, "EditEventUI"), "EditLocalDB"), "btnAddDataItem")
+        Dim ref As New StageData_Reference_Int
+        ref.ReferenceItem.UseDataBase = EventParameter.EditEventItem.ParamDataBaseSelect.CommonBase
+        ref.ReferenceItem.SetDataItem(score, a.StageDatas)
+        a.EventBlocks.Item(0).Events.Datas.SearchItemFromNames({"Link"}).Value = ref
+        Dim blk = IO.Path.Combine(lDir, "Boss.blk")
+        Call New EventBlockIO(a, True, ConflictMode.Check, SameNameMode.Check).ExportBlock(a.EventBlocks.Item(0), blk)
+
+        Dim b = OpenProject("RB")
+        AddSharedItem(b, "HP")
+        Dim scoreB = AddSharedItem(b, "Score")
+        Dim made As EventStartList.EventStartListItem = Nothing
+        Dim imp As New EventBlockIO(b, True, ConflictMode.Check, SameNameMode.Check)
+        imp.StartImport()
+        Assert.True(imp.ImportBlock(made, blk, Nothing))
+        imp.EndImport()
+        Assert.Equal("Boss", made.Name)
+        Assert.Same(scoreB, CType(made.Events.Datas.SearchItemFromNames({"Link"}).Value, StageData_Reference_Int).ReferenceItem.ReferenceDataItem)
+    End Sub
 End Class

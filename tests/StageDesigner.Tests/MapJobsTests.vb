@@ -284,6 +284,23 @@ Public Class MapJobsTests
         Assert.Equal(2, again.EditInterface.GetGroupFromSelObjs().Objs.Count)
     End Sub
 
+    ''' <summary>マップの選択欄（モーション編集のテスト用マップ）は、選んだマップを変更の知らせで渡します。</summary>
+    <Fact>
+    Public Sub MapComboBox_ChangeEvent_CarriesTheChosenMap()
+        Dim eIF = OpenNewMap()
+        eIF.SaveMap()
+        Dim item As MapListItem = MapEditInterface.EditProjects.MapFileList.Item(0)
+        Dim cmb As New MapComboBox
+        lForm.Controls.Add(cmb)
+        cmb.EditProject = MapEditInterface.EditProjects  ' EditMotion.SetupForm と同じ
+        Dim got As MapComboBox.SelectedMapEventArgs = Nothing
+        AddHandler cmb.SelectedMapChanged, Sub(s, e) got = e
+        cmb.SelectedIndex = 0
+        Assert.Equal(item.FullFileName, got.Map?.FullFileName)
+        Assert.Equal(item.ID, got.Map.MapID)
+        Assert.Same(got.Map, cmb.SelectedMap)
+    End Sub
+
     Private Shared Function Find(Of T)(c As Control, name As String) As T
         Return CType(CObj(c.Controls.Find(name, True)(0)), T)
     End Function

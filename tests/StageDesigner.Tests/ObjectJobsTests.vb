@@ -486,4 +486,49 @@ Public Class ObjectJobsTests
         Assert.False(IO.File.Exists(p.PictureRootPath & "walk.png"))
     End Sub
 
+    ''' <summary>ファイルが外で消された画像を選んでも、一覧から消しても、プレビューに破棄した絵が残りません。</summary>
+    <Fact>
+    Public Sub PictureWhoseFileIsGone_SelectedOrDeleted_LeavesNoDisposedPreview()
+        Dim p = OpenProject("PGone")
+        Dim walk = AddWalkPicture(p)
+        IO.File.Copy(p.PictureRootPath & "walk.png", p.PictureRootPath & "gone.png")
+        PictureResourceList.Add("gone.png")
+        Dim gone = PictureResourceList.ResourceItems.Item(1)
+        Dim ed = Host(New EditPicture)
+        ed.EditProject = p
+        Dim lst = Ctl(Of PictureList)(ed, "PictureListUI")
+        Dim preview = Ctl(Of PictureBox)(ed, "picPictureView")
+        lst.UpdateList()
+        lst.SelectedPictureItem = walk
+        Assert.NotNull(preview.Image)
+        IO.File.Delete(p.PictureRootPath & "gone.png")
+        lst.SelectedPictureItem = gone
+        Assert.Null(preview.Image)
+
+        lst.SelectedPictureItem = walk
+        Assert.NotNull(preview.Image)
+        IO.File.Delete(p.PictureRootPath & "walk.png")
+        AnswerMessage(DialogResult.Yes)
+        Click(ed, "btnDeletePictureList")
+        Assert.Equal(1, PictureResourceList.ResourceItems.Count)
+        Assert.Null(preview.Image)
+    End Sub
+
+    <Fact>
+    Public Sub AnimationPreview_StopsWhenTheObjectIsCleared()
+        Dim p = OpenProject("Clear")
+        Dim pict = AddWalkPicture(p)
+        Dim obj = NewObject(p, "hero")
+        obj.Animations.Add(pict.ID)
+        obj.Animations.Item(0).AnimationRects.Add(0, 0, 32, 32, 300)
+        Dim anim = Host(New EditAnimation)
+        anim.EditProject = p
+        anim.EditObject = obj
+        Ctl(Of ListView)(Ctl(Of AnimationList)(anim, "mainAnimationList"), "lstAnimation").Items(0).Selected = True
+        Click(anim, "btnPlayAnimation")
+        Assert.True(Ctl(Of Timer)(anim, "tmrPreview").Enabled)
+        anim.EditObject = Nothing
+        Assert.False(Ctl(Of Timer)(anim, "tmrPreview").Enabled)
+    End Sub
+
 End Class
