@@ -104,9 +104,10 @@ Public Class PictureResource
                 If IO.File.Exists(Me.FullFileName) = False Then
                     Me.flgErr = True
                 Else
-                    Dim fs As New IO.FileStream(FullFileName, IO.FileMode.Open, IO.FileAccess.Read)
+                    ' The bitmap reads from its stream for its whole life, so the file's bytes are
+                    ' kept in a memory stream that stays open, and the file itself is not locked.
+                    Dim fs As New IO.MemoryStream(IO.File.ReadAllBytes(FullFileName))
                     Me.lPictureBmp = CType(Image.FromStream(fs), Bitmap)
-                    fs.Close()
                 End If
             End If
 
