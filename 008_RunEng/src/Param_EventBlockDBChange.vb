@@ -545,14 +545,15 @@ Public Class Param_EventBlockDBChange
                         Dim putObj As StageData_PutObj
                         putObj = DirectCast(BaseItemAddr.Value, StageData_PutObj)
 
-                        Dim tmpValProperty As ValBase_PutObj = putObj.PutObjInfo
+                        ' The map of the chosen object, resolved as PutObjID resolves the object.
+                        Dim tmpMap As Maps = DirectCast(SetValue.Item(i), SetVal_PutObj).lPutObj.UsePutObjects(Me)(0).PutMap
                         Dim tmpValue As SetVal_PutObj = DirectCast(SetValue.Item(i), SetVal_PutObj)
                         putObj.Value = tmpValue.PutObjID
                         putObj.PutObjInfo.StringTag = DirectCast(SetValue(i), SetVal_PutObj).PutObjStrTag
 
                         putObj.PutObjInfo.PutObjectID = tmpValue.PutObjID
-                        putObj.PutObjInfo.MapInfo.MapID = tmpValProperty.MapInfo.MapID
-                        putObj.PutObjInfo.MapInfo.StringTag = tmpValProperty.MapInfo.StringTag
+                        putObj.PutObjInfo.MapInfo.MapID = tmpMap.MapID
+                        putObj.PutObjInfo.MapInfo.StringTag = tmpMap.StringTag
 
                     ElseIf BaseItemAddr.Value.DataEditModeIs = EditEventItem.ParamEditMode.SelectObj Then
                         Dim ObjInfo As SetVal_Obj = DirectCast(SetValue.Item(i), SetVal_Obj)

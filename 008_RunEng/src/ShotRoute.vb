@@ -50,12 +50,16 @@ Public Class ShotRouteGuider
     End Property
 
     ''' <summary>
-    ''' MemberwiseClone is shallow: the clone shares oPoint, lInitialVector, the edit list and
-    ''' the chips with this instance, so editing one changes the other.
+    ''' MemberwiseClone is shallow: lInitialVector, the end vector and oPoint get their own copies
+    ''' here, while the edit list and the chips stay shared with this instance.
     ''' </summary>
     Public Overrides Function DeepClone() As RouteStack
         Dim retObj As ShotRouteGuider
         retObj = MemberwiseClone()
+        retObj.lInitialVector = lInitialVector.DeepClone
+        retObj.lEndPositionVector = lEndPositionVector.DeepClone
+        retObj.oPoint = New CounterList(Of Point)
+        retObj.oPoint.AddRange(oPoint)
 
         Return retObj
     End Function
@@ -665,8 +669,9 @@ Partial Public Class SinWaveRouteGuider
 
     End Sub
     ''' <summary>
-    ''' Adds one 2 by 2 dot per step until GetSinPoint reports the end; the loop has no other
-    ''' exit.
+    ''' Adds one 2 by 2 dot per step until GetSinPoint reports the end, or until a step leaves both
+    ''' the phase and the velocity as they were (for example initial velocity and acceleration 0),
+    ''' since the phase then never advances again.
     ''' </summary>
     Private Sub MakeOrbit(ByVal ShowDevice As DxDrawSet, ByVal startX As Integer, ByVal startY As Integer)
         chpMoveOrbit.Clear()
@@ -678,11 +683,14 @@ Partial Public Class SinWaveRouteGuider
             Dim chp As New DxLib.DxVector.CHIP
             Dim sinPos As Double
             Dim endFlg As Boolean
+            Dim lastAnglePos As Double = NowAnglePos
+            Dim lastAngleVelocity As Double = NowAngleVelocity
 
             sinPos = GetSinPoint(endFlg)
             ShowDevice.DxObj.AddVertex(chp, NowX + startX, NowY + startY, 2, 2, Nothing, 0, 0, 1, 1, 255)
             chpMoveOrbit.Add(chp)
             If endFlg = True Then Exit Do
+            If NowAnglePos = lastAnglePos And NowAngleVelocity = lastAngleVelocity Then Exit Do
         Loop
         RouteRefresh()
     End Sub
@@ -783,12 +791,19 @@ Partial Public Class SinWaveRouteGuider
         Return ret
     End Function
     ''' <summary>
-    ''' MemberwiseClone is shallow: the clone shares Vectors, the end and wave height vectors
-    ''' and chpMoveOrbit with this instance.
+    ''' MemberwiseClone is shallow: the end and wave height vectors, Vectors (holding those copies)
+    ''' and chpMoveOrbit get their own copies here. The edit list stays shared with this instance.
     ''' </summary>
     Public Overrides Function DeepClone() As RouteStack
         Dim newRoute As SinWaveRouteGuider
         newRoute = MemberwiseClone()
+        newRoute.lEndPositionVector = lEndPositionVector.DeepClone
+        newRoute.vecWaveHeight = vecWaveHeight.DeepClone
+        newRoute.Vectors = New CounterList(Of Vector)
+        newRoute.Vectors.Add(newRoute.lEndPositionVector)
+        newRoute.Vectors.Add(newRoute.vecWaveHeight)
+        newRoute.chpMoveOrbit = New CounterList(Of DxLib.DxVector.CHIP)
+        newRoute.chpMoveOrbit.AddRange(chpMoveOrbit)
         Return newRoute
     End Function
     ''' <summary>

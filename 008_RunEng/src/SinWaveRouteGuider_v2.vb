@@ -240,9 +240,10 @@ Partial Public Class SinWaveRouteGuider_v2
     End Sub
     ''' <summary>
     ''' Runs the same stepping as runtime, with RunMode False so the object is not moved, and adds
-    ''' one 2×2 chip per frame step. It ends only once the angle completes CycleCount cycles, so the
-    ''' angular velocity must keep the angle advancing. RouteRefresh on both sides leaves no preview
-    ''' state behind.
+    ''' one 2×2 chip per frame step. It ends once the angle completes CycleCount cycles, or once a
+    ''' step leaves both the angle and the angular velocity as they were (for example initial and
+    ''' minimum velocity 0), since the angle then never advances again. RouteRefresh on both sides
+    ''' leaves no preview state behind.
     ''' </summary>
     Private Sub MakeOrbit(ShowDevice As DxDrawSet, startX As Integer, startY As Integer)
         chpMoveOrbit.Clear()
@@ -251,11 +252,14 @@ Partial Public Class SinWaveRouteGuider_v2
         Dim ret As Double
         Do
             Dim chpNowOrbit As New DxLib.DxVector.CHIP
+            Dim lastAnglePos As Double = NowAnglePos
+            Dim lastAngleVelocity As Double = NowAngleVelocity
             ret = GetSinPoint(LastPoint, False)
             ShowDevice.DxObj.AddVertex(chpNowOrbit, NowX + startX, NowY + startY, 2, 2, Nothing,
                                       0.0F, 0.0F, 1.0F, 1.0F, 255)
             chpMoveOrbit.Add(chpNowOrbit)
             If LastPoint = True Then Exit Do
+            If NowAnglePos = lastAnglePos And NowAngleVelocity = lastAngleVelocity Then Exit Do
         Loop
 
         RouteRefresh()
@@ -500,11 +504,17 @@ Partial Public Class SinWaveRouteGuider_v2
         Return ret
     End Function
     Public Overrides Function DeepClone() As RouteStack
-        ' MemberwiseClone is shallow: the end and wave height vectors get their own copies, and the
-        ' lists stay shared with this instance.
+        ' MemberwiseClone is shallow: the end and wave height vectors get their own copies, and so
+        ' do the handle list (holding those copies) and the orbit chips. The edit list stays shared
+        ' with this instance.
         Dim ret As SinWaveRouteGuider_v2 = MyBase.MemberwiseClone
         ret.lEndPositionVector = lEndPositionVector.DeepClone
         ret.vecWaveHeight = vecWaveHeight.DeepClone
+        ret.Vectors = New CounterList(Of Vector)
+        ret.Vectors.Add(ret.lEndPositionVector)
+        ret.Vectors.Add(ret.vecWaveHeight)
+        ret.chpMoveOrbit = New CounterList(Of DxLib.DxVector.CHIP)
+        ret.chpMoveOrbit.AddRange(chpMoveOrbit)
         Return ret
     End Function
     Public Overrides Function MakeReverseRoute() As RouteStack

@@ -38,6 +38,8 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
 
         Dim i As Integer
         Dim b As Boolean
+        Dim inheritX As Boolean = (e.lPutXInherit = Param_ObjectInheritVer2Event.EditEventItem.ParamYesNo.Yes)
+        Dim inheritY As Boolean = (e.lPutYInherit = Param_ObjectInheritVer2Event.EditEventItem.ParamYesNo.Yes)
         For Each tmpPutObj As MapPutObject In e.CtrlObjects
             ' b tells AddInheritPutObj whether i is a layer rank or a layer. The rank may come
             ' from a data item, but the layer is always the fixed setting.
@@ -50,15 +52,17 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
             End If
             With e
                 ' MapId, PutX and PutY are properties, so each call resolves the map and reads any
-                ' data items again.
-                e.RunProject.AddInheritPutObj(tmpPutObj, .MapId, .PutX, .PutY, i, b)
+                ' data items again. A coordinate set to be inherited is the object's current one.
+                e.RunProject.AddInheritPutObj(tmpPutObj, .MapId, If(inheritX, tmpPutObj.X, .PutX), _
+                                              If(inheritY, tmpPutObj.Y, .PutY), i, b)
 
-                ' Group members get the same map, position and layer as the object they move with.
+                ' Group members get the same map, position and layer as the object they move with;
+                ' an inherited coordinate is each member's own current one.
                 If .GroupMoveObjInherits = Param_ObjectInheritVer2Event.EditEventItem.ParamYesNo.Yes Then
                     '集団移動関連オブジェクトも移動
                     For Each tmpmoveitem As MoveGroupItem In tmpPutObj.GroupPutObjs
-                        e.RunProject.AddInheritPutObj(tmpmoveitem.PutObj, .MapId, .PutX, .PutY, _
-                                                      i, b)
+                        e.RunProject.AddInheritPutObj(tmpmoveitem.PutObj, .MapId, If(inheritX, tmpmoveitem.PutObj.X, .PutX), _
+                                                      If(inheritY, tmpmoveitem.PutObj.Y, .PutY), i, b)
                     Next
                 End If
             End With
@@ -149,8 +153,8 @@ Public Class StageEvent_ObjectInheritsVer2 : Implements IStageEvent
         Protected lMapRankEn As Param_ObjectInheritVer2Event.EditEventItem.ParamYesNo
         Protected lGroupMoveObjInherits As EditEventItem.ParamYesNo
         Protected lMapRank, lMapLayer As Integer
-        Protected lPutXInherit As EditEventItem.ParamYesNo
-        Protected lPutYInherit As EditEventItem.ParamYesNo
+        Protected Friend lPutXInherit As EditEventItem.ParamYesNo
+        Protected Friend lPutYInherit As EditEventItem.ParamYesNo
 
 
         Private flgEditMode As Boolean

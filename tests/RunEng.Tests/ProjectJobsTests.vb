@@ -352,6 +352,50 @@ Public Class ProjectJobsTests
         Assert.Equal(1, running(0).PutObjects.Count)
     End Sub
 
+    ' The command set to keep X moves the object to the other map at its current X (96), not at
+    ' the X typed in (200).
+    <Fact>
+    Public Sub InheritCommandKeepsTheCoordinateSetToBeInherited()
+        MakeProject(Sub(ev, ob)
+                        AddEvent(ev, StageEvent_If.Event_ID, Sub(q) SetCondition(q, lCount, Param_If.CompareParam.Equal, 0))
+                        AddCalc(ev, lCount, 1, 1)
+                        AddEvent(ev, StageEvent_ObjectInheritsVer2.Event_ID, Sub(q)
+                                                                                SetEdit(q, 0, New Param_MapInfo With {.MapID = lMap2ID})
+                                                                                SetEdit(q, 4, EventParameter.EditEventItem.ParamYesNo.Yes) : SetEdit(q, 5, 200)
+                                                                                SetEdit(q, 8, EventParameter.EditEventItem.ParamYesNo.No) : SetEdit(q, 9, 0)
+                                                                            End Sub)
+                        AddEvent(ev, StageEvent_MapChange.Event_ID, Sub(q) SetEdit(q, 0, New Param_MapInfo With {.MapID = lMap2ID}))
+                        AddEvent(ev, StageEvent_EndIf.Event_ID)
+                    End Sub)
+        Play(Function(g) RunningMap(g).FileName = "stage2" AndAlso RunningMap(g).PutObjects.Count = 2)
+        Dim moved = RunningMap(lGame).PutObjects.Cast(Of MapPutObject).Single(Function(o) o.StringTag.StartsWith("stage1"))
+        Assert.Equal(96, moved.X)
+    End Sub
+
+    ' A placed-object argument of an event block carries the chosen object's map into the block's item.
+    <Fact>
+    Public Sub EventBlockPutObjectArgumentTakesTheChosenObjectsMap()
+        MakeProject(Sub(ev, ob) AddEvent(ev, StageEvent_Wait.Event_ID, Sub(q) SetEdit(q, 0, 500)))
+        ClearSharedLists()
+        Dim p As New Projects(lPrj, True, True)
+        Try
+            Dim mi As MapListItem = p.MapFileList.Item(1)
+            Dim m As New Maps(mi.ID, mi.StringTag, False, mi.FullFileName, True, Nothing, p.ObjectFileList, p.MapFileList)
+            Dim args As New StageDatabase("args")
+            args.Add(New StageDatabaseItem With {.Name = "who", .StringTag = StageDatabaseItem.MakeStringTag(), .Value = New StageData_PutObj}, True)
+            Dim q As New Param_EventBlockDBChange(True)
+            q.ReferenceEventBase = args
+            q.RunProject = p
+            q.PutOneselfObject = m.PutObjects.Item(0)   ' the argument's default choice: the calling object
+            q.SetValueToEventBlockDB()
+            Dim info As ValBase_PutObj = CType(args(0).Value, StageData_PutObj).PutObjInfo
+            Assert.Equal(m.PutObjects.Item(0).StringTag, info.StringTag)
+            Assert.Equal({mi.ID.ToString, mi.StringTag}, {info.MapInfo.MapID.ToString, info.MapInfo.StringTag})
+        Finally
+            p.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub GameEndStopsRunLoop()
         MakeProject(Sub(ev, ob)
@@ -470,5 +514,44 @@ Public Class ProjectJobsTests
             Assert.NotEqual(before, clone.OutputSaveStr())
             Assert.Equal(before, src.OutputSaveStr())
         Next
+    End Sub
+
+    ' Dragging a handle of the clone moves only the clone, and disposing the clone leaves the
+    ' original's handles in place.
+    <Fact>
+    Public Sub DraggingOrDisposingAClonedRoutesHandleLeavesTheOriginalAlone()
+        For Each c In {Tuple.Create(Of RouteStack, Point)(New SinWaveRouteGuider_v2(), New Point(30, 0)),
+                       Tuple.Create(Of RouteStack, Point)(New SinWaveRouteGuider(), New Point(30, 0)),
+                       Tuple.Create(Of RouteStack, Point)(New ShotRouteGuider(), New Point(10, 10))}
+            Dim src = c.Item1, h = c.Item2
+            Dim before = src.OutputSaveStr()
+            Dim clone = src.DeepClone()
+            clone.CursorPointCheck(h.X, h.Y).X1 = 50
+            Assert.NotEqual(before, clone.OutputSaveStr())
+            Assert.Equal(before, src.OutputSaveStr())
+            clone.Dispose()
+            Assert.NotNull(src.CursorPointCheck(h.X, h.Y))
+        Next
+    End Sub
+
+    ' The wave routes' preview ends when the angle stops advancing: initial and minimum angular
+    ' velocity 0, a minimum of 0 reached by slowing down, and (first version) initial velocity and
+    ' acceleration 0.
+    <Fact>
+    Public Sub WaveRoutePreviewEndsWhenTheAngleStopsAdvancing()
+        Dim routes As RouteStack() = {New SinWaveRouteGuider_v2(1, 0, 0, 1, 0, False, Nothing),
+                                      New SinWaveRouteGuider_v2(1, 0, -0.1, 1, 0.05, False, Nothing),
+                                      New SinWaveRouteGuider(1D, 0D, 1, Nothing)}
+        Using f As New Form, d As New DxDrawSet
+            Assert.True(d.Init_DDraw(f.Handle.ToInt32, 320, 256))
+            For Each r In routes
+                r.MoveItem = New MapPutObject(Nothing, True, Nothing)   ' as RouteInformation gives each route its object
+                Dim th As New Threading.Thread(Sub() r.RenderLine(d, 0, 0)) With {.IsBackground = True}
+                th.Start()
+                Dim ended As Boolean = th.Join(5000)
+                If Not ended Then th.Abort()
+                Assert.True(ended)
+            Next
+        End Using
     End Sub
 End Class
