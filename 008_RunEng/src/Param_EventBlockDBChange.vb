@@ -545,9 +545,9 @@ Public Class Param_EventBlockDBChange
                         Dim putObj As StageData_PutObj
                         putObj = DirectCast(BaseItemAddr.Value, StageData_PutObj)
 
-                        ' The map of the chosen object, resolved as PutObjID resolves the object.
-                        Dim tmpMap As Maps = DirectCast(SetValue.Item(i), SetVal_PutObj).lPutObj.UsePutObjects(Me)(0).PutMap
                         Dim tmpValue As SetVal_PutObj = DirectCast(SetValue.Item(i), SetVal_PutObj)
+                        ' The map of the chosen object, resolved as PutObjID resolves the object.
+                        Dim tmpMap As Maps = tmpValue.lPutObj.UsePutObjects(Me)(0).PutMap
                         putObj.Value = tmpValue.PutObjID
                         putObj.PutObjInfo.StringTag = DirectCast(SetValue(i), SetVal_PutObj).PutObjStrTag
 
