@@ -547,12 +547,16 @@ Public Class EditIfParameterInformation
                 lblCompareValInfo.Text = "データアイテム:" & .EditParameter.ReferenceDataItem.Name
                 If (lUnderPairParamInfo IsNot Nothing) Then
                     With lUnderPairParamInfo.cmbCompare
-                        ' Only enum-typed items add the enum entry to the lower pair and select
-                        ' it. Other data types leave the lower list as SetParam built it.
+                        ' Only enum-typed items add the enum entry (once) to the lower pair and
+                        ' select it. Other data types drop an enum entry an earlier item added,
+                        ' leaving the lower list as SetParam built it.
                         If (TypeOf (selectIntBaseDiag.EditParameter.ReferenceDataItem.Value) Is RunEng.StageData_EnumInt) Then
-                            .Items.Add(SPECIALITEM_ENUMVALUE)
-                            ' Selects the enum entry just added to the lower pair.
+                            If (.Items.Last.Text <> SPECIALITEM_ENUMVALUE) Then .Items.Add(SPECIALITEM_ENUMVALUE)
+                            ' Selects the enum entry, so it takes the new item's reference.
                             .SelectedIndex = .Items.Count - 1
+                        ElseIf (.Items.Last.Text = SPECIALITEM_ENUMVALUE) Then
+                            If (.SelectedItem Is .Items.Last) Then .SelectedIndex = 0
+                            .Items.RemoveAt(.Items.Count - 1)
                         End If
                     End With
                 End If

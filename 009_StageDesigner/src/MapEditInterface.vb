@@ -197,6 +197,7 @@ Public Class MapEditInterface
             lEditMap = value
             ' Assigning a map loads its group file, and WithEvents re-hooks the zoom handler to
             ' the new map.
+            PutObjGroups.Clear()
             LoadMapInfo()
         End Set
     End Property
@@ -955,7 +956,7 @@ Public Class MapEditInterface
                         .Add(undoList, redoList, AddressOf undo_SetObjectPosition)
 
                         If setObj.beforeY = 0 Then
-                            Debugger.Break()
+                            If Debugger.IsAttached Then Debugger.Break()
                         End If
                         setObj.lEditPutObj.Routes.ReverseRouteCheck()
                         setObj.lEditPutObj.Routes.InitializeStartPosition()

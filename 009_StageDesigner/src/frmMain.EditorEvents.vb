@@ -895,7 +895,7 @@ Partial Public Class frmMain
         SaveAll()
     End Sub
 
-    Private Sub tbcEditResource_Selecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles tbcEditResource.Selecting
+    Private Sub tbcEditResource_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbcEditResource.SelectedIndexChanged
         ChangeEditResourceTab()
     End Sub
 

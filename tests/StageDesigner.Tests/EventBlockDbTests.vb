@@ -176,23 +176,28 @@ Public Class EventBlockDbTests
         Dim ed = NewObjectEditor(p, "hero")
         Dim list = Events(p, "hero")
 
-        ' 条件分岐：比較対象１を HP にすると、比較対象２は数値の種類だけになる
+        ' 条件分岐：比較対象１を列挙値の Mode（２回）、次に HP にすると、比較対象２の列挙値は１つだけで、HP では消えて数値の種類だけになる
+        Dim mode = AddSharedItem(p, "Mode")
+        mode.Value = New StageData_EnumInt
         AddCommand(ed, GetType(StageEvent_If))
-        Dim kinds2 As Integer
+        Dim kinds2 As New List(Of Integer)
         WhenShown(Of EditIfParamDiagV2)(Sub(f)
                                             Dim c1 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation1")
                                             Dim c2 = Ctl(Of EditIfParameterInformation)(f, "EditIfParameterInformation2")
                                             Ctl(Of ComboEx.NonLeakComboV2)(c1, "cmbCompare").SelectedIndex = 0
-                                            PickDataItem(hp)
-                                            Click(c1, "btnSetDataBaseButton")
-                                            kinds2 = Ctl(Of ComboEx.NonLeakComboV2)(c2, "cmbCompare").Items.Count
+                                            For Each item In {mode, mode, hp}
+                                                PickDataItem(item)
+                                                Click(c1, "btnSetDataBaseButton")
+                                                kinds2.Add(Ctl(Of ComboEx.NonLeakComboV2)(c2, "cmbCompare").Items.Count)
+                                            Next
                                             Ctl(Of TextBox)(c2, "txtSetText").Text = "3"
                                             Ctl(Of ComboBox)(f, "cmbOperator").SelectedIndex = 4
                                             Click(f, "btnOK")
                                         End Sub)
         EditParam(ed, 0, "btnEditIfParam")
         Dim cond = CType(list.Item(0).Parameter, Param_If)
-        Assert.Equal(3, kinds2)
+        Assert.Equal({4, 4, 3}, kinds2)
+        Assert.IsType(Of Param_If_Int)(cond.Compare2)
         Assert.Equal({"HP", "3", "EqualOver"}, {CType(cond.Compare1, Param_If_IntFromDataBase).ReferenceDataParam.ReferenceDataItem.Name,
                                                 CStr(CType(cond.Compare2, Param_If_Int).IntValue), cond.CompareOperator.ToString})
 

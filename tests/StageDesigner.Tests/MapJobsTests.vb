@@ -284,6 +284,31 @@ Public Class MapJobsTests
         Assert.Equal(2, again.EditInterface.GetGroupFromSelObjs().Objs.Count)
     End Sub
 
+    ''' <summary>編集するマップを付け直すと、グループはそのマップの編集情報（.mei）のものだけになります。</summary>
+    <Fact>
+    Public Sub EditMapReassigned_KeepsOnlyThatMapsGroups()
+        Dim eIF = OpenNewMap()
+        lCtl.PutObject = MapEditInterface.EditProjects.ObjectFileList.Item(0)
+        Use(EditMapControl.EditMode.ObjectPutandMove)
+        Click(150, 60)
+        Click(300, 60, MouseButtons.Right)
+        Click(250, 200)
+        eIF.EditPutObject(1) = eIF.EditMap.PutObjects.Item(0)
+        eIF.SetGroupFromSelObjs()
+        eIF.SaveMap()
+        Dim mei = Function(m As Maps) IO.File.ReadAllLines(IO.Path.Combine(MapEditInterface.EditProjects.ProjectPath, "EditInformation", m.FileName & ".mei"))
+        Dim saved As String() = mei(eIF.EditMap)
+        eIF.EditMap = eIF.EditMap             ' 同じマップをもう一度
+        eIF.SaveMap()
+        Assert.Equal(saved, mei(eIF.EditMap))
+        Dim other As New EditMapControl
+        lForm.Controls.Add(other)
+        other.NewMap("stage2.map", 10, 8, 32, 32, New PictureBoxEx(), Nothing)
+        eIF.EditMap = other.EditInterface.EditMap   ' 別のマップ（.mei なし）
+        eIF.SaveMap()
+        Assert.Equal("0", mei(eIF.EditMap)(0))
+    End Sub
+
     ''' <summary>マップの選択欄（モーション編集のテスト用マップ）は、選んだマップを変更の知らせで渡します。</summary>
     <Fact>
     Public Sub MapComboBox_ChangeEvent_CarriesTheChosenMap()
