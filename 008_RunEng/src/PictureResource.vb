@@ -98,8 +98,9 @@ Public Class PictureResource
 
     ReadOnly Property PictureBitmap() As Bitmap
         Get
-            ' A missing file sets ErrorFlag and returns Nothing. Nothing is cached, so the next
-            ' read checks the file again.
+            ' A packed picture returns the bitmap it keeps. Otherwise a missing file sets ErrorFlag
+            ' and returns Nothing. Nothing is cached, so the next read checks the file again.
+            If Me.lLoadBmp IsNot Nothing Then Return Me.lLoadBmp
             If Me.lPictureBmp Is Nothing Then
                 If IO.File.Exists(Me.FullFileName) = False Then
                     Me.flgErr = True
@@ -365,8 +366,8 @@ Public Class PictureResourceList : Implements IDisposable
         For Each Picture In PictureResourceList.ResourceItems
 
             ' The image is read again from FullFileName, so the pack holds the file's contents at
-            ' save time.
-            Dim lBmp As New Bitmap(Picture.FullFileName)
+            ' save time. A picture read from a pack has no file and writes a copy of its bitmap.
+            Dim lBmp As Bitmap = If(Picture.FullFileName Is Nothing, New Bitmap(Picture.PictureBitmap), New Bitmap(Picture.FullFileName))
 
             Dim formatter As New BinaryFormatter
             Dim mstream As New MemoryStream()

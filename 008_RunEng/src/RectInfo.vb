@@ -61,8 +61,7 @@ Public Class RectInfo
     Private lAnchorRight As Boolean = False
     Private lAnchorBottom As Boolean = False
     ''' <summary>
-    ''' Does not compute the centre, so the CenterPoint values read 0 until a position or size
-    ''' property is set.
+    ''' Computes the centre at once, as setting a position or size property does.
     ''' </summary>
     Public Sub New(ByVal getX As Integer, ByVal getY As Integer, ByVal getWidth As Integer, ByVal getHeight As Integer, ByVal getID As Integer)
         lX = getX
@@ -70,6 +69,7 @@ Public Class RectInfo
         lWidth = getWidth
         lHeight = getHeight
         lID = getID
+        Call setCenterPoint()
 
     End Sub
     Public Sub New(ByVal setStr As String)
@@ -550,6 +550,7 @@ Public Class RectInfo
         End If
         '親判定タグリスト作成
         MakeHitTag()
+        Call setCenterPoint()
 
     End Sub
     ''' <summary>

@@ -435,7 +435,11 @@ Public Class StageEventParam_DataBase
                                     Case EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromHitObj
                                         .SetBase(refEventParameter.PutHitObject.PutObjDatabase)
                                     Case EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe
-                                        .SetBase(refEventParameter.PutOneselfObject.PutObjDatabase)
+                                        If refEventParameter.PutOneselfObject IsNot Nothing Then
+                                            .SetBase(refEventParameter.PutOneselfObject.PutObjDatabase)
+                                        ElseIf refEventParameter.EditObject IsNot Nothing Then
+                                            .SetBase(refEventParameter.EditObject.ObjectDataBase)
+                                        End If
                                     Case EventParameter.EditEventItem.ParamDataBaseSelect.InsideBase
                                         .SetBase(refEventParameter.EventParamDB)
                                     ' CommonBase and None both land here.

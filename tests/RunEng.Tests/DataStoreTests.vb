@@ -130,6 +130,27 @@ Public Class DataStoreTests
         Assert.Null(make(-1, index).ReferenceDataItem)
     End Sub
 
+    ' In the editor an object's event knows only the object being edited, not a placed one; a
+    ' reference item in that object's base that points into its own base then reads from it too.
+    <Fact>
+    Public Sub ReferenceItemInMyBaseResolvesWhileEditingTheObject()
+        Dim mine = EventParameter.EditEventItem.ParamDataBaseSelect.ObjectBaseFromMe
+        Dim objDb = MakeBase()
+        Dim inner As New StageEventParam_DataBase With {.UseDataBase = mine}
+        inner.SetDataItem(objDb(0), objDb)
+        Dim link As New StageData_Reference_PutObj
+        link.SetData(inner)
+        objDb.Add(NewItem("Link", link), True)
+        Dim q As New Param_EventBlockDBChange(True)
+        q.EditObject = New MapObjects("a.obj", "", 32, 32, 1, True) With {.ObjectDataBase = objDb}
+        Dim r As New StageEventParam_DataBase With {.UseDataBase = mine}
+        r.SetParameter(q)
+        r.SetDataItem(objDb(5), objDb)
+        r.Reset()
+        Assert.Equal("Link", r.ReferenceDataItem.Name)
+        Assert.Equal(7, link.Value)
+    End Sub
+
     ' A cleared list gives out its IDs again from 1.
     <Fact>
     Public Sub ClearedListHandsOutItsIDsAgain()

@@ -471,6 +471,12 @@ Public Class ProjectJobsTests
         Dim right As New RectInfo(10, 20, 30, 40, 0) With {.AnchorLeft = False, .AnchorRight = True}
         right.ConvertAnchorSize(100, 100, 150, 100)
         Assert.Equal({75.0, 40.0}, {right.CenterPointX, right.CenterPointY})
+        ' A rect as made, or as read from its saved text, has its centre from the start.
+        Dim made As New RectInfo(10, 20, 30, 40, 0)
+        Assert.Equal({25.0, 40.0, 15.0, 20.0}, {made.CenterPointX, made.CenterPointY, made.CenterPointWithoutPositionX, made.CenterPointWithoutPositionY})
+        Dim loaded As New RectInfo(made.OutputSaveStr)
+        bottom.InputLoadStr(made.OutputSaveStr)
+        Assert.Equal({25.0, 40.0, 25.0, 40.0}, {loaded.CenterPointX, loaded.CenterPointY, bottom.CenterPointX, bottom.CenterPointY})
     End Sub
 
     ' A picture read from a picture pack makes one texture for each device that draws it, and makes
@@ -485,6 +491,20 @@ Public Class ProjectJobsTests
         Next
         pic.Reload()
         Assert.Equal(2, pic(d2).ltexPicture.Image.Height)
+        ' It has no file, yet it shows its bitmap and goes into a pack saved again.
+        Assert.Equal(4, pic.PictureBitmap.Width)
+        ClearSharedLists()
+        PictureResourceList.ResourceItems.Add(pic)
+        Dim pack As String = IO.Path.GetTempFileName()
+        PictureResourceList.SaveBinary(pack)
+        PictureResourceList.ResourceItems.Clear()
+        PictureResourceList.LoadBinary(pack)
+        IO.File.Delete(pack)
+        Dim back As PictureResource = PictureResourceList.IDPicture(1)
+        Assert.Equal("packed.png", back.FileName)
+        Assert.Equal(4, back.PictureBitmap.Width)
+        back.Dispose()
+        ClearSharedLists()
         pic.Dispose()
     End Sub
 
