@@ -458,8 +458,9 @@ Partial Public Class BezierRouteGuider
 
         ' Tt is t scaled by MaxVelocity / LineLen, so the curve parameter advances about
         ' MaxVelocity path units per call. For example, LineLen 200 and MaxVelocity 4 give 0.02
-        ' per call, reaching 1 after 50 calls. The value is then clamped to 1.
-        Me.Tt = t * (Me.MaxVelocity / LineLen)
+        ' per call, reaching 1 after 50 calls. The value is then clamped to 1. A curve of zero
+        ' length (start, control and end on one point) is at its end at once.
+        Me.Tt = If(LineLen = 0, 1, t * (Me.MaxVelocity / LineLen))
 
         If Me.Tt > 1 Then
             Me.Tt = 1

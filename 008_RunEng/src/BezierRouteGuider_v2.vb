@@ -600,10 +600,11 @@ Public Class BezierRouteGuider_v2
         ' throws.
         Dim row_t As Double = Me.lPartInfo(Me.lRunPartNow).GetTt(Me.lLineLenNow)
         ' Only one part is stepped per call. After the last part the item is placed exactly at ak
-        ' + B(1), so rounding from the per-call steps cannot leave it off the end point.
-        If row_t >= Me.lPartInfo(Me.lRunPartNow).tn_last Then
+        ' + B(1), so rounding from the per-call steps cannot leave it off the end point. A curve of
+        ' zero length (start, control and end on one point) ends on its first call.
+        If row_t >= Me.lPartInfo(Me.lRunPartNow).tn_last OrElse Me.LineLen = 0 Then
             Me.lRunPartNow += 1
-            If Me.lRunPartNow = Me.lPartInfo.Count Then
+            If Me.lRunPartNow = Me.lPartInfo.Count OrElse Me.LineLen = 0 Then
                 Dim StartPoint = getBezierVector(1)
                 Me.MoveItem.PositionVector.X1 = ak.X1 + StartPoint.X1
                 Me.MoveItem.PositionVector.Y1 = ak.Y1 + StartPoint.Y1

@@ -325,9 +325,9 @@
 
             ' From v² = v0² + 2ad. Initial speed 1, target 5 and distance 100 give (25-1)/200 =
             ' 0.12. The result overwrites Accelelation at every setup, so an edited acceleration
-            ' has no effect while this is on. A zero-length route divides by zero and gives
-            ' Infinity or NaN without throwing.
-            If flgAutoAccelelationCtrl Then
+            ' has no effect while this is on. A zero-length route keeps the acceleration it has,
+            ' as it ends on its first call anyway.
+            If flgAutoAccelelationCtrl AndAlso bufDirectionVectorLength > 0 Then
                 '必要加速度の計算
                 '(目標速度^2-現速度^2)/(2*移動距離(キロメートル))
 

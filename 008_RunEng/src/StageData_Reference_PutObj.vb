@@ -104,7 +104,7 @@ Public Class StageData_Reference_PutObj
         Return Me.GetType
     End Function
     ''' <summary>
-    ''' Or evaluates all three tests, so ReferenceDataItem must not be Nothing when this is called.
+    ''' A missing ReferenceDataItem fails the check; Or then evaluates all three tag tests.
     ''' </summary>
     Private Function CheckReferenceItemCorrect() As Boolean
         Dim CheckReference As Boolean = False

@@ -21,7 +21,8 @@ Public Class StageEvent_IntDataBaseProgramCalc
 
     ''' <summary>
     ''' The result is assigned before the NaN check, so the error is reported after the target has
-    ''' been written. Done is returned either way.
+    ''' been written. An Int target keeps its value when the result does not fit an Integer (NaN
+    ''' included), and that is reported as an error too. Done is returned either way.
     ''' </summary>
     Public Function Invoke(Param As EventParameter) As IStageEvent.RunInfo Implements IStageEvent.Invoke
         Dim SetParam As Param_ProgramCalc = Param
@@ -34,7 +35,12 @@ Public Class StageEvent_IntDataBaseProgramCalc
 
         With SetParam.SetDataItem.ReferenceDataItem
             If .DataTypeIs = StageDatabaseItem.DataType.Int Then
-                DirectCast(.Value, StageData_Int).Value = CalcResult
+                Try
+                    DirectCast(.Value, StageData_Int).Value = CalcResult
+                Catch ex As OverflowException
+                    ' NaN is reported below; any other result outside the Integer range here.
+                    If Not Double.IsNaN(CalcResult) Then ParentParam.RunProject.SetError(New ErrBaseItem("数式処理プログラムエラー", "計算結果が整数の範囲を超えました。", -1, ""))
+                End Try
             ElseIf .DataTypeIs = StageDatabaseItem.DataType.Dbl Then
                 DirectCast(.Value, StageData_Double).Value = CalcResult
             End If

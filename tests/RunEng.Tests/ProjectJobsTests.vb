@@ -230,7 +230,8 @@ Public Class ProjectJobsTests
     End Sub
 
     ' Add keeps the fraction of decimal amounts, typed or read from a decimal item; a program
-    ' calculation whose edit list also lists its operands takes a new target into its target row.
+    ' calculation whose edit list also lists its operands takes a new target into its target row,
+    ' and one whose result fits no Integer (NaN, 1E+10) finishes and leaves an Int target as it was.
     <Fact>
     Public Sub CalcCommandsKeepDecimalAmountsAndTheirTarget()
         ClearSharedLists()
@@ -253,6 +254,14 @@ Public Class ProjectJobsTests
             calc.SetDataItem = target
             Assert.Same(operand, calc(0).setValue)
             Assert.Same(target, calc(1).setValue)
+
+            Dim n = DbItem(p, "N", 7), run As New StageEvent_IntDataBaseProgramCalc
+            For Each c In {New ProgCalc With {.Value = -1, .CalcOperator = ProgCalc.OperatorKind.Sqrt}, New ProgCalc With {.Value = 10000000000.0}}
+                Dim pq As New StageEvent_IntDataBaseProgramCalc.Param_ProgramCalc(False) With {.SetDataItem = DbRef(n), .RunProject = p}
+                pq.ProgramCalcList.Add(c)
+                Assert.Equal(IStageEvent.RunInfo.Done, run.Invoke(pq))
+                Assert.Equal(7, CType(n.Value, StageData_Int).Value)
+            Next
         Finally
             p.Dispose()
         End Try
@@ -410,6 +419,10 @@ Public Class ProjectJobsTests
     Public Sub SetMotionPlaysTheObjectsMotionFromWhereItStands()
         MakeProject(Sub(ev, ob)
                         ob.Routes.Add("right")
+                        ' Routes of zero length first (curves and a line ending where they start): each ends at once.
+                        ob.Routes.Item(0).Add(New BezierRouteGuider(1, 1, 0, 0, Nothing, RouteStack.PositionUnitMode.Relativity))
+                        ob.Routes.Item(0).Add(New BezierRouteGuider_v2(1, 0, 0, Nothing, RouteStack.PositionUnitMode.Relativity))
+                        ob.Routes.Item(0).Add(New LineRouteGuider_v2(1, 1, 1, True, 0, 0, Nothing, RouteStack.PositionUnitMode.Relativity))
                         ob.Routes.Item(0).Add(New LineRouteGuider_v2(2, 1, 2, False, 64, 0, Nothing, RouteStack.PositionUnitMode.Relativity))
                         AddEvent(ev, StageEvent_SetMotion.Event_ID, Sub(q) SetEdit(q, 0, New Param_Motion With {.MotionID = ob.Routes.Item(0).ID}))
                     End Sub)
